@@ -1,0 +1,4 @@
+Partial Public Class jalvoliaForm
+    Inherits System.Windows.Forms.Form
+
+End Class
