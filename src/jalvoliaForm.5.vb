@@ -196,8 +196,8 @@ Partial Public Class jalvoliaForm
         ' debug handlers also exit early in this case.
         If gNumHp4xdev2Prjs = 0 Then
             SetMenuItemState(False)
-            SetEvalState(ButtonState.DISABLED)
-            SetDbugState(ButtonState.DISABLED)
+            SetEvalState(DBUG_STATE_DISABLED)
+            SetDbugState(DBUG_STATE_DISABLED)
         End If
 
         jalvoliaToolTip.SetToolTip(PictureBoxSSTDown, "Single Step Into")
@@ -272,7 +272,7 @@ Partial Public Class jalvoliaForm
         Dim hpStrVar As String
         ' Tree selections are ignored during a debug session. gTreeViewAfterSelect is True only
         ' while GotoTabVar runs, so code it reaches can tell the request came from the tree.
-        If dbugState <> ButtonState.PRESSED Then
+        If dbugState <> DBUG_STATE_ON Then
             gTreeViewAfterSelect = True
             ' The node path is wrapped as a list string, so "HOME\A" becomes "{ HOME\A }".
             hpStrVar = "{ " & tempTreeNode.FullPath & " }"
@@ -353,7 +353,7 @@ Partial Public Class jalvoliaForm
     Private Sub doDbug()
         ' Starts a session only from the released state. The pressed state set below makes a
         ' second start a no-op and turns on the step, continue and kill paths.
-        If jalvoliafrm.PictureBoxDBug.Enabled And dbugState = ButtonState.RELEASED Then
+        If jalvoliafrm.PictureBoxDBug.Enabled And dbugState = DBUG_STATE_OFF Then
             gPViewExecuted = False
             ' While debugging, editing, evaluation, file and HALT commands are disabled, and only
             ' stepping, local-variable view, continue and stop stay enabled.
@@ -373,8 +373,8 @@ Partial Public Class jalvoliaForm
             jalvoliafrm.MenuItemDisableAllHALTs.Enabled = False
             jalvoliafrm.PictureBoxReloadCurrentProject.Enabled = False
 
-            SetEvalState(ButtonState.DISABLED)
-            SetDbugState(ButtonState.PRESSED)
+            SetEvalState(DBUG_STATE_DISABLED)
+            SetDbugState(DBUG_STATE_ON)
             gONPressed = False
             ' Keys queued before the session starts are dropped, so the debugged program does not
             ' read stale input.
@@ -401,7 +401,7 @@ Partial Public Class jalvoliaForm
     End Sub
 
     Private Sub doStepInto()
-        If dbugState = ButtonState.PRESSED Then processSST()
+        If dbugState = DBUG_STATE_ON Then processSST()
     End Sub
 
     Private Sub PictureBoxSSTNoDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -418,7 +418,7 @@ Partial Public Class jalvoliaForm
     End Sub
 
     Private Sub doStepOver()
-        If dbugState = ButtonState.PRESSED Then
+        If dbugState = DBUG_STATE_ON Then
 
             ' singleStepOver is True only for this one processSST call. Step into uses the same
             ' call with the flag False.
@@ -437,19 +437,19 @@ Partial Public Class jalvoliaForm
         ' HALT edits are allowed only when no debug session is running. insertHALT(True, True) is
         ' the form used for removing all HALTs, (True, False) for removing one, and (False, False)
         ' for inserting.
-        If dbugState = ButtonState.RELEASED And dbugState <> ButtonState.DISABLED Then
+        If dbugState = DBUG_STATE_OFF And dbugState <> DBUG_STATE_DISABLED Then
             insertHALT(True, True)
         End If
     End Sub
 
     Private Sub doRemoveHalt()
-        If dbugState = ButtonState.RELEASED And dbugState <> ButtonState.DISABLED Then
+        If dbugState = DBUG_STATE_OFF And dbugState <> DBUG_STATE_DISABLED Then
             insertHALT(True, False)
         End If
     End Sub
 
     Private Sub doInsertHalt()
-        If dbugState = ButtonState.RELEASED And dbugState <> ButtonState.DISABLED Then
+        If dbugState = DBUG_STATE_OFF And dbugState <> DBUG_STATE_DISABLED Then
             insertHALT(False, False)
         End If
     End Sub

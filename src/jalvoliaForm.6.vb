@@ -365,7 +365,7 @@ Partial Public Class jalvoliaForm
     Private Sub PictureBoxClearAllFlags_Click(sender As System.Object, e As System.EventArgs) Handles PictureBoxClearAllFlags.Click
         Dim ind As Integer
         ' Flags are not touched while the evaluator or the debugger is running.
-        If evalState = EVALMACHINEACTIVE Or dbugState = EVALMACHINEACTIVE Then
+        If evalState = EVAL_STATE_RUNNING Or dbugState = DBUG_STATE_ON Then
             Exit Sub
         End If
         If MsgBox("Clear all flags (user and system) ?", MsgBoxStyle.OkCancel + MsgBoxStyle.Question + MsgBoxStyle.Critical + _
@@ -393,7 +393,7 @@ Partial Public Class jalvoliaForm
     ''' gStackDisplayed decides which one is shown next.
     ''' </summary>
     Private Sub PictureBoxViewLocVar_Stack_Click(sender As System.Object, e As System.EventArgs) Handles PictureBoxViewLocVar_Stack.Click
-        If dbugState = EVALMACHINEACTIVE Then
+        If dbugState = DBUG_STATE_ON Then
             If gStackDisplayed Then
                 ViewLocVars()
             Else
@@ -403,7 +403,7 @@ Partial Public Class jalvoliaForm
     End Sub
 
     Private Sub MenuItemViewLocVars_Stack_Click(sender As System.Object, e As System.EventArgs) Handles MenuItemViewLocVars_Stack.Click
-        If dbugState = EVALMACHINEACTIVE Then
+        If dbugState = DBUG_STATE_ON Then
             If gStackDisplayed Then
                 ViewLocVars()
             Else
@@ -441,7 +441,7 @@ Partial Public Class jalvoliaForm
         ' Colours change only when a project is loaded or none exist, and never in demo mode.
         ' Setting Checked raises CheckedChanged on the preference form only when the value
         ' actually changes.
-        If (evalState = PROJECTLOADED Or gNumHp4xdev2Prjs = 0) Then
+        If (evalState = EVAL_STATE_READY Or gNumHp4xdev2Prjs = 0) Then
             If gDemoMode Then
                 Exit Sub
             End If
@@ -449,7 +449,7 @@ Partial Public Class jalvoliaForm
         End If
     End Sub
     Private Sub PictBoxColorDisabled_Click(sender As System.Object, e As System.EventArgs) Handles PictBoxColorDisabled.Click
-        If (evalState = PROJECTLOADED Or gNumHp4xdev2Prjs = 0) Then
+        If (evalState = EVAL_STATE_READY Or gNumHp4xdev2Prjs = 0) Then
             If gDemoMode Then
                 Exit Sub
             End If
@@ -458,7 +458,7 @@ Partial Public Class jalvoliaForm
     End Sub
     Private Sub PictBoxUCalcDemo1_Click(sender As System.Object, e As System.EventArgs) Handles PictBoxUCalcDemo1.Click
         ' The same guard as the colour buttons applies before the demo runs.
-        If (evalState = PROJECTLOADED Or gNumHp4xdev2Prjs = 0) Then
+        If (evalState = EVAL_STATE_READY Or gNumHp4xdev2Prjs = 0) Then
             If gDemoMode Then
                 Exit Sub
             End If
@@ -499,9 +499,9 @@ Partial Public Class jalvoliaForm
                     ' While fewer projects are counted as opened than exist, neither branch runs
                     ' and the timer keeps waiting.
                     If gNumHp4xdev2Prjs = 0 Then
-                        SetEvalState(NOPROJECTLOADED)
+                        SetEvalState(EVAL_STATE_DISABLED)
                     Else
-                        SetEvalState(PROJECTLOADED)
+                        SetEvalState(EVAL_STATE_READY)
                     End If
                     ' The timer must be off before ShowDialog below. ShowDialog runs its own
                     ' message loop inside this handler, and a live timer would keep firing Tick

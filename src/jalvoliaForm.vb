@@ -64,10 +64,18 @@ Partial Public Class jalvoliaForm
     Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
     Friend WithEvents FontDialogJalvoLia As System.Windows.Forms.FontDialog
     Friend WithEvents ColorDialogJalvoLia As System.Windows.Forms.ColorDialog
+    ''' <summary>
+    ''' These fields are declared WithEvents so handlers elsewhere in the class can attach through
+    ''' Handles clauses. Renaming or removing a field breaks every Handles clause that names it.
+    ''' </summary>
     Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
     ''' <summary>
     ''' A System.Windows.Forms.Timer raises Tick on the UI thread, so its handler can update the
     ''' status bar panels directly without Invoke. Tick does not fire while that thread is busy.
+    ''' </summary>
+    ''' <summary>
+    ''' Assigning a new Timer to this field moves any Handles-bound handlers to the new instance and
+    ''' detaches them from the old one.
     ''' </summary>
     Friend WithEvents WaitTimer As System.Windows.Forms.Timer
     Friend WithEvents StatusBarPanelWaitStatus As System.Windows.Forms.StatusBarPanel
@@ -83,6 +91,11 @@ Partial Public Class jalvoliaForm
     Friend WithEvents MenuItemFlagsView As System.Windows.Forms.MenuItem
     Friend WithEvents ComboBoxFlagsSelectView As System.Windows.Forms.ComboBox
     Friend WithEvents panelCalculator As System.Windows.Forms.Panel
+    ''' <summary>
+    ''' PictureBoxF and PictureBoxZ lack the Key prefix that the other key boxes use. Any Handles
+    ''' clause must use these exact names, so renaming one to match the pattern means updating those
+    ''' clauses too.
+    ''' </summary>
     Friend WithEvents PictureBoxF As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBoxKeyE As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBoxKeyD As System.Windows.Forms.PictureBox

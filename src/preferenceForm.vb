@@ -45,7 +45,7 @@ Public Class preferenceForm
             ' only when a match happens at depth Length-2. If a token finds no match, tnc stays
             ' put and the next token searches the same level. With fewer than three tokens the
             ' loop never runs and the label falls back to the "none" text.
-            For depth = 1 To hpDirPathtokens.Length - 2
+            For depth As Integer = 1 To hpDirPathtokens.Length - 2
                 For Each tn In tnc
                     If tn.Text = hpDirPathtokens(depth) Then
                         tnc = tn.Nodes

@@ -557,7 +557,7 @@ Public Class userRPL_Tokens
         allText = allText.Replace("}", " } ")
         allText = allText.Replace("[", " [ ")
         allText = allText.Replace("]", " ] ")
-        strArr = allText.Split(" " & vbCr & vbLf)
+        strArr = allText.Split(New Char() {" "c, vbCr, vbLf})
 
         Dim ch1 As Integer = 0
         Dim firstColonIndex As Integer

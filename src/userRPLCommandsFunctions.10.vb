@@ -13,7 +13,7 @@ Partial Module userRPLCommandsFunctions
         Dim rse As Double, i As Integer, objVl As Object
         Dim objType As Integer
 
-        If rpnStack.Count < 1 Then Return Errors.TooFewArguments
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
 
         'Validate arg
         objType = getStackElementType(1)
@@ -27,7 +27,7 @@ Partial Module userRPLCommandsFunctions
             objs_r = sArray.GetValue(0)
             rse = objs_r.value
         Else
-            Return Errors.BadArgumentType
+            Return ERR_BADARGTYPE
         End If
 
         ' A negative count builds an empty list. Math.Round rounds halves to even, so 2.5 takes 2
@@ -37,10 +37,10 @@ Partial Module userRPLCommandsFunctions
 
         ' The count itself is on the stack, so at least rse more items must sit below it.
         If rpnStack.Count - 1 < rse Then
-            Return Errors.TooFewArguments
+            Return ERR_TOOFEWARGS
         End If
 
-        tmpLst = New userRPL_List
+        tmpLst = New userRPL_List("")
         ' Any nonzero count is True here. Zero only drops the count and pushes an empty list.
         If rse Then
             'Take all objects into the list. Objects are in reverse order
@@ -66,7 +66,7 @@ Partial Module userRPLCommandsFunctions
     Function userRPLCmdFuncOBJ_TO() As Integer
         Dim objType As Integer
 
-        If rpnStack.Count < 1 Then Return Errors.TooFewArguments
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
 
         objType = getStackElementType(1)
 
@@ -79,7 +79,7 @@ Partial Module userRPLCommandsFunctions
         ElseIf objType = 4 Then
             Return userRPLCmdFuncSTR_TO()
         Else
-            Return Errors.BadArgumentType
+            Return ERR_BADARGTYPE
         End If
     End Function
 
@@ -88,7 +88,7 @@ Partial Module userRPLCommandsFunctions
         Dim newLstObj As userRPL_Tokens, newLst As userRPL_List, ret As Integer
         Dim objs As Object, logerr2 As Integer, objType As Integer
 
-        If rpnStack.Count < 1 Then Return Errors.TooFewArguments
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
 
         objType = getStackElementType(1)
         If objType = 4 Then 'It is a string, good for us!
@@ -97,9 +97,9 @@ Partial Module userRPLCommandsFunctions
             ' which eval then runs.
             tmpS = "\<< " & tmpStr.value & " \>>"
             objst = 0 '0, String converted to program
-            newLstObj = New userRPL_Tokens(tmpS)
-            ret = allocUserRPLObject(newLstObj.tokens, objs, tmpS, objst)
-            If ret = Errors.FuncReturnedOk Then
+            newLstObj = New userRPL_Tokens(tmpS, Nothing, 0, 0, False)
+            ret = allocUserRPLObject(newLstObj.tokens, objs, tmpS, objst, True, False, False, False, False, Nothing)
+            If ret = ERR_NONE Then
                 ' dbugState is forced to 1 for the evaluation and put back afterwards.
                 logerr2 = dbugState
                 dbugState = 1
@@ -108,13 +108,13 @@ Partial Module userRPLCommandsFunctions
                 eval()
                 dbugState = logerr2
             Else
-                Return Errors.BadArgumentType
+                Return ERR_BADARGTYPE
             End If
         Else
-            Return Errors.BadArgumentType
+            Return ERR_BADARGTYPE
         End If
 
-        Return Errors.FuncReturnedOk
+        Return ERR_NONE
     End Function
 
     Function userRPLCmdFuncARRY_TO() As Integer
@@ -127,7 +127,7 @@ Partial Module userRPLCommandsFunctions
         Dim tmpLst As userRPL_List
         Dim objr As userRPL_Real
 
-        If rpnStack.Count < 1 Then Return Errors.TooFewArguments
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
 
         'Validate arg
         objType = getStackElementType(1)
@@ -135,7 +135,7 @@ Partial Module userRPLCommandsFunctions
 
         If objType = 5 Then 'It is an array -> OK
             arrayObj = sArray.GetValue(0)
-            objr = New userRPL_Real
+            objr = New userRPL_Real(0.0)
 
             rpnStack.Pop()
             ' The count is read before any items are pushed.
@@ -147,14 +147,14 @@ Partial Module userRPLCommandsFunctions
                 rpnStack.Push(dup(dat))
             Next
             purgeObject(arrayObj)
-            tmpLst = New userRPL_List
+            tmpLst = New userRPL_List("")
             ' The size goes back as a one-element list, so a 3-item array ends as A1 A2 A3 {3}.
             tmpLst.add(objr, 3)
             rpnStack.Push(tmpLst)
         Else
-            Return Errors.BadArgumentType
+            Return ERR_BADARGTYPE
         End If
-        Return Errors.FuncReturnedOk
+        Return ERR_NONE
     End Function
 
     Function userRPLCmdFuncLIST_TO() As Integer
@@ -164,7 +164,7 @@ Partial Module userRPLCommandsFunctions
         Dim x As Integer, itm As Integer
         Dim objr As userRPL_Real
 
-        If rpnStack.Count < 1 Then Return Errors.TooFewArguments
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
 
         'Validate arg
         objType = getStackElementType(1)
@@ -172,7 +172,7 @@ Partial Module userRPLCommandsFunctions
 
         If objType = 1 Then 'It is a list -> OK
             listObj = sArray.GetValue(0)
-            objr = New userRPL_Real
+            objr = New userRPL_Real(0.0)
 
             If listObj.list.Count = 0 Then
                 'List is empty
@@ -191,9 +191,9 @@ Partial Module userRPLCommandsFunctions
                 rpnStack.Push(objr)           'Push size of list
             End If
         Else
-            Return Errors.BadArgumentType
+            Return ERR_BADARGTYPE
         End If
-        Return Errors.FuncReturnedOk
+        Return ERR_NONE
     End Function
 
     Function userRPLCmdFuncSIGN() As Integer
@@ -205,7 +205,7 @@ Partial Module userRPLCommandsFunctions
         Dim listObj As userRPL_List, listObj2 As userRPL_List
         Dim objt As userRPL_Integer, objrn As userRPL_Real
 
-        If rpnStack.Count < 1 Then Return Errors.TooFewArguments
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
 
         'Validate arg
         objType = getStackElementType(1)
@@ -234,7 +234,7 @@ Partial Module userRPLCommandsFunctions
         ElseIf objType = 1 Then
             listObj = sArray.GetValue(0)
             If listObj.list.Count = 0 Then
-                Return Errors.BadArgumentType
+                Return ERR_BADARGTYPE
             Else
                 filled = False
                 For x = 0 To listObj.list.Count - 1
@@ -250,7 +250,7 @@ Partial Module userRPLCommandsFunctions
                 If filled Then
                     actItm = x
                     ' If the first member is invalid, the list is left on the stack unchanged.
-                    If actItm = 0 Then Return Errors.BadArgumentType
+                    If actItm = 0 Then Return ERR_BADARGTYPE
                     rpnStack.Pop() 'List is a temporal object, no need to purge it.
                     ' Members before the bad one are pushed back, each as a real, before the error
                     ' is returned.
@@ -262,16 +262,16 @@ Partial Module userRPLCommandsFunctions
                             rpnStack.Push(dup(userObj))
                         Else
                             objt = userObj
-                            objr = New userRPL_Real
+                            objr = New userRPL_Real(0.0)
                             objr.setValue(objt.value)
                             rpnStack.Push(objr)
                         End If
                     Next
                     purgeObject(listObj)
-                    Return Errors.BadArgumentType 'Return error
+                    Return ERR_BADARGTYPE 'Return error
                 Else
                     'Fill list with the outcome of sign operator.
-                    listObj2 = New userRPL_List
+                    listObj2 = New userRPL_List("")
                     ' Each result is a real, even when the member is an integer, so {-3 0 2.5}
                     ' gives {-1 0 1}.
                     For x = 0 To listObj.list.Count - 1
@@ -296,7 +296,7 @@ Partial Module userRPLCommandsFunctions
                             End If
                         End If
 
-                        objr = New userRPL_Real
+                        objr = New userRPL_Real(0.0)
                         If optSig = 1 Then
                             objr.setValue(1.0)
                         ElseIf optSig = 0 Then
@@ -307,23 +307,23 @@ Partial Module userRPLCommandsFunctions
                     purgeObject(rpnStack.Pop())
                     userObj = listObj2
                     rpnStack.Push(userObj)
-                    Return Errors.FuncReturnedOk
+                    Return ERR_NONE
                 End If
             End If
         Else
-            Return Errors.BadArgumentType
+            Return ERR_BADARGTYPE
         End If
 
         purgeObject(rpnStack.Pop())
 
-        objr = New userRPL_Real
+        objr = New userRPL_Real(0.0)
         If optSig = 1 Then
             objr.setValue(1.0)
         ElseIf optSig = 0 Then
             objr.setValue(-1.0)
         End If
         rpnStack.Push(objr)
-        Return Errors.FuncReturnedOk
+        Return ERR_NONE
     End Function
 
     Function userRPLCmdFuncDECR() As Integer
@@ -346,7 +346,7 @@ Partial Module userRPLCommandsFunctions
         Dim valTrm As Integer, valReal As Double
         Dim objtn As userRPL_Integer, objrn As userRPL_Real
 
-        If rpnStack.Count < 1 Then Return Errors.TooFewArguments
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
 
         sArray = rpnStack.ToArray
         'Convert parameters
@@ -398,16 +398,16 @@ Partial Module userRPLCommandsFunctions
                         rpnStack.Push(objrn)
                     End If
                 Else
-                    Return Errors.BadArgumentType
+                    Return ERR_BADARGTYPE
                 End If
             Else
                 Return logerr2
             End If
         Else
-            Return Errors.BadArgumentType
+            Return ERR_BADARGTYPE
         End If
 
-        Return Errors.FuncReturnedOk
+        Return ERR_NONE
     End Function
 
     Function userRPLCmdFuncSTOADD() As Integer
@@ -438,7 +438,7 @@ Partial Module userRPLCommandsFunctions
         Dim userObj As Object, args As Object, actType As Integer, logerr2 As Integer
         Dim resObj As Object
 
-        If rpnStack.Count < 1 Then Return Errors.TooFewArguments
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
 
         'Convert parameters
         objType = getStackElementType(1)
@@ -447,7 +447,7 @@ Partial Module userRPLCommandsFunctions
         If objType <> 7 And
             objType <> 6 Then
             'Bad argument
-            Return Errors.BadArgumentType
+            Return ERR_BADARGTYPE
         Else
             'Let's call a subroutine.
             args = dup(sArray.GetValue(0)) 'Get an item from the array
@@ -462,7 +462,7 @@ Partial Module userRPLCommandsFunctions
                 purgeObject(args)
                 'Push result
                 rpnStack.Push(resObj)
-                Return Errors.FuncReturnedOk
+                Return ERR_NONE
             End If
         End If
     End Function

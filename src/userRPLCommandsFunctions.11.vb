@@ -36,22 +36,22 @@ Partial Module userRPLCommandsFunctions
         ' matching getStackElementType(1) and (2).
         Dim rpnStackA As Array = rpnStack.ToArray
         ' At least one of the two arguments must be a name; it becomes the target.
-        If content1Type <> USER_RPL_OBJ_GLOBALNAME And content1Type <> USER_RPL_OBJ_LOCALNAME And content2Type <> USER_RPL_OBJ_GLOBALNAME And content2Type <> USER_RPL_OBJ_LOCALNAME Then Return ERR_INVALIDPARAM
+        If content1Type <> USER_RPL_GLOBAL_NAME_TYPE And content1Type <> USER_RPL_LOCAL_NAME_TYPE And content2Type <> USER_RPL_GLOBAL_NAME_TYPE And content2Type <> USER_RPL_LOCAL_NAME_TYPE Then Return ERR_BADARGTYPE
         If opt = 0 Then
             ' Storing a name into the same name is rejected with 297.
-            If content1Type = USER_RPL_OBJ_LOCALNAME And content1Type = content2Type Then
+            If content1Type = USER_RPL_LOCAL_NAME_TYPE And content1Type = content2Type Then
                 lObjt1 = CType(rpnStackA(0), userRPL_LocalName)
                 lObjt2 = CType(rpnStackA(1), userRPL_LocalName)
                 If lObjt1.IsSame(lObjt2) Then Return 297
             End If
-            If content1Type = USER_RPL_OBJ_GLOBALNAME And content1Type = content2Type Then
+            If content1Type = USER_RPL_GLOBAL_NAME_TYPE And content1Type = content2Type Then
                 gObjt1 = CType(rpnStackA(0), userRPL_GlobalName)
                 gObjt2 = CType(rpnStackA(1), userRPL_GlobalName)
                 If gObjt1.IsSame(gObjt2) Then Return 297
             End If
             ' For a plain store the name must be at level 1; a name at level 2 with a value at
             ' level 1 is refused.
-            If (content2Type = USER_RPL_OBJ_LOCALNAME Or content2Type = USER_RPL_OBJ_GLOBALNAME) And (content1Type <> USER_RPL_OBJ_LOCALNAME And content1Type <> USER_RPL_OBJ_GLOBALNAME) Then Return ERR_INVALIDPARAM
+            If (content2Type = USER_RPL_LOCAL_NAME_TYPE Or content2Type = USER_RPL_GLOBAL_NAME_TYPE) And (content1Type <> USER_RPL_LOCAL_NAME_TYPE And content1Type <> USER_RPL_GLOBAL_NAME_TYPE) Then Return ERR_BADARGTYPE
         End If
         ' get content of variable to be stored
         Content1 = rpnStackA(CInt(0))
@@ -62,7 +62,7 @@ Partial Module userRPLCommandsFunctions
         targetAlias = Nothing
         isLocal = False
         ' The target is the level 1 name when there is one, otherwise the level 2 name.
-        If content1Type = USER_RPL_OBJ_LOCALNAME Then
+        If content1Type = USER_RPL_LOCAL_NAME_TYPE Then
             lObj = CType(rpnStackA(CInt(0)), userRPL_LocalName)
             ' a local name must belong to a program
             prog = lObj.definedProg
@@ -71,11 +71,11 @@ Partial Module userRPLCommandsFunctions
             ' an empty tag.
             targetAlias = New userRPL_GlobalName(lObj.value, "")
             isLocal = True
-        ElseIf content1Type = USER_RPL_OBJ_GLOBALNAME Then
+        ElseIf content1Type = USER_RPL_GLOBAL_NAME_TYPE Then
             dObj = getDirObj(gHPDirectory, False)
             targetAlias = CType(dup(rpnStackA(CInt(0))), userRPL_GlobalName)
         Else
-            If content2Type = USER_RPL_OBJ_LOCALNAME Then
+            If content2Type = USER_RPL_LOCAL_NAME_TYPE Then
                 lObj = CType(rpnStackA(CInt(1)), userRPL_LocalName)
                 ' a local name must belong to a program
                 prog = lObj.definedProg
@@ -91,7 +91,7 @@ Partial Module userRPLCommandsFunctions
             ' The level 1 name is dropped here, so every failure below restores it from
             ' content1Copy.
             purgeObject(rpnStack.Pop())
-            If content2Type = USER_RPL_OBJ_LOCALNAME Or content2Type = USER_RPL_OBJ_GLOBALNAME Then
+            If content2Type = USER_RPL_LOCAL_NAME_TYPE Or content2Type = USER_RPL_GLOBAL_NAME_TYPE Then
                 targetName = rpnStack.Pop()
                 targetContent = Nothing
                 ' A name at level 2 is not stored itself; its current content is looked up and
@@ -115,7 +115,7 @@ Partial Module userRPLCommandsFunctions
             ' replaced by its content before the arithmetic.
             targetContentIR = rpnStack.Pop()
             targetContentAR = rpnStack.Pop()
-            If content1Type = USER_RPL_OBJ_LOCALNAME Or content1Type = USER_RPL_OBJ_GLOBALNAME Then
+            If content1Type = USER_RPL_LOCAL_NAME_TYPE Or content1Type = USER_RPL_GLOBAL_NAME_TYPE Then
                 targetName = Nothing
                 result = evalNameObj(content1Type, targetContentIR, True, targetName, level)
                 If result <> ERR_NONE Then
@@ -129,7 +129,7 @@ Partial Module userRPLCommandsFunctions
                 End If
                 targetContentIR = targetName
             End If
-            If content2Type = USER_RPL_OBJ_LOCALNAME Or content2Type = USER_RPL_OBJ_GLOBALNAME Then
+            If content2Type = USER_RPL_LOCAL_NAME_TYPE Or content2Type = USER_RPL_GLOBAL_NAME_TYPE Then
                 targetName = Nothing
                 result = evalNameObj(content2Type, targetContentAR, True, targetName, level)
                 If result <> ERR_NONE Then
@@ -160,8 +160,8 @@ Partial Module userRPLCommandsFunctions
             End Select
             If result = ERR_NONE Then
                 ' When both arguments were names, an integer result is stored as a real.
-                If (content1Type = USER_RPL_OBJ_GLOBALNAME Or content1Type = USER_RPL_OBJ_LOCALNAME) And (content2Type = USER_RPL_OBJ_GLOBALNAME Or content2Type = USER_RPL_OBJ_LOCALNAME) Then
-                    If getStackElementType(1) = USER_RPL_OBJ_INTEGER Then
+                If (content1Type = USER_RPL_GLOBAL_NAME_TYPE Or content1Type = USER_RPL_LOCAL_NAME_TYPE) And (content2Type = USER_RPL_GLOBAL_NAME_TYPE Or content2Type = USER_RPL_LOCAL_NAME_TYPE) Then
+                    If getStackElementType(1) = USER_RPL_INTEGER_TYPE Then
                         targetContent = rpnStack.Pop()
                         userRPLIntegerObject = CType(targetContent, userRPL_Integer)
                         userRPLRealObject = New userRPL_Real(userRPLIntegerObject.value)
@@ -497,20 +497,20 @@ Partial Module userRPLCommandsFunctions
         ' Both arguments are read and checked before anything is popped, so an error leaves the
         ' stack unchanged.
         rpnStackA = rpnStack.ToArray()
-        If (type1 <> USER_RPL_OBJ_REAL) And (type1 <> USER_RPL_OBJ_INTEGER) Then
-            Return ERR_INVALIDPARAM
+        If (type1 <> USER_RPL_REAL_TYPE) And (type1 <> USER_RPL_INTEGER_TYPE) Then
+            Return ERR_BADARGTYPE
         Else
-            If type1 = USER_RPL_OBJ_REAL Then
+            If type1 = USER_RPL_REAL_TYPE Then
                 userRPLRealObject = CType(rpnStackA(0), userRPL_Real)
                 ' CInt rounds a real day count to the nearest whole number.
                 numDays = CInt(userRPLRealObject.value)
-            ElseIf type1 = USER_RPL_OBJ_INTEGER Then
+            ElseIf type1 = USER_RPL_INTEGER_TYPE Then
                 userRPLIntegerObject = CType(rpnStackA(0), userRPL_Integer)
                 numDays = userRPLIntegerObject.value
             End If
         End If
-        If (type2 <> USER_RPL_OBJ_REAL) Then
-            Return ERR_INVALIDPARAM
+        If (type2 <> USER_RPL_REAL_TYPE) Then
+            Return ERR_BADARGTYPE
         Else
             userRPLRealObject1 = CType(rpnStackA(1), userRPL_Real)
             If Not (checkDateValidity(userRPLRealObject1.value, m, d, y) = ERR_NONE) Then
@@ -552,8 +552,8 @@ Partial Module userRPLCommandsFunctions
         ' Both dates are validated before anything is popped, so an error leaves the stack
         ' unchanged.
         rpnStackA = rpnStack.ToArray()
-        If (type1 <> USER_RPL_OBJ_REAL) Or (type2 <> USER_RPL_OBJ_REAL) Then
-            Return ERR_INVALIDPARAM
+        If (type1 <> USER_RPL_REAL_TYPE) Or (type2 <> USER_RPL_REAL_TYPE) Then
+            Return ERR_BADARGTYPE
         Else
             userRPLRealObject2 = CType(rpnStackA(0), userRPL_Real)
             If Not (checkDateValidity(userRPLRealObject2.value, m1, d1, y1) = ERR_NONE) Then
@@ -628,14 +628,14 @@ Partial Module userRPLCommandsFunctions
         ' get types of the top most argument of the stack
         typeVal = getStackElementType(1)
         ' the parameter of tvars can only be a number
-        If (typeVal <> USER_RPL_OBJ_INTEGER) And (typeVal <> USER_RPL_OBJ_REAL) Then Return ERR_INVALIDPARAM
+        If (typeVal <> USER_RPL_INTEGER_TYPE) And (typeVal <> USER_RPL_REAL_TYPE) Then Return ERR_BADARGTYPE
         ' extract the param value
-        If typeVal = USER_RPL_OBJ_INTEGER Then
+        If typeVal = USER_RPL_INTEGER_TYPE Then
             obj = rpnStack.Pop()
             userRPLIntegerObject1 = CType(obj, userRPL_Integer)
             typeIndex = userRPLIntegerObject1.value
         End If
-        If typeVal = USER_RPL_OBJ_REAL Then
+        If typeVal = USER_RPL_REAL_TYPE Then
             obj = rpnStack.Pop()
             userRPLRealObject1 = CType(obj, userRPL_Real)
             ' CInt rounds a real type number to the nearest whole number.
@@ -671,7 +671,7 @@ Partial Module userRPLCommandsFunctions
                 obj = currentDirObj.getItem(varName, varIsDir, varDirName, k)
                 If userRPLVarType(varIsDir) = typeIndex Then
                     gObj = New userRPL_GlobalName(varName, "")
-                    resVal.add(gObj, USER_RPL_OBJ_GLOBALNAME)
+                    resVal.add(gObj, USER_RPL_GLOBAL_NAME_TYPE)
                 End If
 
             Next k

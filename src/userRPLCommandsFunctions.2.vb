@@ -34,21 +34,21 @@ Partial Module userRPLCommandsFunctions
         Dim objType As Integer, obj2Type As Integer
 
 
-        If rpnStack.Count < 2 Then Return ERR_NOTENOUGHARGUMENTS 'Error: Not enough arguments.
+        If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS 'Error: Not enough arguments.
 
         ' Level 1 must hold the name, as a global name or a string. Level 2 holds the object to
         ' tag.
         objType = getStackElementType(1)
         obj2Type = getStackElementType(2)
         'They can be anything with the exception of string representation of objects
-        If obj2Type = RPL_ObjectType.TERMINATION Or obj2Type = RPL_ObjectType.BUILTINFUNCTION Or obj2Type = RPL_ObjectType.BUILTINCOMMAND Then Return ERR_BADARGTYPE
+        If obj2Type = USER_RPL_UNKNOWN_TYPE Or obj2Type = USER_RPL_BUILTIN_FUNCTION_TYPE Or obj2Type = USER_RPL_BUILTIN_COMMAND_TYPE Then Return ERR_BADARGTYPE
 
         'Step 1: Get the name and the object
-        If objType <> RPL_ObjectType.GLOBALNAME And objType <> RPL_ObjectType.STRING Then Return ERR_BADARGTYPE
+        If objType <> USER_RPL_GLOBAL_NAME_TYPE And objType <> USER_RPL_STRING_TYPE Then Return ERR_BADARGTYPE
         ' Both type checks run before these pops, so a rejected call leaves the stack as it was.
         obj = rpnStack.Pop
         obj2 = rpnStack.Pop
-        If objType = RPL_ObjectType.GLOBALNAME Then
+        If objType = USER_RPL_GLOBAL_NAME_TYPE Then
             rObj = CType(obj, userRPL_GlobalName)
             objName = rObj.value
         Else
@@ -62,49 +62,49 @@ Partial Module userRPLCommandsFunctions
         Select Case obj2Type
             ' A type with no case here, for example a NULLNAME, is pushed back untouched and
             ' untagged.
-            Case RPL_ObjectType.REAL
+            Case USER_RPL_REAL_TYPE
                 rReal = CType(obj2, userRPL_Real)
                 rReal.tag = objName
                 ' The prefix goes in front of the current display text. Example: a real shown as
                 ' "5" tagged with A shows "A: 5".
                 rReal.str = objName & ": " & rReal.str
-            Case RPL_ObjectType.INTEGER
+            Case USER_RPL_INTEGER_TYPE
                 rInteger = CType(obj2, userRPL_Integer)
                 rInteger.tag = objName
                 rInteger.str = objName & ": " & rInteger.str
-            Case RPL_ObjectType.BINARY_NUMBER
+            Case USER_RPL_BINARY_TYPE
                 rBinary = CType(obj2, userRPL_Binary)
                 rBinary.tag = objName
                 ' The binary, GROB, list and real array cases rebuild their display through toStr
                 ' after the tag is set.
                 rBinary.toStr()
-            Case RPL_ObjectType.GROB
+            Case USER_RPL_GROB_TYPE
                 rGROB = CType(obj2, userRPL_GROB)
                 rGROB.tag = objName
                 rGROB.toStr()
-            Case RPL_ObjectType.STRING
+            Case USER_RPL_STRING_TYPE
                 rString = CType(obj2, userRPL_String)
                 rString.tag = objName
                 ' This is built from value rather than str, so a string that is already tagged
                 ' shows only the new prefix.
                 rString.str = objName & ": " & rString.value
-            Case RPL_ObjectType.PROGRAM
+            Case USER_RPL_PROGRAM_TYPE
                 rProgram = CType(obj2, userRPL_Program)
                 ' Only the tag is set for a program. Its display text is not changed here.
                 rProgram.tag = objName
-            Case RPL_ObjectType.GLOBALNAME
+            Case USER_RPL_GLOBAL_NAME_TYPE
                 rObj = CType(obj2, userRPL_GlobalName)
                 rObj.tag = objName
                 rObj.str = objName & ": " & rObj.value
-            Case RPL_ObjectType.LOCALNAME
+            Case USER_RPL_LOCAL_NAME_TYPE
                 rLocalName = CType(obj2, userRPL_LocalName)
                 rLocalName.tag = objName
                 rLocalName.str = objName & ": " & rLocalName.value
-            Case RPL_ObjectType.LIST
+            Case USER_RPL_LIST_TYPE
                 rList = CType(obj2, userRPL_List)
                 rList.tag = objName
                 rList.toStr()
-            Case RPL_ObjectType.REALARRAY
+            Case USER_RPL_REAL_ARRAY_TYPE
                 rRealArray = CType(obj2, userRPL_RealArray)
                 rRealArray.tag = objName
                 rRealArray.toStr()
@@ -135,25 +135,25 @@ Partial Module userRPLCommandsFunctions
         Dim rReal As userRPL_Real
         Dim objType As Integer
 
-        If rpnStack.Count < 1 Then Return ERR_NOTENOUGHARGUMENTS 'Error: Not enough arguments.
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS 'Error: Not enough arguments.
 
         'Get the object type
         objType = getStackElementType(1)
         ' Any listed type is accepted and discarded. Other types return before the pop, so the
         ' stack is unchanged.
         Select Case objType
-            Case RPL_ObjectType.REAL : purgeObject(rpnStack.Pop())
-            Case RPL_ObjectType.INTEGER : purgeObject(rpnStack.Pop())
-            Case RPL_ObjectType.BINARY_NUMBER : purgeObject(rpnStack.Pop())
-            Case RPL_ObjectType.GROB : purgeObject(rpnStack.Pop())
-            Case RPL_ObjectType.STRING : purgeObject(rpnStack.Pop())
-            Case RPL_ObjectType.PROGRAM : purgeObject(rpnStack.Pop())
-            Case RPL_ObjectType.GLOBALNAME : purgeObject(rpnStack.Pop())
-            Case RPL_ObjectType.LOCALNAME : purgeObject(rpnStack.Pop())
-            Case RPL_ObjectType.LIST : purgeObject(rpnStack.Pop())
-            Case RPL_ObjectType.BUILTINFUNCTION : purgeObject(rpnStack.Pop())
-            Case RPL_ObjectType.BUILTINCOMMAND : purgeObject(rpnStack.Pop())
-            Case RPL_ObjectType.REALARRAY : purgeObject(rpnStack.Pop())
+            Case USER_RPL_REAL_TYPE : purgeObject(rpnStack.Pop())
+            Case USER_RPL_INTEGER_TYPE : purgeObject(rpnStack.Pop())
+            Case USER_RPL_BINARY_TYPE : purgeObject(rpnStack.Pop())
+            Case USER_RPL_GROB_TYPE : purgeObject(rpnStack.Pop())
+            Case USER_RPL_STRING_TYPE : purgeObject(rpnStack.Pop())
+            Case USER_RPL_PROGRAM_TYPE : purgeObject(rpnStack.Pop())
+            Case USER_RPL_GLOBAL_NAME_TYPE : purgeObject(rpnStack.Pop())
+            Case USER_RPL_LOCAL_NAME_TYPE : purgeObject(rpnStack.Pop())
+            Case USER_RPL_LIST_TYPE : purgeObject(rpnStack.Pop())
+            Case USER_RPL_BUILTIN_FUNCTION_TYPE : purgeObject(rpnStack.Pop())
+            Case USER_RPL_BUILTIN_COMMAND_TYPE : purgeObject(rpnStack.Pop())
+            Case USER_RPL_REAL_ARRAY_TYPE : purgeObject(rpnStack.Pop())
             Case Else : Return ERR_BADARGTYPE
         End Select
 
@@ -184,7 +184,7 @@ Partial Module userRPLCommandsFunctions
         Dim obj As String, rString As userRPL_String
         Dim objectType As Integer
 
-        If rpnStack.Count < 1 Then Return ERR_NOTENOUGHARGUMENTS 'Error: Not enough arguments.
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS 'Error: Not enough arguments.
 
         objectType = getStackElementType(1)
         ' Index 0 is read as the level-1 object, the one whose type getStackElementType(1)
@@ -193,21 +193,21 @@ Partial Module userRPLCommandsFunctions
 
         Select Case objectType
             ' str is used here, so a tagged real gives its "name: " prefix as part of the text.
-            Case RPL_ObjectType.REAL : obj = (CType(objectList(0), userRPL_Real)).str
-            Case RPL_ObjectType.INTEGER : obj = (CType(objectList(0), userRPL_Integer)).str
-            Case RPL_ObjectType.BINARY_NUMBER : obj = (CType(objectList(0), userRPL_Binary)).str
-            Case RPL_ObjectType.GROB : obj = (CType(objectList(0), userRPL_GROB)).str
+            Case USER_RPL_REAL_TYPE : obj = (CType(objectList(0), userRPL_Real)).str
+            Case USER_RPL_INTEGER_TYPE : obj = (CType(objectList(0), userRPL_Integer)).str
+            Case USER_RPL_BINARY_TYPE : obj = (CType(objectList(0), userRPL_Binary)).str
+            Case USER_RPL_GROB_TYPE : obj = (CType(objectList(0), userRPL_GROB)).str
             ' A string yields its raw value, so any tag prefix is left out of the result.
-            Case RPL_ObjectType.STRING : obj = (CType(objectList(0), userRPL_String)).value
-            Case RPL_ObjectType.PROGRAM : obj = (CType(objectList(0), userRPL_Program)).allText
+            Case USER_RPL_STRING_TYPE : obj = (CType(objectList(0), userRPL_String)).value
+            Case USER_RPL_PROGRAM_TYPE : obj = (CType(objectList(0), userRPL_Program)).allText
             ' Names are wrapped in single quotes. Example: a global name X becomes 'X'.
-            Case RPL_ObjectType.GLOBALNAME : obj = "'" & (CType(objectList(0), userRPL_GlobalName)).value & "'"
-            Case RPL_ObjectType.LOCALNAME : obj = "'" & (CType(objectList(0), userRPL_LocalName)).value & "'"
-            Case RPL_ObjectType.LIST : obj = (CType(objectList(0), userRPL_List)).str
-            Case RPL_ObjectType.BUILTINFUNCTION : obj = (CType(objectList(0), userRPL_BuiltinFunction)).str
+            Case USER_RPL_GLOBAL_NAME_TYPE : obj = "'" & (CType(objectList(0), userRPL_GlobalName)).value & "'"
+            Case USER_RPL_LOCAL_NAME_TYPE : obj = "'" & (CType(objectList(0), userRPL_LocalName)).value & "'"
+            Case USER_RPL_LIST_TYPE : obj = (CType(objectList(0), userRPL_List)).str
+            Case USER_RPL_BUILTIN_FUNCTION_TYPE : obj = (CType(objectList(0), userRPL_BuiltinFunction)).str
             ' Built-in commands get a leading space before their text.
-            Case RPL_ObjectType.BUILTINCOMMAND : obj = " " & (CType(objectList(0), userRPL_BuiltinCommand)).str
-            Case RPL_ObjectType.REALARRAY : obj = (CType(objectList(0), userRPL_RealArray)).str
+            Case USER_RPL_BUILTIN_COMMAND_TYPE : obj = " " & (CType(objectList(0), userRPL_BuiltinCommand)).str
+            Case USER_RPL_REAL_ARRAY_TYPE : obj = (CType(objectList(0), userRPL_RealArray)).str
             Case Else : Return ERR_BADARGTYPE
         End Select
 
@@ -256,25 +256,25 @@ Partial Module userRPLCommandsFunctions
         Dim rRBinary As userRPL_Binary, tObject As Object
 
         'Verify that there are at least 2 elements in the stack
-        If rpnStack.Count < 2 Then Return ERR_NOTENOUGHARGUMENTS 'There aren't 2 elements in the stack.
+        If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS 'There aren't 2 elements in the stack.
 
         typeObj1 = getStackElementType(1)
         typeObj2 = getStackElementType(2)
 
         ' A global name can only be added to a string or a list. Any other pairing returns 516
         ' before anything is popped, so the stack is unchanged.
-        If typeObj1 = RPL_ObjectType.GLOBALNAME Then
-            If Not (typeObj2 = RPL_ObjectType.STRING Or typeObj2 = RPL_ObjectType.LIST) Then Return 516
+        If typeObj1 = USER_RPL_GLOBAL_NAME_TYPE Then
+            If Not (typeObj2 = USER_RPL_STRING_TYPE Or typeObj2 = USER_RPL_LIST_TYPE) Then Return 516
         End If
-        If typeObj2 = RPL_ObjectType.GLOBALNAME Then
-            If Not (typeObj1 = RPL_ObjectType.STRING Or typeObj1 = RPL_ObjectType.LIST) Then Return 516
+        If typeObj2 = USER_RPL_GLOBAL_NAME_TYPE Then
+            If Not (typeObj1 = USER_RPL_STRING_TYPE Or typeObj1 = USER_RPL_LIST_TYPE) Then Return 516
         End If
 
         'Get the representation of the entire stack in case that it is needed.
         objectList = rpnStack.ToArray
 
         'Optimized code: ADD with object types INTEGER, REAL and BINARY_NUMBER
-        If typeObj1 = RPL_ObjectType.INTEGER And typeObj2 = RPL_ObjectType.INTEGER Then
+        If typeObj1 = USER_RPL_INTEGER_TYPE And typeObj2 = USER_RPL_INTEGER_TYPE Then
             'Integer + Integer = Integer
             rRInt1 = CType(rpnStack.Pop, userRPL_Integer)
             rRInt2 = CType(rpnStack.Pop, userRPL_Integer)
@@ -288,7 +288,7 @@ Partial Module userRPLCommandsFunctions
             rpnStack.Push(rRInt1)
             purgeObject(rRInt2)
             Return ERR_NONE
-        ElseIf typeObj1 = RPL_ObjectType.REAL And typeObj2 = RPL_ObjectType.REAL Then
+        ElseIf typeObj1 = USER_RPL_REAL_TYPE And typeObj2 = USER_RPL_REAL_TYPE Then
             'Real + Real = Real
             rReal1 = CType(rpnStack.Pop, userRPL_Real)
             rReal2 = CType(rpnStack.Pop, userRPL_Real)
@@ -298,7 +298,7 @@ Partial Module userRPLCommandsFunctions
             rpnStack.Push(rReal1)
             purgeObject(rReal2)
             Return ERR_NONE
-        ElseIf typeObj1 = RPL_ObjectType.INTEGER And typeObj2 = RPL_ObjectType.REAL Then
+        ElseIf typeObj1 = USER_RPL_INTEGER_TYPE And typeObj2 = USER_RPL_REAL_TYPE Then
             'Integer + Real = Real
             rRInt1 = CType(rpnStack.Pop, userRPL_Integer)
             rReal1 = CType(rpnStack.Pop, userRPL_Real)
@@ -310,7 +310,7 @@ Partial Module userRPLCommandsFunctions
             rpnStack.Push(rReal1)
             purgeObject(rRInt1)
             Return ERR_NONE
-        ElseIf typeObj1 = RPL_ObjectType.REAL And typeObj2 = RPL_ObjectType.INTEGER Then
+        ElseIf typeObj1 = USER_RPL_REAL_TYPE And typeObj2 = USER_RPL_INTEGER_TYPE Then
             'Real + Integer = Real
             rReal1 = CType(rpnStack.Pop, userRPL_Real)
             rRInt1 = CType(rpnStack.Pop, userRPL_Integer)
@@ -320,7 +320,7 @@ Partial Module userRPLCommandsFunctions
             rpnStack.Push(rReal1)
             purgeObject(rRInt1)
             Return ERR_NONE
-        ElseIf typeObj1 = RPL_ObjectType.BINARY_NUMBER And typeObj2 = RPL_ObjectType.BINARY_NUMBER Then
+        ElseIf typeObj1 = USER_RPL_BINARY_TYPE And typeObj2 = USER_RPL_BINARY_TYPE Then
             'Binary + Binary = Binary
             rBinary = CType(rpnStack.Pop, userRPL_Binary)
             rBinary2 = CType(rpnStack.Pop, userRPL_Binary)
@@ -330,7 +330,7 @@ Partial Module userRPLCommandsFunctions
             rpnStack.Push(rBinary)
             purgeObject(rBinary2)
             Return ERR_NONE
-        ElseIf typeObj1 = RPL_ObjectType.BINARY_NUMBER And typeObj2 = RPL_ObjectType.INTEGER Then
+        ElseIf typeObj1 = USER_RPL_BINARY_TYPE And typeObj2 = USER_RPL_INTEGER_TYPE Then
             'Binary + Integer = Binary
             rBinary = CType(rpnStack.Pop, userRPL_Binary)
             rRInt1 = CType(rpnStack.Pop, userRPL_Integer)
@@ -342,7 +342,7 @@ Partial Module userRPLCommandsFunctions
             rpnStack.Push(rBinary)
             purgeObject(rRInt1)
             Return ERR_NONE
-        ElseIf typeObj1 = RPL_ObjectType.INTEGER And typeObj2 = RPL_ObjectType.BINARY_NUMBER Then
+        ElseIf typeObj1 = USER_RPL_INTEGER_TYPE And typeObj2 = USER_RPL_BINARY_TYPE Then
             'Integer + Binary = Binary
             rRInt1 = CType(rpnStack.Pop, userRPL_Integer)
             rBinary = CType(rpnStack.Pop, userRPL_Binary)
@@ -352,7 +352,7 @@ Partial Module userRPLCommandsFunctions
             rpnStack.Push(rBinary)
             purgeObject(rRInt1)
             Return ERR_NONE
-        ElseIf typeObj1 = RPL_ObjectType.BINARY_NUMBER And typeObj2 = RPL_ObjectType.REAL Then
+        ElseIf typeObj1 = USER_RPL_BINARY_TYPE And typeObj2 = USER_RPL_REAL_TYPE Then
             'Binary + Real = Binary
             rBinary = CType(rpnStack.Pop, userRPL_Binary)
             rReal1 = CType(rpnStack.Pop, userRPL_Real)
@@ -364,7 +364,7 @@ Partial Module userRPLCommandsFunctions
             rpnStack.Push(rBinary)
             purgeObject(rReal1)
             Return ERR_NONE
-        ElseIf typeObj1 = RPL_ObjectType.REAL And typeObj2 = RPL_ObjectType.BINARY_NUMBER Then
+        ElseIf typeObj1 = USER_RPL_REAL_TYPE And typeObj2 = USER_RPL_BINARY_TYPE Then
             'Real + Binary = Binary
             rReal1 = CType(rpnStack.Pop, userRPL_Real)
             rBinary = CType(rpnStack.Pop, userRPL_Binary)
@@ -377,7 +377,7 @@ Partial Module userRPLCommandsFunctions
         End If
 
         'LIST + LIST = LIST
-        If typeObj1 = RPL_ObjectType.LIST And typeObj2 = RPL_ObjectType.LIST Then
+        If typeObj1 = USER_RPL_LIST_TYPE And typeObj2 = USER_RPL_LIST_TYPE Then
             ' The level-2 list is the result, and the level-1 members go after its own. Example:
             ' {1 2} {3} + gives {1 2 3}.
             rList1 = (CType(rpnStack.Pop, userRPL_List))
@@ -398,7 +398,7 @@ Partial Module userRPLCommandsFunctions
         End If
 
         'STRING + STRING = STRING
-        If typeObj1 = RPL_ObjectType.STRING And typeObj2 = RPL_ObjectType.STRING Then
+        If typeObj1 = USER_RPL_STRING_TYPE And typeObj2 = USER_RPL_STRING_TYPE Then
             'Concatenate two strings
             rString1 = CType(rpnStack.Pop, userRPL_String)
             rString2 = CType(rpnStack.Pop, userRPL_String) 'Result modifies rString2.
@@ -421,11 +421,11 @@ Partial Module userRPLCommandsFunctions
         End If
 
         'LIST + anyObject = LIST (True only if anyObject is not a LIST or NULLNAME
-        If typeObj2 = RPL_ObjectType.LIST Then
+        If typeObj2 = USER_RPL_LIST_TYPE Then
             ' The object at level 1 is appended as is, not duplicated, and is not purged because
             ' it now lives in the list. The level-2 list keeps its tag. A NULLNAME falls through
             ' to the later cases.
-            If Not (typeObj1 = RPL_ObjectType.LIST Or typeObj1 = RPL_ObjectType.NULLNAME) Then
+            If Not (typeObj1 = USER_RPL_LIST_TYPE Or typeObj1 = USER_RPL_UNKNOWN_TYPE) Then
                 rObject = rpnStack.Pop
                 rList1 = (CType(rpnStack.Pop, userRPL_List))
                 rList1.add(rObject, typeObj1)
@@ -435,8 +435,8 @@ Partial Module userRPLCommandsFunctions
         End If
 
         'anyObject + LIST = LIST (True only if anyObject is not a LIST or NULLNAME
-        If typeObj1 = RPL_ObjectType.LIST Then
-            If Not (typeObj2 = RPL_ObjectType.LIST Or typeObj2 = RPL_ObjectType.NULLNAME) Then
+        If typeObj1 = USER_RPL_LIST_TYPE Then
+            If Not (typeObj2 = USER_RPL_LIST_TYPE Or typeObj2 = USER_RPL_UNKNOWN_TYPE) Then
                 ' This is a new untagged list holding the level-2 object first, then copies of the
                 ' level-1 members. Example: 5 {1 2} + gives {5 1 2}. The original list and any tag
                 ' on it are purged.
@@ -458,40 +458,40 @@ Partial Module userRPLCommandsFunctions
         End If
 
         'STRING + NOT(NULLNAME) = STRING
-        If typeObj2 = RPL_ObjectType.STRING And typeObj1 <> RPL_ObjectType.NULLNAME Then
+        If typeObj2 = USER_RPL_STRING_TYPE And typeObj1 <> USER_RPL_UNKNOWN_TYPE Then
             rObject = rpnStack.Pop
             rString2 = (CType(rpnStack.Pop, userRPL_String))
             ' Names are appended bare, without the quotes TO_STRING puts around them. A GROB
             ' contributes str1, not str.
             Select Case typeObj1
-                Case RPL_ObjectType.REAL
+                Case USER_RPL_REAL_TYPE
                     rReal1 = CType(rObject, userRPL_Real)
                     rString2.value &= rReal1.str
-                Case RPL_ObjectType.INTEGER
+                Case USER_RPL_INTEGER_TYPE
                     rRInt1 = CType(rObject, userRPL_Integer)
                     rString2.value &= rRInt1.str
-                Case RPL_ObjectType.BINARY_NUMBER
+                Case USER_RPL_BINARY_TYPE
                     rBinary = CType(rObject, userRPL_Binary)
                     rString2.value &= rBinary.str
-                Case RPL_ObjectType.GROB
+                Case USER_RPL_GROB_TYPE
                     rGROB = CType(rObject, userRPL_GROB)
                     rString2.value &= rGROB.str1
-                Case RPL_ObjectType.PROGRAM
+                Case USER_RPL_PROGRAM_TYPE
                     rProgram = CType(rObject, userRPL_Program)
                     rString2.value &= rProgram.allText
-                Case RPL_ObjectType.GLOBALNAME
+                Case USER_RPL_GLOBAL_NAME_TYPE
                     rName = CType(rObject, userRPL_GlobalName)
                     rString2.value &= rName.value
-                Case RPL_ObjectType.LOCALNAME
+                Case USER_RPL_LOCAL_NAME_TYPE
                     rLName = CType(rObject, userRPL_LocalName)
                     rString2.value &= rLName.value
-                Case RPL_ObjectType.BUILTINFUNCTION
+                Case USER_RPL_BUILTIN_FUNCTION_TYPE
                     rFunct = CType(rObject, userRPL_BuiltinFunction)
                     rString2.value &= rFunct.str
-                Case RPL_ObjectType.BUILTINCOMMAND
+                Case USER_RPL_BUILTIN_COMMAND_TYPE
                     rCmd = CType(rObject, userRPL_BuiltinCommand)
                     rString2.value &= rCmd.str
-                Case RPL_ObjectType.REALARRAY
+                Case USER_RPL_REAL_ARRAY_TYPE
                     rRArray = CType(rObject, userRPL_RealArray)
                     rString2.value &= rRArray.str
             End Select
@@ -501,38 +501,38 @@ Partial Module userRPLCommandsFunctions
         End If
 
         'NOT(NULLNAME) + STRING = STRING
-        If typeObj1 = RPL_ObjectType.STRING And typeObj2 <> RPL_ObjectType.NULLNAME Then
+        If typeObj1 = USER_RPL_STRING_TYPE And typeObj2 <> USER_RPL_UNKNOWN_TYPE Then
             rString1 = (CType(rpnStack.Pop, userRPL_String))
             rObject = rpnStack.Pop
             Select Case typeObj2
-                Case RPL_ObjectType.REAL
+                Case USER_RPL_REAL_TYPE
                     rReal2 = CType(rObject, userRPL_Real)
                     rString1.value = rReal2.str & rString1.value
-                Case RPL_ObjectType.INTEGER
+                Case USER_RPL_INTEGER_TYPE
                     rRInt2 = CType(rObject, userRPL_Integer)
                     rString1.value = rRInt2.str & rString1.value
-                Case RPL_ObjectType.BINARY_NUMBER
+                Case USER_RPL_BINARY_TYPE
                     rRBinary = CType(rObject, userRPL_Binary)
                     rString1.value = rRBinary.str & rString1.value
-                Case RPL_ObjectType.GROB
+                Case USER_RPL_GROB_TYPE
                     rGROB = CType(rObject, userRPL_GROB)
                     rString1.value = rGROB.str1 & rString1.value
-                Case RPL_ObjectType.PROGRAM
+                Case USER_RPL_PROGRAM_TYPE
                     rProgram = CType(rObject, userRPL_Program)
                     rString1.value = rProgram.allText & rString1.value
-                Case RPL_ObjectType.GLOBALNAME
+                Case USER_RPL_GLOBAL_NAME_TYPE
                     rName = CType(rObject, userRPL_GlobalName)
                     rString1.value = rName.value & rString1.value
-                Case RPL_ObjectType.LOCALNAME
+                Case USER_RPL_LOCAL_NAME_TYPE
                     rLName = CType(rObject, userRPL_LocalName)
                     rString1.value = rLName.value & rString1.value
-                Case RPL_ObjectType.BUILTINFUNCTION
+                Case USER_RPL_BUILTIN_FUNCTION_TYPE
                     rFunct = CType(rObject, userRPL_BuiltinFunction)
                     rString1.value = rFunct.str & rString1.value
-                Case RPL_ObjectType.BUILTINCOMMAND
+                Case USER_RPL_BUILTIN_COMMAND_TYPE
                     rCmd = CType(rObject, userRPL_BuiltinCommand)
                     rString1.value = rCmd.str & rString1.value
-                Case RPL_ObjectType.REALARRAY
+                Case USER_RPL_REAL_ARRAY_TYPE
                     rRArray = CType(rObject, userRPL_RealArray)
                     rString1.value = rRArray.str & rString1.value
             End Select
@@ -543,8 +543,8 @@ Partial Module userRPLCommandsFunctions
 
         ' In VB And binds tighter than Or, so this reads as (GROB and GROB) or (REALARRAY and
         ' REALARRAY). Both operands stay on the stack and -1 is returned after the message box.
-        If typeObj1 = RPL_ObjectType.GROB And typeObj2 = RPL_ObjectType.GROB Or _
-           typeObj1 = RPL_ObjectType.REALARRAY And typeObj2 = RPL_ObjectType.REALARRAY Then
+        If typeObj1 = USER_RPL_GROB_TYPE And typeObj2 = USER_RPL_GROB_TYPE Or _
+           typeObj1 = USER_RPL_REAL_ARRAY_TYPE And typeObj2 = USER_RPL_REAL_ARRAY_TYPE Then
             'Functions for these operand types are not supported yet
             MsgBox("Function For Operand Type Not Supported", MsgBoxStyle.Exclamation, "+ Error:")
             Return -1

@@ -8,7 +8,7 @@ Partial Module userRPLCommandsFunctions
 
         ' Two arguments are required. The stack is left untouched on error.
         If (rpnStack.Count < 2) Then
-            Return RPN_ERR_TOO_FEW_ARGUMENTS
+            Return ERR_TOOFEWARGS
         End If
 
         Dim type1 As Integer = getStackElementType(1)
@@ -30,10 +30,10 @@ Partial Module userRPLCommandsFunctions
             ' Only numbers and names can be compared after conversion. Integer with real, name
             ' with number and name with name stay in play. Any other mix of different types is a
             ' pure mismatch and goes straight to COMPARE_NOT_EQUAL without evaluating anything.
-            If (((type1 = OBJTYPE_GLOBALNAME Or type1 = OBJTYPE_LOCALNAME) And (type2 = OBJTYPE_INTEGER Or type2 = OBJTYPE_REAL)) _
-                Or ((type2 = OBJTYPE_GLOBALNAME Or type2 = OBJTYPE_LOCALNAME) And (type1 = OBJTYPE_INTEGER Or type1 = OBJTYPE_REAL)) _
-                Or ((type1 = OBJTYPE_INTEGER Or type1 = OBJTYPE_REAL) And (type2 = OBJTYPE_INTEGER Or type2 = OBJTYPE_REAL)) _
-                Or ((type1 = OBJTYPE_GLOBALNAME Or type1 = OBJTYPE_LOCALNAME) And (type2 = OBJTYPE_GLOBALNAME Or type2 = OBJTYPE_LOCALNAME))) Then
+            If (((type1 = USER_RPL_GLOBAL_NAME_TYPE Or type1 = USER_RPL_LOCAL_NAME_TYPE) And (type2 = USER_RPL_INTEGER_TYPE Or type2 = USER_RPL_REAL_TYPE)) _
+                Or ((type2 = USER_RPL_GLOBAL_NAME_TYPE Or type2 = USER_RPL_LOCAL_NAME_TYPE) And (type1 = USER_RPL_INTEGER_TYPE Or type1 = USER_RPL_REAL_TYPE)) _
+                Or ((type1 = USER_RPL_INTEGER_TYPE Or type1 = USER_RPL_REAL_TYPE) And (type2 = USER_RPL_INTEGER_TYPE Or type2 = USER_RPL_REAL_TYPE)) _
+                Or ((type1 = USER_RPL_GLOBAL_NAME_TYPE Or type1 = USER_RPL_LOCAL_NAME_TYPE) And (type2 = USER_RPL_GLOBAL_NAME_TYPE Or type2 = USER_RPL_LOCAL_NAME_TYPE))) Then
 
                 varsArePure = False
 
@@ -50,7 +50,7 @@ Partial Module userRPLCommandsFunctions
                     ' For SAME, objects of different types are never equal, so an integer 5 and a
                     ' real 5 give not-same, and names are not evaluated.
                     GoTo COMPARE_NOT_EQUAL
-                ElseIf ((type1 = OBJTYPE_INTEGER) And (type2 = OBJTYPE_REAL)) Then
+                ElseIf ((type1 = USER_RPL_INTEGER_TYPE) And (type2 = USER_RPL_REAL_TYPE)) Then
                     With CType(localStack(0), userRPL_Integer)
                         ' For ==, an integer and a real are compared by value, so integer 5 and
                         ' real 5 count as equal.
@@ -59,7 +59,7 @@ Partial Module userRPLCommandsFunctions
                         End If
                     End With
                     GoTo COMPARE_NOT_EQUAL
-                ElseIf ((type2 = OBJTYPE_INTEGER) And (type1 = OBJTYPE_REAL)) Then
+                ElseIf ((type2 = USER_RPL_INTEGER_TYPE) And (type1 = USER_RPL_REAL_TYPE)) Then
                     With CType(localStack(1), userRPL_Integer)
                         If (.value = CType(localStack(0), userRPL_Real).value) Then
                             GoTo FINISH_EVAL_COMPARE
@@ -75,7 +75,7 @@ Partial Module userRPLCommandsFunctions
             Dim evaledName1Obj As Object = Nothing
             ' Names are evaluated only for ==. For SAME they stay as names and are compared as
             ' names.
-            If ((type1 = OBJTYPE_GLOBALNAME Or type1 = OBJTYPE_LOCALNAME) And (compareSame = False)) Then
+            If ((type1 = USER_RPL_GLOBAL_NAME_TYPE Or type1 = USER_RPL_LOCAL_NAME_TYPE) And (compareSame = False)) Then
                 ' Keep a duplicate of the name before evaluation so it can be purged if
                 ' evalNameObj fails. Nothing has been popped yet, so an error return leaves both
                 ' arguments on the stack.
@@ -92,7 +92,7 @@ Partial Module userRPLCommandsFunctions
                 End If
             End If
             Dim evaledName2Obj As Object = Nothing
-            If ((type2 = OBJTYPE_GLOBALNAME Or type2 = OBJTYPE_LOCALNAME) And (compareSame = False)) Then
+            If ((type2 = USER_RPL_GLOBAL_NAME_TYPE Or type2 = USER_RPL_LOCAL_NAME_TYPE) And (compareSame = False)) Then
                 n2tempVar = dup(CType(localStack(1), Object))
                 err = evalNameObj(type2, localStack(1), True, evaledName2Obj, nType)
                 If (err = 0) Then
@@ -110,7 +110,7 @@ Partial Module userRPLCommandsFunctions
             If (type1 <> type2) Then
                 'comparing different objects - FALSE
                 If (compareSame = False) Then
-                    If ((type1 = OBJTYPE_INTEGER) And (type2 = OBJTYPE_REAL)) Then
+                    If ((type1 = USER_RPL_INTEGER_TYPE) And (type2 = USER_RPL_REAL_TYPE)) Then
                         ' Release the name duplicates before jumping, because the labels below
                         ' never purge them.
                         If ((n1tempVar Is Nothing)) Then
@@ -127,7 +127,7 @@ Partial Module userRPLCommandsFunctions
                             End If
                         End With
                         GoTo COMPARE_NOT_EQUAL
-                    ElseIf ((type2 = OBJTYPE_INTEGER) And (type1 = OBJTYPE_REAL)) Then
+                    ElseIf ((type2 = USER_RPL_INTEGER_TYPE) And (type1 = USER_RPL_REAL_TYPE)) Then
                         If ((n1tempVar Is Nothing)) Then
                         Else
                             purgeObject(CType(n1tempVar, Object))
@@ -172,52 +172,52 @@ Partial Module userRPLCommandsFunctions
             ' Both types are equal here. A type with no Case below reaches FINISH_EVAL_COMPARE and
             ' counts as equal.
             Select Case (type1) 'type2 = type1 anyways
-                Case OBJTYPE_REAL
+                Case USER_RPL_REAL_TYPE
                     If (CType(localStack(0), userRPL_Real).IsSame(CType(localStack(1), userRPL_Real)) = True) Then
                     Else
                         GoTo COMPARE_NOT_EQUAL
                     End If
-                Case OBJTYPE_INTEGER
+                Case USER_RPL_INTEGER_TYPE
                     If (CType(localStack(0), userRPL_Integer).IsSame(CType(localStack(1), userRPL_Integer)) = True) Then
                     Else
                         GoTo COMPARE_NOT_EQUAL
                     End If
-                Case OBJTYPE_BINARY
+                Case USER_RPL_BINARY_TYPE
                     If (CType(localStack(0), userRPL_Binary).IsSame(CType(localStack(1), userRPL_Binary)) = True) Then
                     Else
                         GoTo COMPARE_NOT_EQUAL
                     End If
-                Case OBJTYPE_GROB
+                Case USER_RPL_GROB_TYPE
                     If (CType(localStack(0), userRPL_GROB).IsSame(CType(localStack(1), userRPL_GROB)) = True) Then
                     Else
                         GoTo COMPARE_NOT_EQUAL
                     End If
-                Case OBJTYPE_STRING
+                Case USER_RPL_STRING_TYPE
                     If (CType(localStack(0), userRPL_String).IsSame(CType(localStack(1), userRPL_String)) = True) Then
                     Else
                         GoTo COMPARE_NOT_EQUAL
                     End If
-                Case OBJTYPE_PROGRAM
+                Case USER_RPL_PROGRAM_TYPE
                     If (CType(localStack(0), userRPL_Program).IsSame(CType(localStack(1), userRPL_Program)) = True) Then
                     Else
                         GoTo COMPARE_NOT_EQUAL
                     End If
-                Case OBJTYPE_GLOBALNAME
+                Case USER_RPL_GLOBAL_NAME_TYPE
                     If (CType(localStack(0), userRPL_GlobalName).IsSame(CType(localStack(1), userRPL_GlobalName)) = True) Then
                     Else
                         GoTo COMPARE_NOT_EQUAL
                     End If
-                Case OBJTYPE_LOCALNAME
+                Case USER_RPL_LOCAL_NAME_TYPE
                     If (CType(localStack(0), userRPL_LocalName).IsSame(CType(localStack(1), userRPL_LocalName)) = True) Then
                     Else
                         GoTo COMPARE_NOT_EQUAL
                     End If
-                Case OBJTYPE_LIST
+                Case USER_RPL_LIST_TYPE
                     If (CType(localStack(0), userRPL_List).IsSame(CType(localStack(1), userRPL_List)) = True) Then
                     Else
                         GoTo COMPARE_NOT_EQUAL
                     End If
-                Case OBJTYPE_REALARRAY
+                Case USER_RPL_REAL_ARRAY_TYPE
                     If (CType(localStack(0), userRPL_RealArray).IsSame(CType(localStack(1), userRPL_RealArray)) = True) Then
                     Else
                         GoTo COMPARE_NOT_EQUAL
@@ -302,7 +302,7 @@ COMPARE_NOT_EQUAL:
     Public Function userRPLCmdFuncNOT() As Integer
 
         If (rpnStack.Count < 1) Then
-            Return RPN_ERR_TOO_FEW_ARGUMENTS
+            Return ERR_TOOFEWARGS
         End If
 
         Dim type1 As Integer = getStackElementType(1)
@@ -311,10 +311,10 @@ COMPARE_NOT_EQUAL:
 
         ' Only integers, reals and binaries are accepted. Any other type returns an error with the
         ' argument still on the stack.
-        If ((type1 = OBJTYPE_INTEGER) Or (type1 = OBJTYPE_REAL)) Then
+        If ((type1 = USER_RPL_INTEGER_TYPE) Or (type1 = USER_RPL_REAL_TYPE)) Then
 
             Dim val1d As Integer
-            If (type1 = OBJTYPE_INTEGER) Then
+            If (type1 = USER_RPL_INTEGER_TYPE) Then
                 With CType(localStack(0), userRPL_Integer)
                     val1d = .value
                 End With
@@ -335,7 +335,7 @@ COMPARE_NOT_EQUAL:
             purgeObject(CType(rpnStack.Pop, Object))
             rpnStack.Push(CType(nr, Object))
 
-        ElseIf (type1 = OBJTYPE_BINARY) Then
+        ElseIf (type1 = USER_RPL_BINARY_TYPE) Then
 
             Dim val1d As ULong
             With CType(localStack(0), userRPL_Binary)
@@ -349,7 +349,7 @@ COMPARE_NOT_EQUAL:
             rpnStack.Push(CType(nr, Object))
 
         Else
-            Return RPN_ERR_BAD_ARGUMENT_TYPE
+            Return ERR_BADARGTYPE
         End If
 
         Return 0
@@ -359,7 +359,7 @@ COMPARE_NOT_EQUAL:
     Public Function userRPLCmdFuncABS() As Integer
 
         If (rpnStack.Count < 1) Then
-            Return RPN_ERR_TOO_FEW_ARGUMENTS
+            Return ERR_TOOFEWARGS
         End If
 
         Dim type1 As Integer = getStackElementType(1)
@@ -367,10 +367,10 @@ COMPARE_NOT_EQUAL:
         Dim localStack As Array = rpnStack.ToArray
 
         ' The result keeps the argument's type: an integer gives an integer, a real gives a real.
-        If ((type1 = OBJTYPE_INTEGER) Or (type1 = OBJTYPE_REAL)) Then
+        If ((type1 = USER_RPL_INTEGER_TYPE) Or (type1 = USER_RPL_REAL_TYPE)) Then
 
             Dim val1 As Object
-            If (type1 = OBJTYPE_INTEGER) Then
+            If (type1 = USER_RPL_INTEGER_TYPE) Then
                 With CType(localStack(0), userRPL_Integer)
                     val1 = CType(New userRPL_Integer(Math.Abs(.value)), Object)
                 End With
@@ -384,7 +384,7 @@ COMPARE_NOT_EQUAL:
             rpnStack.Push(CType(val1, Object))
 
         Else
-            Return RPN_ERR_BAD_ARGUMENT_TYPE
+            Return ERR_BADARGTYPE
         End If
 
         Return 0
@@ -413,7 +413,7 @@ COMPARE_NOT_EQUAL:
     Public Function userRPLCmdFuncPERCENT_FUNCs(ByVal sel As Integer) As Integer
 
         If (rpnStack.Count < 2) Then
-            Return RPN_ERR_TOO_FEW_ARGUMENTS
+            Return ERR_TOOFEWARGS
         End If
 
         Dim type1 As Integer = getStackElementType(1)
@@ -423,11 +423,11 @@ COMPARE_NOT_EQUAL:
 
         ' Both arguments must be integer or real, in any mix. Both are read before anything is
         ' popped.
-        If ((type1 = OBJTYPE_INTEGER Or type1 = OBJTYPE_REAL) And (type2 = OBJTYPE_INTEGER Or type2 = OBJTYPE_REAL)) Then
+        If ((type1 = USER_RPL_INTEGER_TYPE Or type1 = USER_RPL_REAL_TYPE) And (type2 = USER_RPL_INTEGER_TYPE Or type2 = USER_RPL_REAL_TYPE)) Then
 
             ' val1d is level 1 and val2d is level 2.
             Dim val1d As Double
-            If (type1 = OBJTYPE_INTEGER) Then
+            If (type1 = USER_RPL_INTEGER_TYPE) Then
                 With CType(localStack(0), userRPL_Integer)
                     val1d = .value
                 End With
@@ -437,7 +437,7 @@ COMPARE_NOT_EQUAL:
                 End With
             End If
             Dim val2d As Double
-            If (type2 = OBJTYPE_INTEGER) Then
+            If (type2 = USER_RPL_INTEGER_TYPE) Then
                 With CType(localStack(1), userRPL_Integer)
                     val2d = .value
                 End With
@@ -467,7 +467,7 @@ COMPARE_NOT_EQUAL:
             rpnStack.Push(CType(nr, Object))
 
         Else
-            Return RPN_ERR_BAD_ARGUMENT_TYPE
+            Return ERR_BADARGTYPE
         End If
 
         Return 0
@@ -477,7 +477,7 @@ COMPARE_NOT_EQUAL:
     Public Function userRPLCmdFuncOR_AND_XOR(ByVal sel As Integer) As Integer
 
         If (rpnStack.Count < 2) Then
-            Return RPN_ERR_TOO_FEW_ARGUMENTS
+            Return ERR_TOOFEWARGS
         End If
 
         Dim type1 As Integer = getStackElementType(1)
@@ -487,10 +487,10 @@ COMPARE_NOT_EQUAL:
 
         ' Numbers are treated as truth values: any nonzero value counts as true, and the result is
         ' the real 1 or 0.
-        If ((type1 = OBJTYPE_INTEGER Or type1 = OBJTYPE_REAL) And (type2 = OBJTYPE_INTEGER Or type2 = OBJTYPE_REAL)) Then
+        If ((type1 = USER_RPL_INTEGER_TYPE Or type1 = USER_RPL_REAL_TYPE) And (type2 = USER_RPL_INTEGER_TYPE Or type2 = USER_RPL_REAL_TYPE)) Then
 
             Dim val1d As Double
-            If (type1 = OBJTYPE_INTEGER) Then
+            If (type1 = USER_RPL_INTEGER_TYPE) Then
                 With CType(localStack(0), userRPL_Integer)
                     val1d = .value
                 End With
@@ -500,7 +500,7 @@ COMPARE_NOT_EQUAL:
                 End With
             End If
             Dim val2d As Double
-            If (type2 = OBJTYPE_INTEGER) Then
+            If (type2 = USER_RPL_INTEGER_TYPE) Then
                 With CType(localStack(1), userRPL_Integer)
                     val2d = .value
                 End With
@@ -532,7 +532,7 @@ COMPARE_NOT_EQUAL:
             purgeObject(CType(rpnStack.Pop, Object))
             rpnStack.Push(CType(nr, Object))
 
-        ElseIf ((type1 = OBJTYPE_BINARY) And (type2 = OBJTYPE_BINARY)) Then
+        ElseIf ((type1 = USER_RPL_BINARY_TYPE) And (type2 = USER_RPL_BINARY_TYPE)) Then
 
             Dim val1d As ULong
             With CType(localStack(0), userRPL_Binary)
@@ -557,7 +557,7 @@ COMPARE_NOT_EQUAL:
             rpnStack.Push(CType(nr, Object))
 
         Else
-            Return RPN_ERR_BAD_ARGUMENT_TYPE
+            Return ERR_BADARGTYPE
         End If
 
         Return 0

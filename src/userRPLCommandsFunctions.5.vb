@@ -287,14 +287,14 @@ Partial Friend Module userRPLCommandsFunctions
             jalvoliafrm.MenuItemRemoveAllHALTs.Enabled = False
             jalvoliafrm.MenuItemDisableAllHALTs.Enabled = False
 
-            SetEvalState(userRPL_evalState.paused)     ' debug a HALT
-            SetDbugState(userRPL_dbugState.stoppedAtHALT)
+            SetEvalState(EVAL_STATE_DISABLED)     ' debug a HALT
+            SetDbugState(DBUG_STATE_ON)
             SetTreeViewHomeDirNode(progobj.hpPathVar)
             GotoTabVar(progobj.hpPathVar, jalvoliafrm.treeViewHomeDirectory.SelectedNode)
             doHighLite(progobj, progobj.highliteIndx, 1)       ' highlite last command executed
 
         End If
-        SetDbugState(userRPL_dbugState.stoppedAtHALT)       ' reset state to stopped at HALT
+        SetDbugState(DBUG_STATE_ON)       ' reset state to stopped at HALT
 
         Return 0
 
@@ -427,7 +427,7 @@ Partial Friend Module userRPLCommandsFunctions
 
             gIsDebugOnDuringWait = False
             ' Read dbugState here, before userRPLCmdFuncHALT overwrites it with stoppedAtHALT.
-            If dbugState = userRPL_dbugState.stoppedAtHALT Then gIsDebugOnDuringWait = True
+            If dbugState = DBUG_STATE_ON Then gIsDebugOnDuringWait = True
             ' gIsWaiting must be set before the call below, so userRPLCmdFuncHALT skips enabling
             ' the debug menus and only sets the stopped-at-HALT state.
             gIsWaiting = True

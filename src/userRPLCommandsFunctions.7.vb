@@ -26,63 +26,63 @@ Partial Module userRPLCommandsFunctions
 
         stackElements = rpnStack.ToArray()
         Select Case type
-            Case DATA_TYPE_REAL
+            Case USER_RPL_REAL_TYPE
                 rnewObj = New userRPL_Real(1)
                 purgeObject(rpnStack.Pop)
                 rpnStack.Push(rnewObj)
             ' An integer's size is the length of its text form, not its numeric value.
-            Case DATA_TYPE_INTEGER
+            Case USER_RPL_INTEGER_TYPE
                 intObj = stackElements(0)
                 tempStr = intObj.str
                 enewObj = New userRPL_Real(Len(tempStr))
                 purgeObject(rpnStack.Pop)
                 rpnStack.Push(enewObj)
-            Case DATA_TYPE_BINARY
+            Case USER_RPL_BINARY_TYPE
                 inewObj = New userRPL_Real(1)
                 purgeObject(rpnStack.Pop)
                 rpnStack.Push(inewObj)
             ' A grob reports two results: width is pushed first, then height, so height ends up on
             ' level 1.
-            Case DATA_TYPE_GROB
+            Case USER_RPL_GROB_TYPE
                 grobObj = stackElements(0)
                 Dim tempGnewObj As New userRPL_Binary(grobObj.width)
                 Dim tempGnewObj2 As New userRPL_Binary(grobObj.height)
                 purgeObject(rpnStack.Pop)
                 rpnStack.Push(tempGnewObj)
                 rpnStack.Push(tempGnewObj2)
-            Case DATA_TYPE_STR
+            Case USER_RPL_STRING_TYPE
                 strObj = stackElements(0)
                 tempStr = strObj.value
                 enewObj = New userRPL_Real(Len(tempStr))
                 purgeObject(rpnStack.Pop)
                 rpnStack.Push(enewObj)
-            Case DATA_TYPE_PROGRAM
+            Case USER_RPL_PROGRAM_TYPE
                 snewObj = New userRPL_Real(1)
                 purgeObject(rpnStack.Pop)
                 rpnStack.Push(snewObj)
-            Case DATA_TYPE_GNAME
+            Case USER_RPL_GLOBAL_NAME_TYPE
                 rnewObj = New userRPL_Real(1)
                 purgeObject(rpnStack.Pop)
                 rpnStack.Push(rnewObj)
-            Case DATA_TYPE_LNAME
+            Case USER_RPL_LOCAL_NAME_TYPE
                 inewObj = New userRPL_Real(1)
                 purgeObject(rpnStack.Pop)
                 rpnStack.Push(inewObj)
-            Case DATA_TYPE_LIST
+            Case USER_RPL_LIST_TYPE
                 listObj = stackElements(0)
                 sizeReal = New userRPL_Real(listObj.list.Count)
                 purgeObject(rpnStack.Pop)
                 rpnStack.Push(sizeReal)
-            Case DATA_TYPE_BFUNCTION
+            Case USER_RPL_BUILTIN_FUNCTION_TYPE
                 snewObj = New userRPL_Real(1)
                 purgeObject(rpnStack.Pop)
                 rpnStack.Push(snewObj)
-            Case DATA_TYPE_BCOMMAND
+            Case USER_RPL_BUILTIN_COMMAND_TYPE
                 snewObj = New userRPL_Real(1)
                 purgeObject(rpnStack.Pop)
                 rpnStack.Push(snewObj)
             ' An array reports a one-element list holding its element count.
-            Case DATA_TYPE_RARRAY
+            Case USER_RPL_REAL_ARRAY_TYPE
                 rArrayObj = stackElements(0)
                 listObj = New userRPL_List("")
                 rArraySizeObj = New userRPL_Real(rArrayObj.list.Count)
@@ -126,15 +126,15 @@ Partial Module userRPLCommandsFunctions
         type = getStackElementType(2)
         stackElements = rpnStack.ToArray()
         ' Level 1 holds the mode and level 2 holds the object to render.
-        If objType = DATA_TYPE_INTEGER Then
+        If objType = USER_RPL_INTEGER_TYPE Then
             tempInt = stackElements(0)
             mode = tempInt.value
-        ElseIf objType = DATA_TYPE_REAL Then
+        ElseIf objType = USER_RPL_REAL_TYPE Then
             tempReal = stackElements(0)
             mode = tempReal.value
-        ElseIf objType = DATA_TYPE_LIST Then
+        ElseIf objType = USER_RPL_LIST_TYPE Then
         Else
-            Return ERR_INVALID_OBJECT
+            Return ERR_BADARGTYPE
         End If
 
         ' The mode is checked before anything is popped, so a bad mode leaves both arguments on
@@ -145,40 +145,40 @@ Partial Module userRPLCommandsFunctions
 
         ' Every object is first reduced to its text form, and it is that text that gets rendered.
         Select Case type
-            Case DATA_TYPE_REAL
+            Case USER_RPL_REAL_TYPE
                 tempReal = stackElements(1)
                 tempStr = tempReal.str
-            Case DATA_TYPE_INTEGER
+            Case USER_RPL_INTEGER_TYPE
                 tempInt = stackElements(1)
                 tempStr = tempInt.str
-            Case DATA_TYPE_BINARY
+            Case USER_RPL_BINARY_TYPE
                 tempBin = stackElements(1)
                 tempStr = tempBin.str
-            Case DATA_TYPE_GROB
+            Case USER_RPL_GROB_TYPE
                 temp_grob = stackElements(1)
                 tempStr = temp_grob.str
-            Case DATA_TYPE_STR
+            Case USER_RPL_STRING_TYPE
                 tempStrObj = stackElements(1)
                 tempStr = tempStrObj.value
-            Case DATA_TYPE_PROGRAM
+            Case USER_RPL_PROGRAM_TYPE
                 tempProgObj = stackElements(1)
                 tempStr = tempProgObj.allText
-            Case DATA_TYPE_GNAME
+            Case USER_RPL_GLOBAL_NAME_TYPE
                 tempGNameObj = stackElements(1)
                 tempStr = tempGNameObj.value
-            Case DATA_TYPE_LNAME
+            Case USER_RPL_LOCAL_NAME_TYPE
                 tempLNameObj = stackElements(1)
                 tempStr = tempLNameObj.value
-            Case DATA_TYPE_LIST
+            Case USER_RPL_LIST_TYPE
                 tempListObj = stackElements(1)
                 tempStr = tempListObj.str
-            Case DATA_TYPE_BFUNCTION
+            Case USER_RPL_BUILTIN_FUNCTION_TYPE
                 tempBFuncObj = stackElements(1)
                 tempStr = tempBFuncObj.str
-            Case DATA_TYPE_BCOMMAND
+            Case USER_RPL_BUILTIN_COMMAND_TYPE
                 tempBCmdObj = stackElements(1)
                 tempStr = tempBCmdObj.str
-            Case DATA_TYPE_RARRAY
+            Case USER_RPL_REAL_ARRAY_TYPE
                 tempRArrayObj = stackElements(1)
                 tempStr = tempRArrayObj.str
         End Select
@@ -211,7 +211,7 @@ Partial Module userRPLCommandsFunctions
         Dim type1 As Integer = getStackElementType(2)
         Dim stackElements As Array
         ' Level 2 holds the width and level 1 holds the height, both as binary integers.
-        If type2 = DATA_TYPE_BINARY And type1 = DATA_TYPE_BINARY Then
+        If type2 = USER_RPL_BINARY_TYPE And type1 = USER_RPL_BINARY_TYPE Then
             stackElements = rpnStack.ToArray()
             tempHeightInt = stackElements(0)
             tempWidthInt = stackElements(1)
@@ -231,7 +231,7 @@ Partial Module userRPLCommandsFunctions
             purgeObject(rpnStack.Pop)
             rpnStack.Push(newGrob)
         Else
-            Return ERR_INVALID_OBJECT
+            Return ERR_BADARGTYPE
         End If
 
 
@@ -257,14 +257,14 @@ Partial Module userRPLCommandsFunctions
 
         type = getStackElementType(1)
         stackElements = rpnStack.ToArray()
-        If type = DATA_TYPE_LIST Then
+        If type = USER_RPL_LIST_TYPE Then
             tempList = stackElements(0)
             ' Only {#0 #0} is accepted. The list is consumed and gPViewExecuted is set for the
             ' display code to act on.
             If tempList.list.Count = 2 Then
                 tempList.getListMember(1, objB, typeB)
                 tempList.getListMember(2, objC, typeC)
-                If typeB = DATA_TYPE_BINARY And typeC = DATA_TYPE_BINARY Then
+                If typeB = USER_RPL_BINARY_TYPE And typeC = USER_RPL_BINARY_TYPE Then
                     tempBObj = objB
                     tempBInt = tempBObj.value
                     tempCObj = objC
@@ -277,13 +277,13 @@ Partial Module userRPLCommandsFunctions
                         gPViewExecuted = True
                     End If
                 Else
-                    Return ERR_INVALID_OBJECT
+                    Return ERR_BADARGTYPE
                 End If
             Else
                 Return ERR_BAD_ARGUMENT_VALUE
             End If
         Else
-            Return ERR_INVALID_OBJECT
+            Return ERR_BADARGTYPE
         End If
 
         Return ERR_NONE
@@ -319,14 +319,14 @@ Partial Module userRPLCommandsFunctions
         ' is the {#x #y} offset list and (2) is the target grob.
         stackElements = rpnStack.ToArray()
 
-        If type2 = DATA_TYPE_LIST And type = DATA_TYPE_GROB Then
+        If type2 = USER_RPL_LIST_TYPE And type = USER_RPL_GROB_TYPE Then
             grobTarget = stackElements(2)
             tempListObj = stackElements(1)
             grobSource = stackElements(0)
             If tempListObj.list.Count = 2 Then
                 tempListObj.getListMember(1, objB, typeB)
                 tempListObj.getListMember(2, objC, typeC)
-                If typeB = DATA_TYPE_BINARY And typeC = DATA_TYPE_BINARY Then
+                If typeB = USER_RPL_BINARY_TYPE And typeC = USER_RPL_BINARY_TYPE Then
                     tempBObj = objB
                     xOffset = tempBObj.value
                     tempCObj = objC
@@ -337,7 +337,7 @@ Partial Module userRPLCommandsFunctions
                         Return ERR_BAD_ARGUMENT_VALUE
                     End If
                     If grobTarget.width = 0 Then
-                        Return ERR_INVALID_OBJECT
+                        Return ERR_BADARGTYPE
                     End If
                     ' All three arguments are checked before anything is popped, so a rejected
                     ' call leaves the stack as it was.
@@ -382,13 +382,13 @@ Partial Module userRPLCommandsFunctions
                     tempGrob.colorFlag = foundColor
                     rpnStack.Push(tempGrob)
                 Else
-                    Return ERR_INVALID_OBJECT
+                    Return ERR_BADARGTYPE
                 End If
             Else
                 Return ERR_BAD_ARGUMENT_VALUE
             End If
         Else
-            Return ERR_INVALID_OBJECT
+            Return ERR_BADARGTYPE
         End If
 
         Return ERR_NONE
@@ -415,13 +415,13 @@ Partial Module userRPLCommandsFunctions
 
         ' Level 3 is popped below but not examined here. The grob is drawn straight onto the live
         ' display buffers, not the work buffer.
-        If type2 = DATA_TYPE_LIST And type = DATA_TYPE_GROB Then
+        If type2 = USER_RPL_LIST_TYPE And type = USER_RPL_GROB_TYPE Then
             tempListObj = stackElements(1)
             grob = stackElements(0)
             If tempListObj.list.Count = 2 Then
                 tempListObj.getListMember(1, objB, typeB)
                 tempListObj.getListMember(2, objC, typeC)
-                If typeB = DATA_TYPE_BINARY And typeC = DATA_TYPE_BINARY Then
+                If typeB = USER_RPL_BINARY_TYPE And typeC = USER_RPL_BINARY_TYPE Then
                     conTar = objB
                     conTarInt = conTar.value
                     conGrob = objC
@@ -442,13 +442,13 @@ Partial Module userRPLCommandsFunctions
 
                     Display_Grob_From_Str(grob, conTarInt, conGrobInt, grob_cells, grob_colors, mergeMode, True)
                 Else
-                    Return ERR_INVALID_OBJECT
+                    Return ERR_BADARGTYPE
                 End If
             Else
                 Return ERR_BAD_ARGUMENT_VALUE
             End If
         Else
-            Return ERR_INVALID_OBJECT
+            Return ERR_BADARGTYPE
         End If
 
         Return ERR_NONE
@@ -474,11 +474,11 @@ Partial Module userRPLCommandsFunctions
         type = getStackElementType(1)
         stackElements = rpnStack.ToArray()
 
-        If type = DATA_TYPE_LIST Then
+        If type = USER_RPL_LIST_TYPE Then
             tempListObj = stackElements(0)
             tempListObj.getListMember(1, objB, typeB)
             tempListObj.getListMember(2, objC, typeC)
-            If typeB = DATA_TYPE_BINARY And typeC = DATA_TYPE_BINARY Then
+            If typeB = USER_RPL_BINARY_TYPE And typeC = USER_RPL_BINARY_TYPE Then
                 conTar = objB
                 conTarInt = conTar.value
                 conGrob = objC
@@ -497,10 +497,10 @@ Partial Module userRPLCommandsFunctions
                 End If
                 rpnStack.Push(newObj)
             Else
-                Return ERR_INVALID_OBJECT
+                Return ERR_BADARGTYPE
             End If
         Else
-            Return ERR_INVALID_OBJECT
+            Return ERR_BADARGTYPE
         End If
 
         Return ERR_NONE
@@ -526,11 +526,11 @@ Partial Module userRPLCommandsFunctions
         type = getStackElementType(1)
         stackElements = rpnStack.ToArray()
 
-        If type = DATA_TYPE_LIST Then
+        If type = USER_RPL_LIST_TYPE Then
             tempListObj = stackElements(0)
             tempListObj.getListMember(1, objB, typeB)
             tempListObj.getListMember(2, objC, typeC)
-            If typeB = DATA_TYPE_BINARY And typeC = DATA_TYPE_BINARY Then
+            If typeB = USER_RPL_BINARY_TYPE And typeC = USER_RPL_BINARY_TYPE Then
                 conTar = objB
                 conTarInt = conTar.value
                 conGrob = objC
@@ -552,10 +552,10 @@ Partial Module userRPLCommandsFunctions
                 ' Only the one changed pixel is repainted.
                 Display_Grob(conTarInt + 1, conGrobInt + 1, 1, 1, grob_colors, 1)
             Else
-                Return ERR_INVALID_OBJECT
+                Return ERR_BADARGTYPE
             End If
         Else
-            Return ERR_INVALID_OBJECT
+            Return ERR_BADARGTYPE
         End If
 
         Return ERR_NONE

@@ -307,7 +307,7 @@ Partial Module userRPLCommandsFunctions
         ' More than three tokens means at least one subdirectory. Example: "{ HOME A B }" has five
         ' tokens and yields HOME, then A and B as global names (type 6).
         If tokenDirectory.tokens.Length > 3 Then
-            For i = 2 To tokenDirectory.tokens.Length - 2
+            For i As Integer = 2 To tokenDirectory.tokens.Length - 2
                 gname = New userRPL_GlobalName(tokenDirectory.tokens(i), "")
                 ob = gname
                 pathList.add(ob, 6)
@@ -330,7 +330,7 @@ Partial Module userRPLCommandsFunctions
             newStringLine = "{ "
             ' Copies every token except the opening brace, the last directory name and the closing
             ' brace, so "{ HOME A B }" becomes "{ HOME A }" apart from spacing.
-            For i = 1 To tokenDirectory.tokens.Length - 3
+            For i As Integer = 1 To tokenDirectory.tokens.Length - 3
                 newStringLine = newStringLine + tokenDirectory.tokens(i) + " "
             Next
             newStringLine = newStringLine + " }"

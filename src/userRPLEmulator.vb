@@ -156,6 +156,14 @@ Partial Module userRPLEmulator
      Public Const PROGRAM_NO_TOKEN_TO_EXECUTE As Integer = -3
      Public Const GET_TOKEN_END_REACHED As Integer = -4
      Public Const USER_RPL_TOO_FEW_ARGUMENTS As Integer = -5
+     ''' <summary>
+     ''' Return codes of the built-in commands; logError turns each into its ERRN and ERRM.
+     ''' </summary>
+     Public Const ERR_NONE As Integer = 0
+     Public Const ERR_TOOFEWARGS As Integer = 513
+     Public Const ERR_BADARGTYPE As Integer = 514
+     Public Const ERR_BAD_ARGUMENT_VALUE As Integer = 515
+     Public Const ERR_DT As Integer = 3329
      Public Const MAX_NUM_STACK_ITEM_DISPLAY As Integer = 9
      Public progStack As System.Collections.Stack
      Public progObjStack As System.Collections.Stack
