@@ -11,7 +11,7 @@ Imports System.Runtime.Serialization.formatters.Binary
 Partial Public Class jalvoliaForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub jalvoliaForm_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub jalvoliaForm_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' The queued codes must match the ones the on-screen key buttons enqueue, for example
         ' Keys.A and PictureBoxKeyA both give 11. F1 to F6 repeat A to F.
         Select Case e.KeyCode
@@ -170,7 +170,7 @@ Partial Public Class jalvoliaForm
         e.Handled = True
     End Sub
 
-    Private Sub jalvoliaForm_Load(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub jalvoliaForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Dim frm As Form = CType(sender, Form)
         frm.Location = New Point(ghp4xdev2frmPosX, ghp4xdev2frmPosY)
         frm.Width = ghp4xdev2frmWidth
@@ -196,7 +196,7 @@ Partial Public Class jalvoliaForm
         ' debug handlers also exit early in this case.
         If gNumHp4xdev2Prjs = 0 Then
             SetMenuItemState(False)
-            SetEvalState(DBUG_STATE_DISABLED)
+            SetEvalState(EVAL_STATE_DISABLED)
             SetDbugState(DBUG_STATE_DISABLED)
         End If
 
@@ -250,7 +250,7 @@ Partial Public Class jalvoliaForm
         End
     End Sub
 
-    Private Sub jalvoliaForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub jalvoliaForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' Repeats the exit steps of MenuItemExit_Click for closes that do not go through that menu
         ' item.
         If gClearStackBeforeExit Then
@@ -373,7 +373,7 @@ Partial Public Class jalvoliaForm
             jalvoliafrm.MenuItemDisableAllHALTs.Enabled = False
             jalvoliafrm.PictureBoxReloadCurrentProject.Enabled = False
 
-            SetEvalState(DBUG_STATE_DISABLED)
+            SetEvalState(EVAL_STATE_DISABLED)
             SetDbugState(DBUG_STATE_ON)
             gONPressed = False
             ' Keys queued before the session starts are dropped, so the debugged program does not

@@ -16,13 +16,26 @@ Partial Module userRPLEmulator
     ' main() inits things 
     <STAThread()> _
     Public Sub Main()
+        InitEmulator()
+        '###################################################
+        ' Sets the intro form
+        '###################################################
+        ' The intro timer hands the splash over to the main window once this is set.
+        gIntroTimer = True
+        jalvoliaIntrofrm.ShowDialog()
+    End Sub
 
+    ''' <summary>
+    ''' Everything Main does before it shows the splash.
+    ''' </summary>
+    Sub InitEmulator()
+        CreateFormsAndGlobals()
         Randomize()
 
         apploc = System.Reflection.Assembly.GetExecutingAssembly.Location
-        ' Mid is 1-based. For "C:\a\b.exe", LastIndexOf gives 4, start_pos is 6, and Mid(…, 1, 4)
+        ' Mid is 1-based. For "C:\a\b.exe", the last "\" or "/" is at 4, start_pos is 6, and Mid(…, 1, 4)
         ' yields "C:\a", the folder without a trailing backslash.
-        Dim start_pos As Integer = apploc.LastIndexOf("\") + 2
+        Dim start_pos As Integer = apploc.LastIndexOfAny("\/".ToCharArray()) + 2
         apploc = Mid(apploc, 1, start_pos - 2)
 
         '###################################
@@ -99,10 +112,46 @@ Partial Module userRPLEmulator
         updateRangeOfFlags()
         ' The key label array is filled only after the form controls exist.
         SetUpKeyLabelsLabelControls()
-        '###################################################
-        ' Sets the intro form
-        '###################################################
-        jalvoliaIntrofrm.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Creates the forms and the globals that the start and the jobs use.
+    ''' </summary>
+    Sub CreateFormsAndGlobals()
+        rpnStack = New Stack
+        progStack = New Stack
+        progObjStack = New Stack
+        keyEntryQueue = New Queue
+        ' TYPE numbers of the USER_RPL_*_TYPE codes 0 to 14
+        userRPLVarType = New Integer() {8, 5, 11, 0, 2, 3, 6, 7, 10, 15, 28, -1, 18, 19, 12}
+        ReDim gUserRPLFlags(NUM_64PER_FOR_USER_FLAGS - 1)
+        ReDim gSystemRPLFlags(NUM_64PER_FOR_SYSTEM_FLAGS - 1)
+        ReDim keyLabelsLabelControls(49)
+        homeDir = New userRPL_Directory
+        g0IRAMDir = New userRPL_Directory
+        g1ERAMDir = New userRPL_Directory
+        g2FlashDir = New userRPL_Directory
+        g3SDDir = New userRPL_Directory
+        gGeneratedGlobalVarList = New userRPL_Directory
+        gERRN = New userRPL_Binary(0UL)
+        gERRM = New userRPL_String("", "")
+        jalvoliaToolTip = New ToolTip
+        jalvoliafrm = New jalvoliaForm
+        jalvoliafrm.KeyPreview = True
+        ' The window opens in its full view, with the project panel shown.
+        gFullView = True
+        varTabFont = jalvoliafrm.tabVarDisplay.Font
+        ' Default colours, as Restore Default in the preferences sets them
+        g49gPlusKeyBoardColor = jalvoliafrm.panelCalc1.BackColor
+        backGroundColor = Color.Silver
+        backGroundKeyboardColor = g49gPlusKeyBoardColor
+        gOnStartHpDirObj = ""
+        jalvoliaIntrofrm = New jalvoliaintro
+        jalvoliaAboutfrm = New jalvoliaintro
+        jalvoliaProjectManagerfrm = New ProjectManagerForm
+        jalvoliaHPDirectoryInputfrm = New hpDirectoryInputForm
+        jalvoliaPreferencefrm = New preferenceForm
+        jalvoliaRegisterfrm = New jalvoliaregister
     End Sub
 
     Sub SetUpKeyLabelsLabelControls()
@@ -768,6 +817,7 @@ Partial Module userRPLEmulator
         jalvoliafrm.treeViewHomeDirectory.Nodes.Item(4).SelectedImageIndex = 1
         'Selected node
         jalvoliafrm.treeViewHomeDirectory.SelectedNode = jalvoliafrm.treeViewHomeDirectory.Nodes(4)
+        jalvoliafrm.treeViewHomeDirectory.EndUpdate()
 
     End Sub
 

@@ -3,7 +3,7 @@ Partial Module userRPLEmulator
     Public Sub SaveApplicationInfo()
 
         Dim directory As String = Reflection.Assembly.GetExecutingAssembly().Location
-        Dim ind As Integer = directory.LastIndexOf("\") + 2
+        Dim ind As Integer = directory.LastIndexOfAny("\/".ToCharArray()) + 2
         directory = Mid(directory, 1, ind - 2)
         ' Settings always live in a UCalc folder under the user's documents folder. It is created
         ' if missing so FileOpen can create the file.

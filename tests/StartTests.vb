@@ -1,0 +1,26 @@
+Public Class StartTests
+
+    <Fact>
+    Public Sub StartCreatesFormsAndGlobalsAndShowsMainWindowWithNoProject()
+        EnsureStarted()
+        Assert.NotNull(jalvoliaIntrofrm)
+        Assert.NotSame(jalvoliaIntrofrm, jalvoliaAboutfrm)
+        Assert.NotNull(jalvoliaProjectManagerfrm)
+        Assert.NotNull(jalvoliaHPDirectoryInputfrm)
+        Assert.NotNull(jalvoliaPreferencefrm)
+        Assert.NotNull(jalvoliaRegisterfrm)
+        Assert.NotNull(homeDir)
+        Assert.NotNull(gGeneratedGlobalVarList)
+        Assert.Equal(50, keyLabelsLabelControls.Length)
+        Assert.True(keyLabelsLabelControls.All(Function(c) c IsNot Nothing))
+        Assert.Equal(NUM_64PER_FOR_USER_FLAGS, gUserRPLFlags.Length)
+        Assert.Equal(15, userRPLVarType.Length)
+        Assert.True(jalvoliafrm.Visible)
+        Assert.Equal(EVAL_STATE_DISABLED, evalState)
+        Assert.Equal(DBUG_STATE_DISABLED, dbugState)
+        Assert.Equal(0, gNumHp4xdev2Prjs)
+        Assert.Equal("HOME", jalvoliafrm.treeViewHomeDirectory.SelectedNode.Text)
+        Assert.False(gAdvancedVersion)
+    End Sub
+
+End Class
