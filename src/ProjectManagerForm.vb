@@ -63,7 +63,7 @@ Public Class ProjectManagerForm
                 ' example, "C:\p\demo" has its backslash at index 4, so Mid starts at 6 and gives
                 ' "demo". With no backslash, the start is 1 and the whole name is kept.
                 shortFileName = Mid(fileHPDirFullPath, 1, Len(fileHPDirFullPath) - 4)
-                temp2 = shortFileName.LastIndexOf("\") + 2
+                temp2 = shortFileName.LastIndexOfAny("\/".ToCharArray()) + 2
                 shortFileName = Mid(shortFileName, temp2, Len(shortFileName) - temp2 + 1)
 
                 jalvoliaHPDirectoryInputfrm.LabelHPDirectory.Text = "Please enter the corresponding HP directory for '" + shortFileName + "'"
@@ -104,7 +104,7 @@ Public Class ProjectManagerForm
         ' Same name shortening as when adding: the extension and folder are removed before the
         ' name is shown in the prompt.
         shortFileName = Mid(gHp4xdev2Prjs(prjIndex), 1, Len(gHp4xdev2Prjs(prjIndex)) - 4)
-        temp1 = shortFileName.LastIndexOf("\") + 2
+        temp1 = shortFileName.LastIndexOfAny("\/".ToCharArray()) + 2
         shortFileName = Mid(shortFileName, temp1, Len(shortFileName) - temp1 + 1)
 
         If MsgBox("Remove '" + shortFileName + "'?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Remove Project From Emulator") = MsgBoxResult.Ok Then
@@ -134,7 +134,7 @@ Public Class ProjectManagerForm
         Next rowItem
 
         shortProjectName = Mid(gHp4xdev2Prjs(prjIndex), 1, Len(gHp4xdev2Prjs(prjIndex)) - 4)
-        temp1 = shortProjectName.LastIndexOf("\") + 2
+        temp1 = shortProjectName.LastIndexOfAny("\/".ToCharArray()) + 2
         shortProjectName = Mid(shortProjectName, temp1, Len(shortProjectName) - temp1 + 1)
         ' The tree node path is saved before the reload so that the same node can be selected
         ' again afterwards. This needs a node to be selected in treeViewHomeDirectory.

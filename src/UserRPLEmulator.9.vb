@@ -212,7 +212,7 @@ Partial Module userRPLEmulator
                 o = rpnStack.Pop
                 purgeObject(o)
             Next
-            For Each lvItem As ListViewItem In jalvoliafrm.ListViewStack.Items
+            For Each lvItem As ListViewItem In New ArrayList(jalvoliafrm.ListViewStack.Items)
                 jalvoliafrm.ListViewStack.Items.Remove(lvItem)
             Next
         End If
@@ -402,7 +402,7 @@ Partial Module userRPLEmulator
 
         jalvoliafrm.ListViewLocalVariables.BeginUpdate()
         ' First, remove everything from the list.
-        For Each lvItem In jalvoliafrm.ListViewLocalVariables.Items
+        For Each lvItem In New ArrayList(jalvoliafrm.ListViewLocalVariables.Items)
             jalvoliafrm.ListViewLocalVariables.Items.Remove(lvItem)
         Next
         If myPrgObj.parentProgObj Is Nothing Then
@@ -470,7 +470,7 @@ Partial Module userRPLEmulator
             Exit Sub
         End If
         jalvoliafrm.ListViewStack.BeginUpdate()
-        For Each alistViewItem In jalvoliafrm.ListViewStack.Items
+        For Each alistViewItem In New ArrayList(jalvoliafrm.ListViewStack.Items)
             jalvoliafrm.ListViewStack.Items.Remove(alistViewItem)
         Next
         Dim locBackStackUbound As Integer
@@ -613,7 +613,7 @@ Partial Module userRPLEmulator
         ' and Mid returns the four characters "Demo". A path with no backslash gives locLastIdx 1
         ' and keeps the whole string.
         str = Mid(fileHPDirFullPath, 1, Len(fileHPDirFullPath) - 4)
-        locLastIdx = str.LastIndexOf("\") + 2
+        locLastIdx = str.LastIndexOfAny("\/".ToCharArray()) + 2
         str = Mid(str, locLastIdx, Len(str) - locLastIdx + 1)
         Dim lvItem As New ListViewItem
         lvItem.Text = str

@@ -338,7 +338,7 @@ Partial Public Class jalvoliaForm
             ' and Mid(s, 6, 9 - 6 + 1) returns "demo". With no backslash, ind is 1 and the whole
             ' name is kept. The path must be at least four characters long, because Mid raises an
             ' error for a negative length.
-            ind = prjName.LastIndexOf("\")
+            ind = prjName.LastIndexOfAny("\/".ToCharArray())
             ind += 2
             prjName = Mid(prjName, ind, Len(prjName) - ind + 1)
 

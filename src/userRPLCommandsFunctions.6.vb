@@ -209,8 +209,25 @@ Partial Module userRPLCommandsFunctions
     Public Function userRPLCmdFuncPDIM() As Integer
         Return 0
     End Function
+    ''' <summary>
+    ''' 'name' CRDIR: makes an empty directory of that name in the current directory, with its node
+    ''' in the HOME tree, as the project loader makes the levels of a project's HP directory.
+    ''' </summary>
     Public Function userRPLCmdFuncCRDIR() As Integer
-        Return 0
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
+        If getStackElementType(1) <> USER_RPL_GLOBAL_NAME_TYPE Then Return ERR_BADARGTYPE
+        Dim gname As userRPL_GlobalName = CType(rpnStack.Pop(), userRPL_GlobalName)
+        Dim currDir As userRPL_Directory = getDirObj(gHPDirectory, False)
+        Dim dirObj As New userRPL_Directory
+        dirObj.myParentDirObj = currDir
+        currDir.addItem(gname, dirObj, "")
+        If SetTreeViewHomeDirNode(gHPDirectory) Then
+            Dim dnode As New TreeNode(gname.value)
+            dnode.ImageIndex = 0
+            dnode.SelectedImageIndex = 1
+            jalvoliafrm.treeViewHomeDirectory.SelectedNode.Nodes.Add(dnode)
+        End If
+        Return ERR_NONE
     End Function
     Public Function userRPLCmdFuncPGDIR() As Integer
         Return 0

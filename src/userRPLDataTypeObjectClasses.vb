@@ -286,7 +286,6 @@ Public Class userRPL_Binary
     ' Destructor: Call base class's Finalize().
     '
     Public Sub destroy()
-        MsgBox("~userRPL_Binary() called")
         Finalize()
     End Sub
 

@@ -119,7 +119,7 @@ Partial Module userRPLEmulator
             FileOpen(2, fn, OpenMode.Input)
 
             ' Example: for "C:\P\x.prj" LastIndexOf gives 4, n is 6, and Mid(fn, 1, 4) is "C:\P".
-            n = fn.LastIndexOf("\") + 2
+            n = fn.LastIndexOfAny("\/".ToCharArray()) + 2
 
             fpath = Mid(fn, 1, n - 2) 'full path without the project name, but w/o "\" in the end
 

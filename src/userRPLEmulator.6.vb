@@ -616,7 +616,7 @@ Partial Module userRPLEmulator
             ' For "C:\p\a.prj", LastIndexOf gives 4, so filenameonly is 6 and folercheck is
             ' "C:\p", the folder without its trailing backslash. With no backslash the length
             ' passed to Mid$ is -1, which throws and makes the function return False.
-            Dim filenameonly As Integer = fprojName.LastIndexOf("\") + 2
+            Dim filenameonly As Integer = fprojName.LastIndexOfAny("\/".ToCharArray()) + 2
             Dim folercheck = Mid$(fprojName, 1, filenameonly - 2)
             Input(1, prj_last_sent_date)
 

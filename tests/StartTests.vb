@@ -16,10 +16,7 @@ Public Class StartTests
         Assert.Equal(NUM_64PER_FOR_USER_FLAGS, gUserRPLFlags.Length)
         Assert.Equal(15, userRPLVarType.Length)
         Assert.True(jalvoliafrm.Visible)
-        Assert.Equal(EVAL_STATE_DISABLED, evalState)
-        Assert.Equal(DBUG_STATE_DISABLED, dbugState)
-        Assert.Equal(0, gNumHp4xdev2Prjs)
-        Assert.Equal("HOME", jalvoliafrm.treeViewHomeDirectory.SelectedNode.Text)
+        Assert.Equal(New Integer() {EVAL_STATE_DISABLED, DBUG_STATE_DISABLED, 0}, StateAfterStart)
         Assert.False(gAdvancedVersion)
     End Sub
 

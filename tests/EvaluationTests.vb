@@ -1,0 +1,53 @@
+''' <summary>
+''' One program of each group of the language, evaluated as a variable of a loaded project by the
+''' EVAL button's code, checked on the stack it leaves (level 1 first).
+''' </summary>
+Public Class EvaluationTests
+
+    <Theory>
+    <InlineData("STK", New String() {"2"})>
+    <InlineData("ADD2", New String() {"3"})>
+    <InlineData("MATH", New String() {"5."})>
+    <InlineData("LOGIC", New String() {"0."})>
+    <InlineData("LISTS", New String() {"3.", "3", "2", "1", "3."})>
+    <InlineData("STRS", New String() {"123"})>
+    <InlineData("VARS", New String() {"{ HOME TESTPRJ }", "5"})>
+    <InlineData("DIRS", New String() {"{ HOME TESTPRJ }", "{ HOME TESTPRJ SUBD }"})>
+    <InlineData("FLAGS", New String() {"0", "1"})>
+    <InlineData("ERRS", New String() {"# 201h", """Too Few Arguments"""})>
+    <InlineData("BIN", New String() {"# FFh"})>
+    <InlineData("LOCALS", New String() {"3"})>
+    <InlineData("LOOPFOR", New String() {"15"})>
+    <InlineData("IFS", New String() {"""no"""})>
+    <InlineData("CASES", New String() {"""two"""})>
+    <InlineData("DOLOOP", New String() {"3"})>
+    <InlineData("WHILES", New String() {"3"})>
+    <InlineData("STARTS", New String() {"8"})>
+    Public Sub ProgramLeavesItsStack(ByVal variable As String, ByVal expected As String())
+        Assert.Equal(expected, EvalVariable(variable))
+    End Sub
+
+    <Fact>
+    Public Sub DateAndTimeAreTodaysAndNow()
+        Dim shown = EvalVariable("DT")
+        Dim now As Date = Date.Now
+        Assert.Equal(now.Month + now.Day / 100 + now.Year / 1000000.0, CDbl(shown(1)), 6)
+        Assert.Equal(Math.Floor(now.Hour + now.Minute / 100.0), Math.Floor(CDbl(shown(0))))
+    End Sub
+
+    <Fact>
+    Public Sub WrongCallReportsItsError()
+        EnsureStarted()
+        clearStack()
+        Dim prg As Object = Nothing
+        processVarFromFile(prg, IO.Path.Combine(IO.Path.GetDirectoryName(ProjectFile), "EMPTYADD"))
+        rpnStack.Push(prg)
+        Dim result As Integer = eval()
+        ' what evalVar does after reporting an error
+        cleanUpProgramStacks()
+        Assert.Equal(ERR_TOOFEWARGS, result)
+        Assert.Equal(513UL, gERRN.value)
+        Assert.Equal("Too Few Arguments", gERRM.value)
+    End Sub
+
+End Class
