@@ -226,19 +226,19 @@ Partial Public Class jalvoliaForm
         testClass()
     End Sub
 
-    Private Sub MenuItemProjectManager_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemProjectManager_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemProjectManager.Click
         jalvoliaProjectManagerfrm.ShowDialog()
     End Sub
 
-    Private Sub MenuItemRemoveProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemRemoveProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemRemoveProject.Click
         jalvoliaProjectManagerfrm.ShowDialog()
     End Sub
 
-    Private Sub MenuItemAddProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemAddProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemAddProject.Click
         jalvoliaProjectManagerfrm.ShowDialog()
     End Sub
 
-    Private Sub MenuItemExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemExit.Click
         ' The optional clear runs before SaveApplicationInfo, and the final clear runs after the
         ' variable list is destroyed, whatever the setting. End then stops the program at once.
         If gClearStackBeforeExit Then
@@ -262,12 +262,12 @@ Partial Public Class jalvoliaForm
 
     End Sub
 
-    Private Sub MenuItemReloadProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemReloadProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemReloadProject.Click
         jalvoliaProjectManagerfrm.ShowDialog()
 
     End Sub
 
-    Private Sub treeViewHomeDirectory_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub treeViewHomeDirectory_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles treeViewHomeDirectory.AfterSelect
         Dim tempTreeNode As TreeNode = e.Node
         Dim hpStrVar As String
         ' Tree selections are ignored during a debug session. gTreeViewAfterSelect is True only
@@ -281,7 +281,7 @@ Partial Public Class jalvoliaForm
         End If
     End Sub
 
-    Private Sub PictureBoxEval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBoxEval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBoxEval.Click
         ' With no projects nothing is evaluated. Display mode and error highlight flags are reset
         ' before the optional stack clear and the evaluation.
         If gNumHp4xdev2Prjs = 0 Then
@@ -297,7 +297,7 @@ Partial Public Class jalvoliaForm
         doEval(Nothing)
     End Sub
 
-    Private Sub ListViewStack_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ListViewStack_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListViewStack.SelectedIndexChanged
         Dim selectedLVIParams As ListViewItem
         Dim stackLVI As ListView
         Dim toolTipStr As String
@@ -318,7 +318,7 @@ Partial Public Class jalvoliaForm
         End If
     End Sub
 
-    Private Sub tabVarDisplay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tabVarDisplay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabVarDisplay.Click
         Dim varName As String
         Dim tpCtrl As TabControl
         Try
@@ -388,7 +388,7 @@ Partial Public Class jalvoliaForm
         End If
     End Sub
 
-    Private Sub PictureBoxDBug_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBoxDBug_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBoxDBug.Click
         If gNumHp4xdev2Prjs = 0 Then
             Exit Sub
         End If
@@ -404,11 +404,11 @@ Partial Public Class jalvoliaForm
         If dbugState = DBUG_STATE_ON Then processSST()
     End Sub
 
-    Private Sub PictureBoxSSTNoDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBoxSSTNoDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBoxSSTNoDown.Click
         doStepOver()
     End Sub
 
-    Private Sub PictureBoxCont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBoxCont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBoxCont.Click
         ' gCONTPressed is True only while this processCONT runs, and gONPressed is cleared first.
         ' MenuItemContinue_Click calls processCONT without setting either flag.
         gCONTPressed = True
@@ -429,7 +429,7 @@ Partial Public Class jalvoliaForm
         End If
     End Sub
 
-    Private Sub PictureBoxSSTDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBoxSSTDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBoxSSTDown.Click
         doStepInto()
     End Sub
 
@@ -454,40 +454,40 @@ Partial Public Class jalvoliaForm
         End If
     End Sub
 
-    Private Sub PictureBoxHalt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBoxHalt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBoxHalt.Click
         doInsertHalt()
     End Sub
 
     ' debug
-    Private Sub PictureBoxKill_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBoxKill_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBoxKill.Click
         processKill()
     End Sub
 
-    Private Sub MenuItemEvalProgram_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemEvalProgram_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemEvalProgram.Click
         doEval(Nothing)
     End Sub
 
-    Private Sub MenuItemStartDebugging_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemStartDebugging_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemStartDebugging.Click
         doDbug()
     End Sub
 
-    Private Sub MenuItemStepInto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemStepInto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemStepInto.Click
         doStepInto()
     End Sub
 
-    Private Sub MenuItemStepOver_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemStepOver_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemStepOver.Click
         doStepOver()
     End Sub
 
-    Private Sub MenuItemContinue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemContinue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemContinue.Click
         processCONT()
     End Sub
 
-    Private Sub MenuItemInsertHALT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemInsertHALT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemInsertHALT.Click
         doInsertHalt()
     End Sub
 
-    Private Sub MenuItemRemoveHALT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemRemoveHALT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemRemoveHALT.Click
         doRemoveHalt()
     End Sub
 
@@ -499,11 +499,11 @@ Partial Public Class jalvoliaForm
 
     End Sub
 
-    Private Sub MenuItemStopDebugging_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemStopDebugging_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemStopDebugging.Click
         processKill()
     End Sub
 
-    Private Sub MenuItemRemoveAllHALTs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemRemoveAllHALTs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemRemoveAllHALTs.Click
         doRemoveAllHalt()
     End Sub
 

@@ -414,7 +414,7 @@ Partial Public Class jalvoliaForm
 #End Region
 
 #Region "Menu Items"
-    Private Sub MenuItemAbout_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub MenuItemAbout_Click(sender As System.Object, e As System.EventArgs) Handles MenuItemAbout.Click
         jalvoliaAboutfrm.ShowDialog()
     End Sub
 #End Region
@@ -540,7 +540,8 @@ Partial Public Class jalvoliaForm
         theLabel.Text = "key U"
     End Sub
 
-    Private Sub MenuItemWWW_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub MenuItemWWW_Click(sender As System.Object, e As System.EventArgs) Handles MenuItemWWW.Click
+        Process.Start(wwwSite)
     End Sub
 
     Private Sub MenuItem5_Click(sender As System.Object, e As System.EventArgs) Handles MenuItemDownloadFreePrograms.Click
@@ -562,7 +563,7 @@ Partial Public Class jalvoliaForm
         runAdvanedEditionDemo()
     End Sub
 
-    Private Sub MenuItemHelp_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub MenuItemHelp_Click(sender As System.Object, e As System.EventArgs) Handles MenuItemHelp.Click
         ' The same help-file launch as PictBoxHelp_Click, with the same handling of any exception.
         Try
             System.Diagnostics.Process.Start(apploc & "\jalvolia.chm")

@@ -210,8 +210,8 @@ Partial Module userRPLCommandsFunctions
         Return 0
     End Function
     ''' <summary>
-    ''' 'name' CRDIR: makes an empty directory of that name in the current directory, with its node
-    ''' in the HOME tree, as the project loader makes the levels of a project's HP directory.
+    ''' 'name' CRDIR: makes an empty directory of that name in the current directory, as the project
+    ''' loader makes the levels of a project's HP directory.
     ''' </summary>
     Public Function userRPLCmdFuncCRDIR() As Integer
         If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
@@ -221,12 +221,6 @@ Partial Module userRPLCommandsFunctions
         Dim dirObj As New userRPL_Directory
         dirObj.myParentDirObj = currDir
         currDir.addItem(gname, dirObj, "")
-        If SetTreeViewHomeDirNode(gHPDirectory) Then
-            Dim dnode As New TreeNode(gname.value)
-            dnode.ImageIndex = 0
-            dnode.SelectedImageIndex = 1
-            jalvoliafrm.treeViewHomeDirectory.SelectedNode.Nodes.Add(dnode)
-        End If
         Return ERR_NONE
     End Function
     Public Function userRPLCmdFuncPGDIR() As Integer

@@ -140,12 +140,17 @@ Partial Module userRPLEmulator
         jalvoliafrm.KeyPreview = True
         ' The window opens in its full view, with the project panel shown.
         gFullView = True
+        ' HALTs start enabled, as the Debug menu's Disable All HALTs item says
+        gHaltEnabled = True
         varTabFont = jalvoliafrm.tabVarDisplay.Font
         ' Default colours, as Restore Default in the preferences sets them
         g49gPlusKeyBoardColor = jalvoliafrm.panelCalc1.BackColor
         backGroundColor = Color.Silver
         backGroundKeyboardColor = g49gPlusKeyBoardColor
+        varEditorColor = Color.Black
         gOnStartHpDirObj = ""
+        ' No web address is known for the program; it points at this machine.
+        wwwSite = "http://localhost/"
         jalvoliaIntrofrm = New jalvoliaintro
         jalvoliaAboutfrm = New jalvoliaintro
         jalvoliaProjectManagerfrm = New ProjectManagerForm

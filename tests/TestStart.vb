@@ -31,7 +31,9 @@ Module TestStart
         {"CASES", "\<< 2 \-> n \<< CASE n 1 == THEN ""one"" END n 2 == THEN ""two"" END ""many"" END \>> \>>"},
         {"DOLOOP", "\<< 0 DO 1 + UNTIL DUP 3 \>= END \>>"},
         {"WHILES", "\<< 0 WHILE DUP 3 < REPEAT 1 + END \>>"},
-        {"STARTS", "\<< 1 1 3 START 2 * NEXT \>>"}
+        {"STARTS", "\<< 1 1 3 START 2 * NEXT \>>"},
+        {"HALTED", "\<< 1 HALT 2 \>>"},
+        {"RELOADME", "\<< 1 \>>"}
     }
 
     Public Sub EnsureStarted()
@@ -80,6 +82,34 @@ Module TestStart
         doEval(Nothing)
         Return StackShown()
     End Function
+
+    ''' <summary>
+    ''' Runs action; the message box it shows is answered with answer, and its caption is returned.
+    ''' </summary>
+    Public Function AnswerDialog(ByVal answer As DialogResult, ByVal action As Action) As String
+        Dim caption As String = Nothing
+        Dim known As Form() = Application.OpenForms.Cast(Of Form)().ToArray()
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                   If Not known.Contains(f) AndAlso f.Modal Then
+                                       t.Stop()
+                                       caption = f.Text
+                                       f.DialogResult = answer
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        action()
+        t.Stop()
+        Return caption
+    End Function
+
+    ''' <summary>Calls one of the main window's own private routines, as its handler does.</summary>
+    Public Sub CallWindow(ByVal routine As String)
+        Dim m = GetType(jalvoliaForm).GetMethod(routine, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        m.Invoke(jalvoliafrm, If(m.GetParameters().Length = 0, Nothing, New Object() {jalvoliafrm, EventArgs.Empty}))
+    End Sub
 
     Public Function StackShown() As String()
         Return jalvoliafrm.ListViewStack.Items.Cast(Of ListViewItem)().

@@ -1,0 +1,113 @@
+''' <summary>
+''' The main window's jobs, run through the routines its menus and buttons call, on the test
+''' project that TestStart adds from a temporary folder.
+''' </summary>
+Public Class WindowJobTests
+
+    <Fact>
+    Public Sub AddWithToolistThenDuplicateAndLiteLimitAreRefused()
+        EnsureStarted()
+        Assert.Equal(1, gNumHp4xdev2Prjs)
+        Assert.Equal("{ HOME TESTPRJ }", gHPDirectories(1).Trim())
+        Dim prj = jalvoliafrm.treeViewHomeDirectory.Nodes(4).Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "TESTPRJ")
+        Assert.Contains(prj.Nodes.Cast(Of TreeNode)(), Function(n) n.Text = "STK")
+        Assert.Equal("Add Project", AnswerDialog(DialogResult.OK, Sub() AddProject(ProjectFile)))
+        Assert.Equal("Add Project", AnswerDialog(DialogResult.OK, Sub() jalvoliaProjectManagerfrm.AddProjectToEmulatorProcessClick()))
+        Assert.Equal(1, gNumHp4xdev2Prjs)
+        Assert.False(gAdvancedVersion)
+    End Sub
+
+    <Fact>
+    Public Sub ReloadReadsTheChangedFileAndRemoveTakesTheProjectOut()
+        EnsureStarted()
+        Dim file = IO.Path.Combine(IO.Path.GetDirectoryName(ProjectFile), "RELOADME")
+        IO.File.WriteAllText(file, "\<< 2 \>>")
+        Try
+            ReloadProjectToEmulator(1)
+            Assert.Equal(New String() {"2"}, EvalVariable("RELOADME"))
+            RemoveProjectFromEmulator(1, False)
+            Assert.Equal(0, gNumHp4xdev2Prjs)
+            Assert.DoesNotContain(jalvoliafrm.treeViewHomeDirectory.Nodes(4).Nodes.Cast(Of TreeNode)(), Function(n) n.Text = "TESTPRJ")
+        Finally
+            IO.File.WriteAllText(file, TestVariables("RELOADME"))
+            If gNumHp4xdev2Prjs = 0 Then AddProject(ProjectFile)
+        End Try
+        Assert.Equal(New String() {"1"}, EvalVariable("RELOADME"))
+    End Sub
+
+    <Fact>
+    Public Sub DebuggerStepsThenContinuesToTheSameResultAsEval()
+        Dim evaluated = EvalVariable("LOOPFOR")
+        clearStack()
+        OpenVariable("LOOPFOR")
+        CallWindow("doDbug")
+        Assert.Equal(DBUG_STATE_ON, dbugState)
+        CallWindow("doStepInto")
+        CallWindow("doStepInto")
+        CallWindow("doStepOver")
+        CallWindow("PictureBoxCont_Click")
+        Assert.Equal(DBUG_STATE_OFF, dbugState)
+        Assert.Equal(evaluated, StackShown())
+    End Sub
+
+    <Fact>
+    Public Sub HaltStopsTheProgramAndKillEndsTheSession()
+        Assert.Equal(New String() {"1"}, EvalVariable("HALTED"))
+        Assert.Equal(DBUG_STATE_ON, dbugState)
+        CallWindow("PictureBoxCont_Click")
+        Assert.Equal(New String() {"2", "1"}, StackShown())
+        EvalVariable("HALTED")
+        CallWindow("PictureBoxKill_Click")
+        Assert.Equal(DBUG_STATE_OFF, dbugState)
+        Assert.Equal(New String() {"1"}, StackShown())
+    End Sub
+
+    <Fact>
+    Public Sub ClearAllFlagsAfterConfirmation()
+        EnsureStarted()
+        gUserRPLFlags(0) = 5UL
+        gSystemRPLFlags(1) = 1UL
+        Assert.Equal("Clear flags", AnswerDialog(DialogResult.Cancel, Sub() CallWindow("PictureBoxClearAllFlags_Click")))
+        Assert.Equal(5UL, gUserRPLFlags(0))
+        AnswerDialog(DialogResult.OK, Sub() CallWindow("PictureBoxClearAllFlags_Click"))
+        Assert.Equal(New ULong() {0, 0, 0, 0}, gUserRPLFlags.Concat(gSystemRPLFlags).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub SettingsSavedAreReadBack()
+        EvalVariable("STRS")
+        gUserRPLFlags(1) = 9UL
+        SaveApplicationInfo()
+        clearStack()
+        gUserRPLFlags(1) = 0UL
+        gNumHp4xdev2Prjs = 0
+        GetApplicationInfo()
+        Assert.Equal(1, gNumHp4xdev2Prjs)
+        Assert.Equal(ProjectFile, gHp4xdev2Prjs(1))
+        Assert.Equal(New String() {"123"}, StackShown())
+        Assert.Equal(9UL, gUserRPLFlags(1))
+    End Sub
+
+    <Fact>
+    Public Sub HaltInsertedAtTheCursorThenRemoved()
+        EnsureStarted()
+        OpenVariable("STK")
+        Dim rt = CType(jalvoliafrm.tabVarDisplay.SelectedTab.Controls(0), RichTextBox)
+        Dim prg = Function() CType(getDirObj(gHPDirectory, False).getItem(0, "STK", ""), userRPL_Program)
+        jalvoliafrm.Activate()
+        rt.Focus()
+        rt.Select(rt.Text.IndexOf("SWAP"), 0)
+        CallWindow("doInsertHalt")
+        Assert.Equal(1, prg().haltCount)
+        Assert.Contains("HALT", prg().allText)
+        Assert.Equal(New String() {"1", "2"}, EvalVariable("STK").Reverse().ToArray())
+        CallWindow("PictureBoxKill_Click")
+        OpenVariable("STK")
+        rt.Focus()
+        rt.Select(rt.Text.IndexOf("HALT"), 4)
+        CallWindow("doRemoveHalt")
+        Assert.Equal(0, prg().haltCount)
+        Assert.Equal(New String() {"2"}, EvalVariable("STK"))
+    End Sub
+
+End Class
