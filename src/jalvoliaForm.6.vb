@@ -147,7 +147,7 @@ Partial Public Class jalvoliaForm
         updateKeyCount()
     End Sub
 
-    Private Sub PictureBoxKeyLeft_Click(sender As System.Object, e As System.EventArgs) Handles PictureBoxKeyLeft.Click
+    Private Sub PictureBoxKeyLeft_Click(sender As System.Object, e As System.EventArgs) Handles PictureBoxKeyLeft.Click, PictureBoxKeyLeft_50g.Click
         keyEntryQueue.Enqueue(81)
         updateKeyCount()
     End Sub
@@ -168,7 +168,7 @@ Partial Public Class jalvoliaForm
         updateKeyCount()
     End Sub
 
-    Private Sub PictureBoxKeyRight_Click(sender As System.Object, e As System.EventArgs) Handles PictureBoxKeyRight.Click
+    Private Sub PictureBoxKeyRight_Click(sender As System.Object, e As System.EventArgs) Handles PictureBoxKeyRight.Click, PictureBoxKeyRight_50g.Click
         keyEntryQueue.Enqueue(91)
         updateKeyCount()
     End Sub
