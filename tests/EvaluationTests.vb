@@ -23,6 +23,7 @@ Public Class EvaluationTests
     <InlineData("DOLOOP", New String() {"3"})>
     <InlineData("WHILES", New String() {"3"})>
     <InlineData("STARTS", New String() {"8"})>
+    <InlineData("GROBVAR", New String() {"Graphic 8 x 2"})>
     Public Sub ProgramLeavesItsStack(ByVal variable As String, ByVal expected As String())
         Assert.Equal(expected, EvalVariable(variable))
     End Sub

@@ -1,0 +1,62 @@
+''' <summary>
+''' The LCD: text glyphs from chargrbs, drawing commands, and the Advanced Edition demo.
+''' </summary>
+Public Class GraphicsTests
+
+    ''' <summary>The LCD cells that are on, as "x,y" with x and y from 0.</summary>
+    Private Function LitCells() As String()
+        Dim lit As New List(Of String)
+        For y = 1 To GRID_Y_CELL
+            For x = 1 To GRID_X_CELL
+                If grob_cells(x, y) <> 0 Then lit.Add((x - 1) & "," & (y - 1))
+            Next
+        Next
+        Return lit.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ToGrobOfTextHasTheGlyphPixels()
+        Assert.Equal(New String() {"Graphic 8 x 5"}, EvalVariable("TEXT"))
+        ' small glyphs A and B, three columns each, one blank column after each
+        Dim rows = {"010" & "0" & "110", "101" & "0" & "101", "111" & "0" & "110", "101" & "0" & "101", "101" & "0" & "110"}
+        Dim expected As New List(Of String)
+        For y = 0 To 4
+            For x = 0 To 6
+                If rows(y)(x) = "1"c Then expected.Add(x & "," & y)
+            Next
+        Next
+        Assert.Equal(expected.ToArray(), LitCells())
+    End Sub
+
+    <Fact>
+    Public Sub LineAndBoxLeaveTheirPixels()
+        EvalVariable("DRAW")
+        Dim expected As New List(Of String)
+        For y = 0 To 5
+            For x = 0 To 10
+                If y = 0 OrElse ((y = 2 OrElse y = 5) AndAlso x >= 2 AndAlso x <= 6) OrElse ((x = 2 OrElse x = 6) AndAlso y >= 2 AndAlso y <= 5) Then expected.Add(x & "," & y)
+            Next
+        Next
+        Assert.Equal(expected.ToArray(), LitCells())
+    End Sub
+
+    <Fact>
+    Public Sub DemoRunsInTheLiteEditionAndLeavesItLite()
+        EnsureStarted()
+        clearStack()
+        gPViewExecuted = False
+        runAdvanedEditionDemo()
+        Assert.True(gPViewExecuted)
+        Assert.True(gAdvancedVersion)
+        ' the demo waits twice; the wait timer resumes it and ends the run
+        Dim until As Date = Date.Now.AddSeconds(15)
+        While gDemoMode AndAlso Date.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Assert.False(gDemoMode)
+        Assert.Equal(0, rpnStack.Count)
+        Assert.False(gAdvancedVersion)
+    End Sub
+
+End Class
