@@ -196,8 +196,20 @@ Partial Module userRPLCommandsFunctions
     Public Function userRPLCmdFuncIM() As Integer
         Return 0
     End Function
+    ''' <summary>
+    ''' "prompt" "text" INPUT: asks for a line, showing the prompt and the text to edit, and leaves
+    ''' what was entered as a string.
+    ''' </summary>
     Public Function userRPLCmdFuncINPUT() As Integer
-        Return 0
+        If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS
+        If getStackElementType(1) <> USER_RPL_STRING_TYPE Or getStackElementType(2) <> USER_RPL_STRING_TYPE Then Return ERR_BADARGTYPE
+        Dim text As userRPL_String = CType(rpnStack.Pop(), userRPL_String)
+        Dim prompt As userRPL_String = CType(rpnStack.Pop(), userRPL_String)
+        Dim entered As String = InputBox(prompt.value, "INPUT", text.value)
+        purgeObject(text)
+        purgeObject(prompt)
+        rpnStack.Push(New userRPL_String(entered, ""))
+        Return ERR_NONE
     End Function
     Public Function userRPLCmdFuncOFF() As Integer
         Dim rs As New userRPL_String("OFF is executed.", "")

@@ -34,6 +34,8 @@ Module TestStart
         {"STARTS", "\<< 1 1 3 START 2 * NEXT \>>"},
         {"HALTED", "\<< 1 HALT 2 \>>"},
         {"RELOADME", "\<< 1 \>>"},
+        {"ASK", "\<< ""Name?"" ""ABC"" INPUT \>>"},
+        {"KEYLOOP", "\<< DO UNTIL KEY END \>>"},
         {"GROBVAR", "GROB 8 2 FF00"},
         {"DRAW", "\<< ERASE { # 0d # 0d } { # 10d # 0d } LINE { # 2d # 2d } { # 6d # 5d } BOX \>>"},
         {"TEXT", "\<< ERASE ""AB"" 1 \->GROB DUP PICT { # 0d # 0d } ROT REPL \>>"}

@@ -110,4 +110,35 @@ Public Class WindowJobTests
         Assert.Equal(New String() {"2"}, EvalVariable("STK"))
     End Sub
 
+    <Fact>
+    Public Sub OnScreenAndPcKeysFeedKEYWhileItWaits()
+        EnsureStarted()
+        jalvoliaPreferencefrm.CheckBoxKeyWait.Checked = True
+        Try
+            Dim presses As New Dictionary(Of String, Action) From {
+                {"11.", Sub() CallWindow("PictureBoxKeyA_Click")},
+                {"12.", Sub() GetType(jalvoliaForm).GetMethod("jalvoliaForm_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(jalvoliafrm, {jalvoliafrm, New KeyEventArgs(Keys.B)})}}
+            For Each keyCode In presses.Keys
+                Dim shown = EvalVariable("KEYLOOP")
+                Assert.True(gIsWaiting)
+                presses(keyCode)()
+                Dim until As Date = Date.Now.AddSeconds(10)
+                While gIsWaiting AndAlso Date.Now < until
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(5)
+                End While
+                Assert.Equal(New String() {keyCode}, StackShown())
+            Next
+        Finally
+            jalvoliaPreferencefrm.CheckBoxKeyWait.Checked = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub InputLeavesTheEnteredText()
+        Dim shown As String() = Nothing
+        Assert.Equal("INPUT", AnswerDialog(DialogResult.OK, Sub() shown = EvalVariable("ASK")))
+        Assert.Equal(New String() {"""ABC"""}, shown)
+    End Sub
+
 End Class
