@@ -235,8 +235,20 @@ Partial Module userRPLCommandsFunctions
         currDir.addItem(gname, dirObj, "")
         Return ERR_NONE
     End Function
+    ''' <summary>
+    ''' 'name' PGDIR: removes the directory of that name from the current directory.
+    ''' </summary>
     Public Function userRPLCmdFuncPGDIR() As Integer
-        Return 0
+        Dim found As Integer
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
+        If getStackElementType(1) <> USER_RPL_GLOBAL_NAME_TYPE Then Return ERR_BADARGTYPE
+        Dim gname As userRPL_GlobalName = CType(rpnStack.Peek(), userRPL_GlobalName)
+        Dim currDir As userRPL_Directory = getDirObj(gHPDirectory, False)
+        currDir.getItem(found, gname.value, "")
+        If found <> USER_RPL_DIRECTORY_TYPE Then Return ERR_BADARGTYPE
+        currDir.removeitem(gname.value, "")
+        purgeObject(rpnStack.Pop())
+        Return ERR_NONE
     End Function
     Public Function userRPLCmdFuncPICT(cmdFuncIndx As Integer) As Integer
         ' Pushes the PICT command object itself, tagged with the index it was dispatched under.

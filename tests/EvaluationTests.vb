@@ -12,7 +12,7 @@ Public Class EvaluationTests
     <InlineData("LISTS", New String() {"3.", "3", "2", "1", "3."})>
     <InlineData("STRS", New String() {"123"})>
     <InlineData("VARS", New String() {"{ HOME TESTPRJ }", "5"})>
-    <InlineData("DIRS", New String() {"{ HOME TESTPRJ }", "{ HOME TESTPRJ SUBD }"})>
+    <InlineData("DIRS", New String() {"'SUBD'", "{ HOME TESTPRJ }", "{ HOME TESTPRJ SUBD }"})>
     <InlineData("FLAGS", New String() {"0", "1"})>
     <InlineData("ERRS", New String() {"# 201h", """Too Few Arguments"""})>
     <InlineData("BIN", New String() {"# FFh"})>

@@ -19,7 +19,7 @@ Module TestStart
         {"LISTS", "\<< 1 2 3 3 \->LIST DUP SIZE SWAP LIST\-> \>>"},
         {"STRS", "\<< 12 \->STR ""3"" + STR\-> \>>"},
         {"VARS", "\<< 5 'X' STO 'X' RCL 'X' PURGE PATH \>>"},
-        {"DIRS", "\<< 'SUBD' CRDIR SUBD PATH UPDIR PATH \>>"},
+        {"DIRS", "\<< 'SUBD' CRDIR SUBD PATH UPDIR PATH 'SUBD' PGDIR SUBD \>>"},
         {"EMPTYADD", "\<< + \>>"},
         {"FLAGS", "\<< 5 SF 5 FS? 5 CF 5 FS? \>>"},
         {"ERRS", "\<< IFERR + THEN ERRM ERRN END \>>"},
