@@ -34,6 +34,7 @@ Module TestStart
         {"STARTS", "\<< 1 1 3 START 2 * NEXT \>>"},
         {"HALTED", "\<< 1 HALT 2 \>>"},
         {"RELOADME", "\<< 1 \>>"},
+        {"MAKEVAR", "\<< 42 'MADE' STO \>>"},
         {"ASK", "\<< ""Name?"" ""ABC"" INPUT \>>"},
         {"KEYLOOP", "\<< DO UNTIL KEY END \>>"},
         {"GROBVAR", "GROB 8 2 FF00"},

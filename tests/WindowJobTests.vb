@@ -141,4 +141,17 @@ Public Class WindowJobTests
         Assert.Equal(New String() {"""ABC"""}, shown)
     End Sub
 
+    <Fact>
+    Public Sub ProgramMadeVariableIsKeptInTheSettingsThenPurged()
+        EvalVariable("MAKEVAR")
+        SaveApplicationInfo()
+        gGeneratedGlobalVarList = New userRPL_Directory
+        GetApplicationInfo()
+        Assert.Equal(1, gGeneratedGlobalVarList.numOfMembers)
+        Assert.Equal("MADE", CType(gGeneratedGlobalVarList.names(0), userRPL_GlobalName).value)
+        Assert.Equal("Purge program generated variables", AnswerDialog(DialogResult.OK, Sub() purgeVariables()))
+        Assert.Equal(0, gGeneratedGlobalVarList.numOfMembers)
+        Assert.Null(getDirObj("{ HOME TESTPRJ }", False).getItem(0, "MADE", ""))
+    End Sub
+
 End Class
