@@ -24,6 +24,7 @@ Public Class EvaluationTests
     <InlineData("WHILES", New String() {"3"})>
     <InlineData("STARTS", New String() {"8"})>
     <InlineData("GROBVAR", New String() {"Graphic 8 x 2"})>
+    <InlineData("TYPES", New String() {"6.", "5.", "2.", "0.", "28."})>
     Public Sub ProgramLeavesItsStack(ByVal variable As String, ByVal expected As String())
         Assert.Equal(expected, EvalVariable(variable))
     End Sub

@@ -37,6 +37,7 @@ Module TestStart
         {"MAKEVAR", "\<< 42 'MADE' STO \>>"},
         {"ASK", "\<< ""Name?"" ""ABC"" INPUT \>>"},
         {"KEYLOOP", "\<< DO UNTIL KEY END \>>"},
+        {"TYPES", "\<< 1 TYPE 1.5 TYPE ""a"" TYPE { } TYPE 'N' TYPE \>>"},
         {"GROBVAR", "GROB 8 2 FF00"},
         {"DRAW", "\<< ERASE { # 0d # 0d } { # 10d # 0d } LINE { # 2d # 2d } { # 6d # 5d } BOX \>>"},
         {"TEXT", "\<< ERASE ""AB"" 1 \->GROB DUP PICT { # 0d # 0d } ROT REPL \>>"}
