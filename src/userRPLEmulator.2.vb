@@ -166,7 +166,6 @@ Partial Module userRPLEmulator
     ''' each sorted for Array.BinarySearch.
     ''' </summary>
     Sub SetUpCommandTable()
-        Dim n As Integer
         builtinCount = 0
         ReDim hp4xcmdlst(148)
         ReDim hp4xcmdtypelst(148)
@@ -320,17 +319,9 @@ Partial Module userRPLEmulator
         AddBuiltin("ZKEYLABELS", 2, AddressOf userRPLCmdFuncZKEYLABELS)
         AddBuiltin("ZKEYLABELSOFF", 2, AddressOf userRPLCmdFuncZKEYLABELSOFF)
         AddBuiltin("ZRANDOMCOLOR", 2, AddressOf userRPLCmdFuncZRANDOMCOLOR)
-        Dim order() As Integer = New Integer(148) {}
-        For n = 0 To 148
-            order(n) = n
-        Next
-        Dim types() As Integer = CType(hp4xcmdtypelst.Clone(), Integer())
-        Dim funcs() As userRPLCmd = CType(cmdFuncs.Clone(), userRPLCmd())
-        Array.Sort(hp4xcmdlst, order)
-        For n = 0 To 148
-            hp4xcmdtypelst(n) = types(order(n))
-            cmdFuncs(n) = funcs(order(n))
-        Next
+        ' The same names sort the types and then the functions into the same order
+        Array.Sort(CType(hp4xcmdlst.Clone(), String()), hp4xcmdtypelst)
+        Array.Sort(hp4xcmdlst, cmdFuncs)
         prgkeywords = New String() {"\<<", "\->", "IF", "IFERR", "CASE", "START", "FOR", "DO", "WHILE"}
         prgkeywords2 = New String() {"THEN", "ELSE", "END", "NEXT", "STEP", "UNTIL", "REPEAT"}
         Array.Sort(prgkeywords)
