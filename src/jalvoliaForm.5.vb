@@ -172,9 +172,10 @@ Partial Public Class jalvoliaForm
 
     Private Sub jalvoliaForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Dim frm As Form = CType(sender, Form)
+        frm.StartPosition = FormStartPosition.Manual
         frm.Location = New Point(ghp4xdev2frmPosX, ghp4xdev2frmPosY)
-        frm.Width = ghp4xdev2frmWidth
-        frm.Height = ghp4xdev2frmHeight
+        frm.Width = Math.Max(ghp4xdev2frmWidth, frm.MinimumSize.Width)
+        frm.Height = Math.Max(ghp4xdev2frmHeight, frm.MinimumSize.Height)
 
         ' The timer is off while tooltips and button states are set up, then restarted with a 100
         ' ms interval.

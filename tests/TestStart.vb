@@ -9,6 +9,7 @@ Module TestStart
     Public ProjectFile As String
     ' evalState, dbugState and the number of projects right after the start, before any project
     Public StateAfterStart As Integer()
+    Public BoundsAfterStart As Drawing.Rectangle
 
     Public ReadOnly TestVariables As New Dictionary(Of String, String) From {
         {"TOOLIST", "{ { HOME TESTPRJ } }"},
@@ -50,6 +51,7 @@ Module TestStart
         jalvoliafrm.Show()
         Application.DoEvents()
         StateAfterStart = New Integer() {evalState, dbugState, gNumHp4xdev2Prjs}
+        BoundsAfterStart = jalvoliafrm.Bounds
         ProjectFile = WriteProject("testprj", TestVariables)
         AddProject(ProjectFile)
     End Sub
