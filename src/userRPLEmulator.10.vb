@@ -349,6 +349,12 @@ Partial Module userRPLEmulator
 
         End If
 
+        ' Mono leaves no node selected when the selected one was removed; HOME is then selected,
+        ' as at start.
+        If reload = False And jalvoliafrm.treeViewHomeDirectory.SelectedNode Is Nothing Then
+            jalvoliafrm.treeViewHomeDirectory.SelectedNode = jalvoliafrm.treeViewHomeDirectory.Nodes(4)
+        End If
+
         jalvoliafrm.StatusBarPanelNumOfProjects.Text = gNumHp4xdev2Prjs.ToString & " Projects"
 
     End Sub
@@ -427,6 +433,9 @@ Partial Module userRPLEmulator
         Dim i As Object
         Dim result As Object
         Dim tmpstr As String
+
+        ' Text with no token at all is no path; userRPL_Tokens needs at least one token.
+        If Trim(hpDirectory) = "" Then Return False
 
         token = New userRPL_Tokens(hpDirectory, Nothing, Nothing, Nothing, False)
         i = 0
@@ -526,6 +535,8 @@ Partial Module userRPLEmulator
         End If
 
         gvarEditorPage = 0
+        ' No directory's variables are shown any more, so Open_Variables must rebuild them.
+        gLastHPDirVarOpen = ""
 
     End Sub
 

@@ -18,15 +18,32 @@ Public Class WindowJobTests
     End Sub
 
     <Fact>
+    Public Sub EmptyOrBlankHPDirectoryAnswerIsRefusedAndAddsNothing()
+        EnsureStarted()
+        For Each answer In {"", "   "}
+            jalvoliaHPDirectoryInputfrm.TextBoxHPDirectory.Text = answer
+            Assert.Equal("Add Project", AnswerDialog(DialogResult.OK, Sub() processHPDirectoryOKClick("")))
+            Assert.Equal(1, gNumHp4xdev2Prjs)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ReloadReadsTheChangedFileAndRemoveTakesTheProjectOut()
         EnsureStarted()
         Dim file = IO.Path.Combine(IO.Path.GetDirectoryName(ProjectFile), "RELOADME")
         IO.File.WriteAllText(file, "\<< 2 \>>")
         Try
+            ' reloaded twice with the project's folder open, its variables are in their tabs again
+            SetTreeViewHomeDirNode("{ HOME TESTPRJ }")
+            GotoTabVar("{ HOME TESTPRJ }", jalvoliafrm.treeViewHomeDirectory.SelectedNode)
+            Dim tabs As Integer = jalvoliafrm.tabVarDisplay.TabPages.Count
             ReloadProjectToEmulator(1)
+            ReloadProjectToEmulator(1)
+            Assert.Equal(tabs, jalvoliafrm.tabVarDisplay.TabPages.Count)
             Assert.Equal(New String() {"2"}, EvalVariable("RELOADME"))
             RemoveProjectFromEmulator(1, False)
             Assert.Equal(0, gNumHp4xdev2Prjs)
+            Assert.Equal("HOME", jalvoliafrm.treeViewHomeDirectory.SelectedNode.FullPath)
             Assert.DoesNotContain(jalvoliafrm.treeViewHomeDirectory.Nodes(4).Nodes.Cast(Of TreeNode)(), Function(n) n.Text = "TESTPRJ")
         Finally
             IO.File.WriteAllText(file, TestVariables("RELOADME"))
