@@ -380,6 +380,7 @@ Partial Public Class jalvoliaForm
             ' Keys queued before the session starts are dropped, so the debugged program does not
             ' read stale input.
             keyEntryQueue.Clear()
+            updateKeyCount()
             jalvoliafrm.panelCalc1.Enabled = True
             ' evalVar prepares the program, and its top frame on progStack is then peeked so the
             ' first token can be highlighted as the next step.

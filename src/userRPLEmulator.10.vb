@@ -645,6 +645,9 @@ Partial Module userRPLEmulator
         insttab.ImageIndex = 0
 
         jalvoliafrm.tabVarDisplay.TabPages.Add(insttab)
+        ' Mono's RichTextBox drops a SelectionColor set before its handle exists, and the HALTs
+        ' are coloured as soon as the text is put in. Reading Handle creates it.
+        Dim textbHandle As IntPtr = textb.Handle
 
         textb.Focus()
 
@@ -788,6 +791,15 @@ Partial Module userRPLEmulator
         ' The HALT menu items are enabled again only when a program containing HALT is shown.
         jalvoliafrm.MenuItemRemoveHALT.Enabled = False
         jalvoliafrm.MenuItemRemoveAllHALTs.Enabled = False
+
+        ' A HALT written in the variable's file counts as an inserted one. It is counted anew each
+        ' time the tab is made, so gTotalHaltCount stays the sum over all programs.
+        If objType = 0 Then
+            var_prog = CType(obj, userRPL_Program)
+            gTotalHaltCount = gTotalHaltCount - var_prog.haltCount
+            var_prog.haltCount = Array.FindAll(var_prog.tokens, Function(t As String) t = "HALT").Length
+            gTotalHaltCount = gTotalHaltCount + var_prog.haltCount
+        End If
 
         ' With nflag True a new tab is made and filled; it is the last one, at gvarEditorPage - 1.
         ' Otherwise the existing tab at 1-based indx is reused.

@@ -487,6 +487,7 @@ updateHaltMenus:
                         object1 = rpnStack.Pop()
                         Dim globVar1 As userRPL_GlobalName = CType(object1, userRPL_GlobalName)
                         globVar1.RemoveTag()
+                        globVar1.referencedInProg = False
                         retVal = evalNameObj(6, object1, False, tokenType, indxInProg)
                     Else
                         retVal = 0

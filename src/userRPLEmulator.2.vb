@@ -463,6 +463,7 @@ Partial Module userRPLEmulator
 
             ' Clears keys queued before the run, so the program starts with no leftover input.
             keyEntryQueue.Clear()
+            updateKeyCount()
             jalvoliafrm.panelCalc1.Enabled = True
 
             Call SetEvalState(2)

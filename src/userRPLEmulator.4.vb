@@ -215,8 +215,9 @@ Partial Module userRPLEmulator
             End If
         Next i
 
-        ' The result goes to newAllText; the token list is left as is.
-        prgObj.newAllText = tmpAllText
+        ' The result goes to newAllText; the token list is left as is. Line breaks are a single
+        ' LF, one character as counted above, which every RichTextBox keeps as one.
+        prgObj.newAllText = tmpAllText.Replace(vbCrLf, vbLf)
 
     End Sub
 

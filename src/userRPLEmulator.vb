@@ -199,7 +199,7 @@ Partial Module userRPLEmulator
      Public gNumSecAccumulated As Integer
      Public gNumSec As Integer
      Public gCONTPressed As Boolean
-     Public gStackDisplayed As Boolean
+     Public gStackDisplayed As Boolean = True
      Public apploc As String
      Public hp4xcmdlst() As String
      Public hp4xcmdtypelst() As Integer

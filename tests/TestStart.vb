@@ -34,6 +34,7 @@ Module TestStart
         {"WHILES", "\<< 0 WHILE DUP 3 < REPEAT 1 + END \>>"},
         {"STARTS", "\<< 1 1 3 START 2 * NEXT \>>"},
         {"HALTED", "\<< 1 HALT 2 \>>"},
+        {"QNAME", "\<< 'STK' \>>"},
         {"RELOADME", "\<< 1 \>>"},
         {"MAKEVAR", "\<< 42 'MADE' STO \>>"},
         {"ASK", "\<< ""Name?"" ""ABC"" INPUT \>>"},

@@ -68,6 +68,46 @@ Public Class WindowJobTests
     End Sub
 
     <Fact>
+    Public Sub StepIntoHighlightsExactlyTheNextTokenOfAMultiLineProgram()
+        EnsureStarted()
+        clearStack()
+        OpenVariable("ADD2")
+        Dim rt = CType(jalvoliafrm.tabVarDisplay.SelectedTab.Controls(0), RichTextBox)
+        CallWindow("doDbug")
+        CallWindow("doStepInto")
+        ' the highlight collapses to the end of the token it colours
+        Dim caret As Integer = rt.SelectionStart
+        Try
+            Assert.Equal("2", rt.Text.Substring(caret - 1, 1))
+            rt.Select(caret - 1, 1)
+            Assert.Equal(hiliteColor, rt.SelectionColor)
+        Finally
+            CallWindow("PictureBoxKill_Click")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HaltWrittenInTheFileCanBeDisabledAndIsThenRunThrough()
+        EnsureStarted()
+        OpenVariable("HALTED")
+        Assert.True(jalvoliafrm.MenuItemDisableAllHALTs.Enabled)
+        CallWindow("MenuItemDisableAllHALTs_Click")
+        Try
+            Assert.Equal(New String() {"2", "1"}, EvalVariable("HALTED"))
+            Assert.Equal(DBUG_STATE_OFF, dbugState)
+        Finally
+            CallWindow("MenuItemDisableAllHALTs_Click")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EvaluateLevelOneRunsTheProgramOfAQuotedName()
+        Assert.Equal(New String() {"'STK'"}, EvalVariable("QNAME"))
+        Assert.Null(AnswerDialog(DialogResult.OK, Sub() CallWindow("PictureBoxEvalTopObject_Click")))
+        Assert.Equal(New String() {"2"}, StackShown())
+    End Sub
+
+    <Fact>
     Public Sub HaltStopsTheProgramAndKillEndsTheSession()
         Assert.Equal(New String() {"1"}, EvalVariable("HALTED"))
         Assert.Equal(DBUG_STATE_ON, dbugState)
