@@ -338,7 +338,7 @@ Partial Friend Module userRPLCommandsFunctions
 
         If condit <> 0 Then                        ' if first integer is not 0 then condition is true, evaluate if
             rpnStack.Push(elseS)
-            eval()
+            Return eval()
         Else
             purgeObject(elseS)
         End If
@@ -359,6 +359,7 @@ Partial Friend Module userRPLCommandsFunctions
         Dim stacklevel1 As Integer
         Dim stacklevel2 As Integer
         Dim stacklevel3 As Integer
+        Dim ret As Integer
 
         If rpnStack.Count < 3 Then Return 513
         stacklevel1 = getStackElementType(1)
@@ -383,15 +384,16 @@ Partial Friend Module userRPLCommandsFunctions
 
         If condit <> 0 Then
             rpnStack.Push(elseS)                     ' if first integer is not 0 then condition is true, evaluate if
-            eval()
+            ret = eval()
             purgeObject(ifS)
         Else
             rpnStack.Push(ifS)
-            eval()
+            ret = eval()
             purgeObject(elseS)
         End If
 
-        Return 0
+        ' The clause's error is the command's error.
+        Return ret
 
     End Function
 
@@ -540,10 +542,10 @@ Partial Friend Module userRPLCommandsFunctions
         If num < 0 Then num = 0
         ' Math.Round(Double, Integer) throws ArgumentOutOfRangeException for digit counts outside
         ' 0..15, so out-of-range counts are clamped. With 20 places, 2.71828 is left unchanged.
-        ' With -1 places it rounds to 3. A midpoint such as 2.5 at 0 places rounds to even, giving
-        ' 2.
+        ' With -1 places it rounds to 3. A midpoint such as 2.5 at 0 places rounds away from zero,
+        ' giving 3, as the calculator does.
         If num > 15 Then num = 15
-        robj2 = New userRPL_Real(Math.Round(val, num))
+        robj2 = New userRPL_Real(Math.Round(val, num, MidpointRounding.AwayFromZero))
         rpnStack.Push(robj2)
 
         Return 0
@@ -584,9 +586,9 @@ Partial Friend Module userRPLCommandsFunctions
             m2 = robj1.value
             purgeObject(robj1)
         End If
-        ' Level 2 MOD level 1. For Doubles the result keeps the sign of the dividend: -7 MOD 3
-        ' gives -1. A zero divisor gives NaN instead of an exception.
-        m1 = m2 Mod m1
+        ' Level 2 MOD level 1, floored as the calculator's MOD: the result has the sign of the
+        ' divisor, so -7 MOD 3 gives 2. A zero divisor gives NaN instead of an exception.
+        m1 = m2 - m1 * Math.Floor(m2 / m1)
         robj2 = New userRPL_Real(m1)
         rpnStack.Push(robj2)
         Return 0

@@ -233,6 +233,14 @@ Partial Module userRPLCommandsFunctions
         Dim dirObj As New userRPL_Directory
         dirObj.myParentDirObj = currDir
         currDir.addItem(gname, dirObj, "")
+        ' getDirObj finds directories through the HOME tree, so the new one gets its node under the
+        ' current directory's, as STO gives a variable its node.
+        Dim selNode As TreeNode = jalvoliafrm.treeViewHomeDirectory.SelectedNode
+        SetTreeViewHomeDirNode(gHPDirectory)
+        Dim dirNode As TreeNode = jalvoliafrm.treeViewHomeDirectory.SelectedNode.Nodes.Add(gname.value)
+        dirNode.ImageIndex = 0
+        dirNode.SelectedImageIndex = 1
+        jalvoliafrm.treeViewHomeDirectory.SelectedNode = selNode
         Return ERR_NONE
     End Function
     ''' <summary>
@@ -247,6 +255,17 @@ Partial Module userRPLCommandsFunctions
         currDir.getItem(found, gname.value, "")
         If found <> USER_RPL_DIRECTORY_TYPE Then Return ERR_BADARGTYPE
         currDir.removeitem(gname.value, "")
+        ' Its node goes too (see CRDIR).
+        Dim selNode As TreeNode = jalvoliafrm.treeViewHomeDirectory.SelectedNode
+        SetTreeViewHomeDirNode(gHPDirectory)
+        For Each dirNode As TreeNode In jalvoliafrm.treeViewHomeDirectory.SelectedNode.Nodes
+            If dirNode.Text = gname.value Then
+                dirNode.Remove()
+                Exit For
+            End If
+        Next
+        ' The node selected before stays selected unless it was the one removed.
+        If selNode.TreeView IsNot Nothing Then jalvoliafrm.treeViewHomeDirectory.SelectedNode = selNode
         purgeObject(rpnStack.Pop())
         Return ERR_NONE
     End Function

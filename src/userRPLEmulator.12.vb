@@ -527,7 +527,13 @@ updateHaltMenus:
                 funObj = CType(object1, userRPL_BuiltinFunction)
                 ' The command name is set before invoking so any error message names it.
                 gERRFuncCmd = hp4xcmdlst(funObj.cmdFuncIndex)
-                retVal = cmdFuncs(funObj.cmdFuncIndex).Invoke()
+                Try
+                    retVal = cmdFuncs(funObj.cmdFuncIndex).Invoke()
+                Catch ex As OverflowException
+                    ' An Integer result beyond its range, such as 100000 100000 *, is reported
+                    ' as a bad argument value.
+                    retVal = 515
+                End Try
                 purgeObject(object1)
             Case "jalvolia.userRPL_BuiltinCommand"
                 cmdObj = CType(object1, userRPL_BuiltinCommand)

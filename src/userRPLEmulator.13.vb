@@ -119,9 +119,6 @@ Partial Module userRPLEmulator
         If prgObj.executeIndx <= prgObj.progInfo.if_ce Then
             If dbugState <> 2 Then    ''StepOut
                 retVal = executeTokens(prgObj, prgObj.progInfo.if_cs, prgObj.progInfo.if_ce)
-                If retVal <> 0 Then
-                    gErrTrapped = True
-                End If
                 ' The global dbugState is tested again after executeTokens, because it can already
                 ' be 2 by then. In that case the remaining work continues in single steps from the
                 ' THEN clause.
@@ -129,6 +126,8 @@ Partial Module userRPLEmulator
                     If retVal = 0 Then
                         Return retVal
                     End If
+                    ' The trapped error is handed up, and gErrTrapped keeps it from being reported.
+                    gErrTrapped = True
                     ' Saves the trapped error number so later step ticks, which arrive with
                     ' executeIndx > if_ce, take the THEN branch without re-running the condition.
                     prgObj.progInfo.if_check_value = retVal
@@ -731,7 +730,7 @@ processWhileLoop:
                     prgObj.executeIndx = prgObj.progInfo.do_ce + 2
                 Else
                     ''If loopCheck is False then we have to process the condition again
-                    If prgObj.executeIndx > prgObj.progInfo.do_ce Then
+                    If prgObj.executeIndx > prgObj.progInfo.do_le Then
                         ' Resetting both indices to 0 makes the next tick highlight the first body
                         ' token and start a new pass.
                         prgObj.executeIndx = 0
@@ -742,8 +741,9 @@ processWhileLoop:
                 Return retVal
             Else
                 ' In run mode the indices are reset so that the next pass runs the body and
-                ' condition from their first tokens.
-                If prgObj.executeIndx > prgObj.progInfo.do_ce Then
+                ' condition from their first tokens. The test is against the body's end, since the
+                ' UNTIL clause may be empty.
+                If prgObj.executeIndx > prgObj.progInfo.do_le Then
                     prgObj.executeIndx = 0
                     prgObj.highliteIndx = 0
                 End If

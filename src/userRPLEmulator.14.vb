@@ -517,9 +517,13 @@ Partial Module userRPLEmulator
                         End If
                     End If
                     If ret <> 0 Then
-                        ' Inside an IFERR block the error is returned without highlighting,
-                        ' leaving it to the IFERR handling.
-                        If prgObj.tokens(0) <> "IFERR" Then
+                        ' Inside an IFERR block, or a structure nested in one, the error is
+                        ' returned without highlighting, leaving it to the IFERR handling.
+                        Dim inIFERR As userRPL_Program = prgObj
+                        Do Until inIFERR Is Nothing OrElse inIFERR.tokens(0) = "IFERR"
+                            inIFERR = inIFERR.parentProgObj
+                        Loop
+                        If inIFERR Is Nothing Then
                             If gErrHighlited = False Then
                                 ' The calculator view hides the project panel, so full view is
                                 ' restored before the failing token is shown.

@@ -25,6 +25,8 @@ Public Class EvaluationTests
     <InlineData("STARTS", New String() {"8"})>
     <InlineData("GROBVAR", New String() {"Graphic 8 x 2"})>
     <InlineData("TYPES", New String() {"6.", "5.", "2.", "0.", "28."})>
+    <InlineData("SUBSTO", New String() {"5", "{ X }"})>
+    <InlineData("MODRND", New String() {"128", "3.", "2."})>
     Public Sub ProgramLeavesItsStack(ByVal variable As String, ByVal expected As String())
         Assert.Equal(expected, EvalVariable(variable))
     End Sub
@@ -35,6 +37,25 @@ Public Class EvaluationTests
         Dim now As Date = Date.Now
         Assert.Equal(now.Month + now.Day / 100 + now.Year / 1000000.0, CDbl(shown(1)), 6)
         Assert.Equal(Math.Floor(now.Hour + now.Minute / 100.0), Math.Floor(CDbl(shown(0))))
+    End Sub
+
+    ''' <summary>
+    ''' Errors caught by IFERR, raised after it, raised in an IFT clause or by an Integer overflow:
+    ''' the run ends ready as any run does, and an uncaught one is reported with its number.
+    ''' </summary>
+    <Theory>
+    <InlineData("IFERRSTART", Nothing, 0UL)>
+    <InlineData("IFERRAFTER", " Error:", 513UL)>
+    <InlineData("IFTERR", " Error:", 513UL)>
+    <InlineData("OVERFLOW", " Error:", 515UL)>
+    Public Sub ErrorEndsTheRunReady(ByVal variable As String, ByVal caption As String, ByVal errn As ULong)
+        EnsureStarted()
+        gERRN.value = 0UL
+        Dim shown As String() = Nothing
+        Dim answered = AnswerDialog(DialogResult.OK, Sub() shown = EvalVariable(variable))
+        Assert.Equal(caption, If(answered Is Nothing, Nothing, answered.Substring(answered.IndexOf(" "c))))
+        Assert.Equal(New Integer() {EVAL_STATE_READY, 0}, New Integer() {evalState, progObjStack.Count})
+        If errn = 0 Then Assert.Equal(New String() {"""caught"""}, shown) Else Assert.Equal(errn, gERRN.value)
     End Sub
 
     <Fact>
