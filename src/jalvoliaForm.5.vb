@@ -466,11 +466,11 @@ Partial Public Class jalvoliaForm
     End Sub
 
     Private Sub MenuItemEvalProgram_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemEvalProgram.Click
-        doEval(Nothing)
+        PictureBoxEval_Click(sender, e)
     End Sub
 
     Private Sub MenuItemStartDebugging_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemStartDebugging.Click
-        doDbug()
+        PictureBoxDBug_Click(sender, e)
     End Sub
 
     Private Sub MenuItemStepInto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemStepInto.Click

@@ -540,12 +540,11 @@ Partial Public Class jalvoliaForm
         theLabel.Text = "key U"
     End Sub
 
-    Private Sub MenuItemWWW_Click(sender As System.Object, e As System.EventArgs) Handles MenuItemWWW.Click
-        Process.Start(wwwSite)
+    Private Sub MenuItemWWW_Click(sender As System.Object, e As System.EventArgs)
     End Sub
 
     Private Sub MenuItem5_Click(sender As System.Object, e As System.EventArgs) Handles MenuItemDownloadFreePrograms.Click
-        Process.Start(wwwSite)
+        openWebAddress(wwwSite)
     End Sub
 
 #Region "FAKE THINGS"
@@ -560,7 +559,8 @@ Partial Public Class jalvoliaForm
     End Sub
 
     Private Sub MenuItemViewAdvancedEditionDemo_Click(sender As System.Object, e As System.EventArgs) Handles MenuItemViewAdvancedEditionDemo.Click
-        runAdvanedEditionDemo()
+        ' Under the same guard as the demo button.
+        PictBoxUCalcDemo1_Click(sender, e)
     End Sub
 
     Private Sub MenuItemHelp_Click(sender As System.Object, e As System.EventArgs) Handles MenuItemHelp.Click
@@ -608,7 +608,7 @@ Partial Public Class jalvoliaForm
     End Sub
 
     Private Sub PictureBoxWWW_Click(sender As System.Object, e As System.EventArgs) Handles PictureBoxWWW.Click
-        Process.Start(wwwSite)
+        openWebAddress(wwwSite)
     End Sub
 #End Region
 End Class

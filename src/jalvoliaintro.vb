@@ -4,7 +4,7 @@ Option Explicit On
 Public Class jalvoliaintro
 
     Private Sub linklblWebSite_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linklblWebSite.LinkClicked
-        System.Diagnostics.Process.Start(userRPLEmulator.wwwSite)
+        userRPLEmulator.openWebAddress(userRPLEmulator.wwwSite)
     End Sub
 
     Private Sub buttonClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonClose.Click

@@ -9,7 +9,7 @@ Public Class jalvoliaregister
 
     Private Sub linklabelRegister1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linklabelRegister1.LinkClicked
 
-        System.Diagnostics.Process.Start("www.paypal.com")
+        userRPLEmulator.openWebAddress("www.paypal.com")
 
     End Sub
 

@@ -445,6 +445,18 @@ Partial Module userRPLEmulator
 
     End Sub
 
+    ''' <summary>
+    ''' Opens a web address in the browser. Where none can be started, it says so and the program
+    ''' goes on, as Help does for a missing help file.
+    ''' </summary>
+    Sub openWebAddress(ByVal address As String)
+        Try
+            Process.Start(address)
+        Catch
+            MessageBox.Show("No web browser could be started to open " & address, "World Wide Web", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
     Sub doEval(ByVal prgObj As Object)
         ' Runs only from the idle state (1) and never while dbugState is 2. Callers that want a
         ' run must set evalState to 1 first.

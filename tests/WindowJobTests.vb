@@ -120,6 +120,23 @@ Public Class WindowJobTests
     End Sub
 
     <Fact>
+    Public Sub DemoMenuItemDuringADebugSessionLeavesTheLiteEdition()
+        EnsureStarted()
+        clearStack()
+        OpenVariable("LOOPFOR")
+        CallWindow("doDbug")
+        CallWindow("MenuItemViewAdvancedEditionDemo_Click")
+        CallWindow("PictureBoxKill_Click")
+        Assert.False(gAdvancedVersion)
+    End Sub
+
+    <Fact>
+    Public Sub WebLinkThatCannotBeOpenedIsReportedAndTheProgramGoesOn()
+        EnsureStarted()
+        Assert.Equal("World Wide Web", AnswerDialog(DialogResult.OK, Sub() CallWindow("PictureBoxWWW_Click")))
+    End Sub
+
+    <Fact>
     Public Sub ClearAllFlagsAfterConfirmation()
         EnsureStarted()
         gUserRPLFlags(0) = 5UL
