@@ -646,7 +646,12 @@ Partial Module userRPLEmulator
 
         jalvoliafrm.tabVarDisplay.TabPages.Add(insttab)
         ' Mono's RichTextBox drops a SelectionColor set before its handle exists, and the HALTs
-        ' are coloured as soon as the text is put in. Reading Handle creates it.
+        ' are coloured as soon as the text is put in. Reading Handle creates the text box's handle,
+        ' after the tab page's where the tab control has one: under Mono a text box made in a page
+        ' that has no handle of its own, or a page made before its tab control, is never painted.
+        If jalvoliafrm.tabVarDisplay.IsHandleCreated Then
+            Dim tabHandle As IntPtr = insttab.Handle
+        End If
         Dim textbHandle As IntPtr = textb.Handle
 
         textb.Focus()

@@ -90,6 +90,11 @@ Public Class WindowJobTests
     Public Sub HaltWrittenInTheFileCanBeDisabledAndIsThenRunThrough()
         EnsureStarted()
         OpenVariable("HALTED")
+        ' pages added to the shown window get their handles before their text boxes' (else Mono paints none)
+        Assert.All(jalvoliafrm.tabVarDisplay.TabPages.Cast(Of TabPage)(), Sub(p) Assert.True(p.IsHandleCreated))
+        Dim rt = CType(jalvoliafrm.tabVarDisplay.SelectedTab.Controls(0), RichTextBox)
+        rt.Select(rt.Text.IndexOf("HALT"), 4)
+        Assert.Equal(haltColor, rt.SelectionColor)
         Assert.True(jalvoliafrm.MenuItemDisableAllHALTs.Enabled)
         CallWindow("MenuItemDisableAllHALTs_Click")
         Try
