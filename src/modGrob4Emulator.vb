@@ -175,8 +175,9 @@ Module modGrob4Emulator
                                 colors(gxstart + myp, gystart + yp) = defColor
                             End If
                         Else
+                            ' A pixel below the bottom edge still uses up its one colour.
                             If grobObj.colorFlag Then
-                                tp += 4
+                                tp += 1
                             End If
                         End If
                     Next
@@ -460,10 +461,10 @@ Module modGrob4Emulator
                                     If CharSize = CHAR_SIZE_MEDIUM Then grob_cells_work(px, py) = char2_cells(xf + mo - 1, yf + no1 - 1)
                                     If CharSize = CHAR_SIZE_LARGE Then grob_cells_work(px, py) = char3_cells(xf + mo - 1, yf + no1 - 1)
                                 End If
-                                ' Touching the last column or row means the text was clipped, so
+                                ' Reaching the last column or row means the text was clipped, so
                                 ' the result is cut to end at the grid edge.
-                                If px = GRID_X_CELL Then overflowX = True
-                                If py = GRID_Y_CELL Then overflowY = True
+                                If px >= GRID_X_CELL Then overflowX = True
+                                If py >= GRID_Y_CELL Then overflowY = True
                             Next
                         Next
                         ' One blank column follows each glyph and is counted in the final width,

@@ -806,9 +806,20 @@ Public Class prog_Info
             Next
         End If
 
+        retObj.case_ds = Me.case_ds
+        retObj.case_de = Me.case_de
+        retObj.case_i = Me.case_i
+        retObj.case_started = Me.case_started
+
         retObj.for_ls = Me.for_ls
         retObj.for_le = Me.for_le
         retObj.for_is_step = Me.for_is_step
+        retObj.for_ibegin = Me.for_ibegin
+        retObj.for_ifinish = Me.for_ifinish
+        retObj.for_i = Me.for_i
+        retObj.for_decrMode = Me.for_decrMode
+        retObj.for_process_step = Me.for_process_step
+        retObj.for_local_counter_global_name = Me.for_local_counter_global_name
 
         retObj.do_ls = Me.do_ls
         retObj.do_le = Me.do_le
@@ -822,6 +833,8 @@ Public Class prog_Info
 
         retObj.if_value_checked = Me.if_value_checked
         retObj.if_check_value = Me.if_check_value
+        retObj.while_value_checked = Me.while_value_checked
+        retObj.while_check_value = Me.while_check_value
 
         dup = retObj
     End Function

@@ -108,6 +108,7 @@ Partial Module userRPLCommandsFunctions
                 eval()
                 dbugState = logerr2
             Else
+                rpnStack.Push(tmpStr)
                 Return ERR_BADARGTYPE
             End If
         Else

@@ -495,6 +495,7 @@ Partial Module userRPLCommandsFunctions
                     rRArray = CType(rObject, userRPL_RealArray)
                     rString2.value &= rRArray.str
             End Select
+            If rString2.tag <> "" Then rString2.str = rString2.tag & ": " & rString2.value Else rString2.str = rString2.value
             rpnStack.Push(rString2)
             purgeObject(rObject)
             Return ERR_NONE
@@ -536,6 +537,7 @@ Partial Module userRPLCommandsFunctions
                     rRArray = CType(rObject, userRPL_RealArray)
                     rString1.value = rRArray.str & rString1.value
             End Select
+            If rString1.tag <> "" Then rString1.str = rString1.tag & ": " & rString1.value Else rString1.str = rString1.value
             rpnStack.Push(rString1)
             purgeObject(rObject)
             Return ERR_NONE

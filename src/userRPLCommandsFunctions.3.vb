@@ -153,7 +153,7 @@ Partial Module userRPLCommandsFunctions
                 If ((evaledName2Obj Is Nothing)) Then
                 Else
                     purgeObject(CType(evaledName2Obj, Object))
-                    localStack(0) = n2tempVar
+                    localStack(1) = n2tempVar
                 End If
 
                 GoTo COMPARE_NOT_EQUAL
@@ -313,17 +313,15 @@ COMPARE_NOT_EQUAL:
         ' argument still on the stack.
         If ((type1 = USER_RPL_INTEGER_TYPE) Or (type1 = USER_RPL_REAL_TYPE)) Then
 
-            Dim val1d As Integer
+            Dim val1d As Double
             If (type1 = USER_RPL_INTEGER_TYPE) Then
                 With CType(localStack(0), userRPL_Integer)
                     val1d = .value
                 End With
             Else
                 With CType(localStack(0), userRPL_Real)
-                    ' CInt rounds to the nearest integer with ties to even. So NOT 0.4 and NOT 0.5
-                    ' give 1, while NOT 1.5 gives 0. A real outside the Integer range raises an
-                    ' overflow exception.
-                    val1d = CInt(.value)
+                    ' Any nonzero value counts as true, as in OR, AND and XOR.
+                    val1d = .value
                 End With
             End If
             ' For a number the result is always the real 1 or 0, never an integer.

@@ -110,6 +110,8 @@ Partial Module userRPLCommandsFunctions
             str1 = tmpStr1.value
             tmpStr2 = rpnStackTmp(1)
             str2 = tmpStr2.value
+        Else
+            GoTo DEFAULT1STMT
         End If
 
         ' Both operands are popped only after every type check has passed. A rejected comparison

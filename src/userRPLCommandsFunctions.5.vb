@@ -105,7 +105,7 @@ Partial Friend Module userRPLCommandsFunctions
             obj2 = dup(obj1)
             purgeObject(rpnStack.Pop())
             purgeObject(rpnStack.Pop())
-            rpnStack.Push(obj1)
+            rpnStack.Push(obj2)
             purgeObject(dupvar1)
             Return 0
         Else
@@ -126,15 +126,16 @@ Partial Friend Module userRPLCommandsFunctions
             indx = iobj1.value
         Else
             Dim robj1 As userRPL_Real = a(level - 1)
-            ' A real index is rejected with 515 when its text has digits after the point: 2.5
-            ' fails and 3 passes. An integral real is then converted to Integer.
-            indx = robj1.value.ToString.IndexOf("."c)
-            If indx <> -1 And indx < robj1.value.ToString.Length - 1 Then
+            ' A real index is rejected with 515 when it has a fraction: 2.5 fails and 3 passes.
+            ' An integral real is then converted to Integer.
+            If robj1.value <> Int(robj1.value) Then
                 err = 515
                 Return -1
             End If
             indx = robj1.value
         End If
+        ' -1 is the failure mark, so an index of -1 is reported as a bad index.
+        If indx = -1 Then err = 515
         Return indx
 
     End Function
@@ -311,7 +312,7 @@ Partial Friend Module userRPLCommandsFunctions
         Dim robj As userRPL_Real
         Dim elseS As Object
         Dim ifS As Object
-        Dim condit As Integer
+        Dim condit As Double
         Dim stacklevel1 As Integer
         Dim stacklevel2 As Integer
 
@@ -329,8 +330,7 @@ Partial Friend Module userRPLCommandsFunctions
             condit = iobj.value
         Else
             robj = ifS
-            ' A real condition is converted to Integer with banker's rounding, so 0.4 and 0.5 both
-            ' become 0 and count as false, while 0.6 counts as true.
+            ' Any nonzero real, 0.4 as well, counts as true.
             condit = robj.value
         End If
         elseS = rpnStack.Pop()
@@ -355,7 +355,7 @@ Partial Friend Module userRPLCommandsFunctions
         Dim robj As userRPL_Real
         Dim elseS As Object
         Dim ifS As Object
-        Dim condit As Integer
+        Dim condit As Double
         Dim stacklevel1 As Integer
         Dim stacklevel2 As Integer
         Dim stacklevel3 As Integer

@@ -27,7 +27,8 @@ Partial Module userRPLCommandsFunctions
         Else
             rl = item
             ' CInt rounds half to even, so a count of 2.5 picks level 2 and 3.5 picks level 4.
-            indx = CInt(rl.value)
+            ' A count past the stack or below zero is held there first, so CInt cannot overflow.
+            indx = CInt(Math.Max(Math.Min(rl.value, rpnStack.Count), 0))
         End If
         ' The count sits at level 1 and is counted in rpnStack.Count, so n may be at most Count -
         ' 1. With three objects under a count of 2, Count is 4 and asArray(2) is taken.
@@ -556,9 +557,8 @@ Partial Module userRPLCommandsFunctions
         ElseIf isNum = 3 Then
             obj = CType(rpnStack.Pop(), Object)
             r = obj
-            ' CLng rounds half to even, and a real outside the Long range throws
-            ' OverflowException.
-            num = CLng(r.value)
+            ' CLng rounds half to even; a real past the Long range gives the largest Long.
+            If r.value >= Long.MaxValue Then num = Long.MaxValue Else num = CLng(r.value)
         Else
             Return 514
         End If

@@ -203,6 +203,11 @@ Partial Module userRPLCommandsFunctions
         End If
         ' Count includes n itself, so n levels must exist below it.
         If rollLevels >= rpnStack.Count Then Return 513 'Too few arguments
+        ' A zero or negative count only drops the count itself and moves nothing.
+        If rollLevels <= 0 Then
+            purgeObject(rpnStack.Pop())
+            Return 0
+        End If
 
         lvlNumber = rpnStack.Count
         purgeObject(rpnStack.Pop())
@@ -246,6 +251,11 @@ Partial Module userRPLCommandsFunctions
             rollLevels = lvl1Real.value
         End If
         If rollLevels >= rpnStack.Count Then Return 513 'Too few arguments
+        ' A zero or negative count only drops the count itself and moves nothing.
+        If rollLevels <= 0 Then
+            purgeObject(rpnStack.Pop())
+            Return 0
+        End If
 
         lvlNumber = rpnStack.Count
         purgeObject(rpnStack.Pop())

@@ -270,11 +270,12 @@ Partial Module userRPLCommandsFunctions
             bOper1 = userRPLEmulator.rpnStack.Pop()
 
             ' For binary results a zero divisor is not an error: the value becomes 0 and 0 is
-            ' returned. The other binary branches follow the same rule.
+            ' returned. The other binary branches follow the same rule, and the quotient is
+            ' truncated: # 7d # 2d / gives # 3d.
             If bOper2.value = 0 Then
                 bOper1.value = 0
             Else
-                bOper1.value /= bOper2.value
+                bOper1.value \= bOper2.value
             End If
 
             bOper1.toStr()
@@ -291,7 +292,7 @@ Partial Module userRPLCommandsFunctions
             If bOper2.value = 0 Then
                 bOper2.value = 0
             Else
-                bOper2.value = iOper1.value / bOper2.value
+                bOper2.value = iOper1.value \ bOper2.value
             End If
 
             bOper2.toStr()
@@ -308,7 +309,7 @@ Partial Module userRPLCommandsFunctions
             If iOper2.value = 0 Then
                 bOper1.value = 0
             Else
-                bOper1.value /= iOper2.value
+                bOper1.value \= iOper2.value
             End If
 
             bOper1.toStr()
@@ -325,7 +326,7 @@ Partial Module userRPLCommandsFunctions
             If bOper2.value = 0 Then
                 bOper2.value = 0
             Else
-                bOper2.value = (CInt(Math.Round(rOper1.value, 0)) / bOper2.value)
+                bOper2.value = (CInt(Math.Round(rOper1.value, 0)) \ bOper2.value)
             End If
 
             bOper2.toStr()
@@ -339,10 +340,10 @@ Partial Module userRPLCommandsFunctions
             rOper2 = userRPLEmulator.rpnStack.Pop()
             bOper1 = userRPLEmulator.rpnStack.Pop()
 
-            If rOper2.value = 0.0 Then
+            If CInt(Math.Round(rOper2.value, 0)) = 0 Then
                 bOper1.value = 0
             Else
-                bOper1.value /= CInt(Math.Round(rOper2.value, 0))
+                bOper1.value \= CInt(Math.Round(rOper2.value, 0))
             End If
 
             bOper1.toStr()

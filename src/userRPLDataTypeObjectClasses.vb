@@ -166,8 +166,9 @@ Public Class userRPL_Integer
         Dim errCode As Integer
         errCode = 0
         Try
-            ' Text that is not numeric or is outside the Integer range throws, and the method
-            ' returns -3 with value and str unchanged.
+            ' Text that is not numeric, is outside the Integer range or has a fraction (25E-1)
+            ' fails, and the method returns -3 with value and str unchanged.
+            If CDbl(valStr) <> Int(CDbl(valStr)) Then Return -3
             value = CInt(valStr)
             str = valStr
             If tag <> "" Then str = tag + ": " + str

@@ -12,7 +12,7 @@ Partial Module userRPLEmulator
         Dim tSBool As Integer
         Dim dBool As userRPL_Real
         Dim ret As Integer
-        Dim curCaseCond As Integer
+        Dim curCaseCond As Double
 
         ' Once past the token after the last clause's END, only the default clause can remain.
         If prgObj.executeIndx <= prgObj.progInfo.case_te_lst(prgObj.progInfo.case_cs_lst.Count - 1) + 1 Then
@@ -69,10 +69,8 @@ Partial Module userRPLEmulator
                             Call purgeObject(iBool)
                         ElseIf tSBool = 3 Then
                             dBool = rpnStack.Pop()
-                            ' CInt rounds half to even, so a real test of 0.5 counts as false and
-                            ' 0.6 or 1.5 as true. A value outside the Integer range throws
-                            ' OverflowException.
-                            curCaseCond = CInt(dBool.value)
+                            ' Any nonzero real, 0.5 as well, counts as true.
+                            curCaseCond = dBool.value
                             Call purgeObject(dBool)
                         Else
                             gERRFuncCmd = "THEN"

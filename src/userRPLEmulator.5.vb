@@ -44,6 +44,7 @@ Partial Module userRPLEmulator
                 If Len(tokens(istart)) <> p1 + 1 Then GoTo ECS
                 tname = Mid(tokens(istart), 2, p1 - 1)
                 istart += 1
+                If istart >= tokens.Length Then GoTo ECS
             Else
                 GoTo ECS
             End If
@@ -262,7 +263,7 @@ Partial Module userRPLEmulator
 
                         ' Running out of tokens before a closing quote leaves obj as Nothing,
                         ' which is a syntax error.
-                        If (isError = False) And (istart + 1 >= totalTokens) Then
+                        If (isError = False) And (istart + 1 >= tokens.Length) Then
                             isError = True
                             Exit Try
                         Else
@@ -482,7 +483,7 @@ Partial Module userRPLEmulator
                     ' True, so nested lists skip this scan.
                     If lflag = False Then
                         ' no tag during loading flag
-                        If (totalTokens - istart) < 2 Then Exit Try
+                        If (tokens.Length - istart) < 2 Then Exit Try
                         pIndex = 0
                         p1 = 0
                         ' Stops at the brace that closes the first "{", which is where the open
@@ -505,7 +506,7 @@ Partial Module userRPLEmulator
                         ' success or fail.
 
                         'if i (stop index) is before last token index then exit.
-                        If pIndex <> p1 Or iflag And i < totalTokens - 1 Then Exit Try
+                        If pIndex <> p1 Or iflag And i < tokens.Length - 1 Then Exit Try
                     End If
 
                     lObj = New userRPL_List(tname)
@@ -548,13 +549,9 @@ Partial Module userRPLEmulator
 
                 Case 5 'array	
                     If aflag = True Then GoTo ECS
-                    ' The smallest array is "[", one number and "]": three tokens, or four with a
-                    ' tag.
-                    If tname = "" Then
-                        If (tokens.Length - istart) < 3 Then Exit Try
-                    Else
-                        If (tokens.Length - istart) < 4 Then Exit Try
-                    End If
+                    ' The smallest array is "[", one number and "]": three tokens from istart, which
+                    ' is already past a tag.
+                    If (tokens.Length - istart) < 3 Then Exit Try
                     If tokens(istart) <> "[" Then Exit Try
                     tokenArrSize = tokens.Length
                     If tname <> "" Then tokenArrSize -= 1

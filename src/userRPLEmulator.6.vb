@@ -64,8 +64,9 @@ Partial Module userRPLEmulator
                             If checkPrgSyntax(tokens, istart, nextedPrgInner) = 0 Then Return 0
                             ' The nested call has already moved istart past the inner construct's
                             ' closing token, so this flag stops the next pass from adding one more
-                            ' and skipping a token.
+                            ' and skipping a token; that pass also finds the end of the tokens.
                             nestedPrgSemi = True
+                            Continue Do
                         ElseIf Array.BinarySearch(prgkeywords2, tokens(istart)) >= 0 Then
                             gPrgCmdType = "\<<"
                             gPrgErrStart = istart
@@ -118,6 +119,7 @@ Partial Module userRPLEmulator
                             If iCnt = 2 Then
                                 If checkPrgSyntax(tokens, istart, nextedPrgInner) = 0 Then Return 0
                                 nestedPrgSemi = True
+                                Continue Do
                             ElseIf tokens(istart) = "\<<" And iCnt = 1 Then
                             Else
                                 gPrgCmdType = "\->"

@@ -105,7 +105,7 @@ Public Class userRPL_List
     ''' typed IsSame is called. Tags are compared only after every member has passed.
     ''' </summary>
     Public Function IsSame(ByVal obj As userRPL_List) As Boolean
-        If (Me.list.Count = 0 And obj.list.Count = 0) Then Return True
+        If (Me.list.Count = 0 And obj.list.Count = 0) Then Return obj.tag = Me.tag
         If Me.list.Count <> obj.list.Count Then Return False
         For q As Integer = 0 To Me.list.Count - 1
             Select Case Me.types.Item(q)

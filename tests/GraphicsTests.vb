@@ -41,6 +41,20 @@ Public Class GraphicsTests
     End Sub
 
     <Fact>
+    Public Sub ClippedColourGrobAndTextKeepToTheGrid()
+        EnsureStarted()
+        ' a coloured 2 x 2 grob whose bottom row falls below the grid: each column keeps its colours
+        Dim g As New userRPL_GROB
+        g.Parse("GROB 2 2 C0C0")
+        g.colors = {0, Drawing.Color.Red.ToArgb(), Drawing.Color.Green.ToArgb(), Drawing.Color.Blue.ToArgb(), Drawing.Color.Yellow.ToArgb()}
+        g.colorFlag = True
+        Display_Grob_From_Str(g, 0, GRID_Y_CELL - 1, grob_cells_work, grob_colors_work, 1, False)
+        Assert.Equal(Drawing.Color.Blue.ToArgb(), grob_colors_work(2, GRID_Y_CELL).ToArgb())
+        ' text whose first glyph's blank column is the grid's last one is cut there
+        Assert.Equal(4, CType(string_to_grob("AB", CHAR_SIZE_SMALL, GRID_X_CELL - 3, 1), userRPL_GROB).width)
+    End Sub
+
+    <Fact>
     Public Sub DemoRunsInTheLiteEditionAndLeavesItLite()
         EnsureStarted()
         clearStack()

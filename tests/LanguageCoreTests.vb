@@ -20,6 +20,31 @@ Public Class LanguageCoreTests
         Assert.Equal("Interrupted", gERRM.value)
     End Sub
 
+    ''' <summary>Reads text as the input of a variable file; Nothing for a syntax error.</summary>
+    Private Function ParsedText(ByVal text As String) As String
+        Dim obj As Object = Nothing
+        If allocUserRPLObject(New userRPL_Tokens(text, Nothing, 0, 0, False).tokens, obj, text, 0, True, False, False, False, False, Nothing) = USER_RPL_INVALID_TYPE Then Return Nothing
+        Return obj.str
+    End Function
+
+    <Fact>
+    Public Sub TaggedInputKeepsItsTagAndATagAloneOrAnExtraTokenIsASyntaxError()
+        EnsureStarted()
+        Assert.Equal(New String() {"T: a b", "T: [ 1 ]", "T: { }", Nothing, Nothing},
+                     {":T: ""a b""", ":T: [ 1 ]", ":T: { }", ":T: { 1 } 2", ":T:"}.Select(AddressOf ParsedText).ToArray())
+    End Sub
+
+    ''' <summary>A program whose last token closes a nested structure still lacks its own end.</summary>
+    <Theory>
+    <InlineData("\<< IF 1 THEN 2 END")>
+    <InlineData("\-> a \<< IF 1 THEN 2 END")>
+    Public Sub UnclosedProgramEndingInANestedStructureIsASyntaxError(ByVal text As String)
+        EnsureStarted()
+        Dim tokens = New userRPL_Tokens(text, Nothing, 0, 0, False).tokens
+        Assert.Equal(0, checkPrgSyntax(tokens, 0, Nothing))
+        Assert.Equal(tokens.Length, gPrgErrStart)
+    End Sub
+
     <Fact>
     Public Sub RealParseRejectsBadText()
         Dim r As New userRPL_Real(7.0)
