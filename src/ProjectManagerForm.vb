@@ -137,8 +137,8 @@ Public Class ProjectManagerForm
         temp1 = shortProjectName.LastIndexOfAny("\/".ToCharArray()) + 2
         shortProjectName = Mid(shortProjectName, temp1, Len(shortProjectName) - temp1 + 1)
         ' The tree node path is saved before the reload so that the same node can be selected
-        ' again afterwards. This needs a node to be selected in treeViewHomeDirectory.
-        command1 = " { " + jalvoliafrm.treeViewHomeDirectory.SelectedNode.FullPath + " } "
+        ' again afterwards; with no node selected, HOME is selected afterwards.
+        command1 = " { " + If(jalvoliafrm.treeViewHomeDirectory.SelectedNode Is Nothing, "HOME", jalvoliafrm.treeViewHomeDirectory.SelectedNode.FullPath) + " } "
 
         If MsgBox("Reload '" + shortProjectName + "'?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Reload Project To Emulator") = MsgBoxResult.Ok Then
             ReloadProjectToEmulator(prjIndex)

@@ -260,9 +260,8 @@ Partial Public Class jalvoliaForm
             SetTreeViewHomeDirNode(gHPDirectory)
             Open_Variables_SelNode() 'this makes sure that if we reload a project, then this (variables) pane is
             'automatically displayed
-            If prjLine < gNumHp4xdev2Prjs Then
-                ' The status bar text is set only when the matched index is below the project
-                ' count, so it is not set when the last project matches.
+            If prjLine <= gNumHp4xdev2Prjs Then
+                ' The status bar text is set only when a project matched.
                 jalvoliafrm.StatusBarPanelCurrentVar.Text = tabC.TabPages(0).Text
             End If
         End If

@@ -215,7 +215,8 @@ Partial Module userRPLEmulator
         indx = UBound(hpDirPathtokens) - 2
         quit = False
 
-        Do Until quit = True
+        ' A root node (HOME or a port) is never walked into or removed.
+        Do Until quit = True OrElse node Is Nothing OrElse node.Parent Is Nothing
             nextnode = node
 
             node = nextnode.Parent
@@ -245,6 +246,8 @@ Partial Module userRPLEmulator
         indx = UBound(hpDirPathtokens) - 1
 
         Do
+            ' A project directly under a root has no parent directory to walk.
+            If thisdirectory Is Nothing Then Exit Do
 
             endindx = thisdirectory.contents.Count
 

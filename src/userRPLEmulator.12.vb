@@ -117,7 +117,7 @@ Partial Module userRPLEmulator
                         'Remove HALT command
                         If (rtText.SelectedText = "HALT") Or (rtText.SelectedText = "HALT ") Then
                             progObj.allText = rtText.Text.Substring(0, rtText.SelectionStart - 1) + _
-                            rtText.Text.Substring(rtText.SelectionStart + 4, rtText.Text.Length - rtText.SelectionStart - 1 - 4)
+                            rtText.Text.Substring(rtText.SelectionStart + 4, rtText.Text.Length - rtText.SelectionStart - 4)
                             progObj.haltCount -= 1
                             gTotalHaltCount -= 1
                             If progObj.haltCount = 0 Then
@@ -185,6 +185,18 @@ Partial Module userRPLEmulator
                         progObj.allText = prevAllText
                         progObj.allTextWithOutHALT = prevAllTextNoHALT
                         progObj.splitTokenString(False)
+                        ' A failed removal gives its HALT back to the counts, icons and menus.
+                        If Not addHalt Then
+                            progObj.haltCount += 1
+                            gTotalHaltCount += 1
+                            If progObj.haltCount = 1 Then
+                                jalvoliafrm.tabVarDisplay.TabPages(namePosition).ImageIndex = currentIndx + 16
+                                tN1.ImageIndex = currentIndx + 16
+                                tN1.SelectedImageIndex = currentIndx + 16
+                                jalvoliafrm.MenuItemRemoveHALT.Enabled = True
+                                jalvoliafrm.MenuItemRemoveAllHALTs.Enabled = True
+                            End If
+                        End If
                         MsgBox("Invalid location for HALT command", MsgBoxStyle.Exclamation, "Insert/Remove HALT Error:")
                     End If
 

@@ -768,10 +768,13 @@ Partial Module userRPLEmulator
 
             'hilite = -1 Keep Hilite Unchanged
             objIndex = tmpProg.highliteIndx0
+            ' The span holds highliteTokenCnt tokens, and at least its first one, so its last token
+            ' is tkCnt past the first.
+            tkCnt = Math.Max(tmpProg.highliteTokenCnt - 1, 0)
             If tmpProg.tokens(objIndex) <> "HALT" Then
                 tabRTB.SelectionStart = tmpProg.tokenPositions(objIndex)
-                tabRTB.SelectionLength = tmpProg.tokenPositions(tmpProg.highliteTokenCnt + objIndex) - _
-                        tmpProg.tokenPositions(objIndex) + tmpProg.tokens(tmpProg.highliteTokenCnt + objIndex).Length
+                tabRTB.SelectionLength = tmpProg.tokenPositions(tkCnt + objIndex) - _
+                        tmpProg.tokenPositions(objIndex) + tmpProg.tokens(tkCnt + objIndex).Length
 
                 tabRTB.SelectionColor = varEditorColor
             End If

@@ -245,7 +245,7 @@ Module userRPLEmulator
     End Sub
 
     Public Sub testException()
-        Dim errall() As String
+        Dim errall() As String = {}
         For Each errMsg As String In errall
             Console.WriteLine(errMsg)
         Next

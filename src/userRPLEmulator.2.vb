@@ -426,6 +426,13 @@ Partial Module userRPLEmulator
         retVal = processVarFromFile(dummyString, cwd & "\demo")
         jalvoliafrm.Cursor = Cursors.Arrow
 
+        ' A demo that cannot be read ends here, and the view switched above is switched back.
+        If retVal <> 0 Then
+            gDemoMode = False
+            processSwitchViews()
+            Exit Sub
+        End If
+
         RPLProgramObj = CType(dummyString, userRPL_Program)
 
         gAdvancedVersion = True

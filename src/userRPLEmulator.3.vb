@@ -86,9 +86,16 @@ Partial Module userRPLEmulator
 
         Call AddProjectToEmulator(fileHPDirFullPath, hpDir, newNodeSel, errStr, False)
 
+        ' A project file that cannot be read was reported and is taken out again.
+        If newNodeSel Is Nothing Then
+            jalvoliaProjectManagerfrm.ListViewHP4XDEV2Projects.Items.RemoveAt(gNumHp4xdev2Prjs - 1)
+            gNumHp4xdev2Prjs = gNumHp4xdev2Prjs - 1
+            Exit Sub
+        End If
+
         newNodeSel.ExpandAll()
 
-        SetTreeViewHomeDirNode(fileHPDirFullPath)
+        SetTreeViewHomeDirNode(hpDir)
 
         ' Counts each project added while not in the advanced version.
         If gAdvancedVersion = False Then gNumPrjsOpenedInLiteVersion = gNumPrjsOpenedInLiteVersion + 1

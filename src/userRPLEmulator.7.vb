@@ -70,6 +70,7 @@ Partial Module userRPLEmulator
             lcounter = 0
             tok = New userRPL_Tokens(program, Nothing, 0, 0, False)
             j = allocUserRPLObject(tok.tokens, lObj, program, lcounter, True, False, False, False, False, Nothing)
+            tok.destroy()
             ' Only a result of type code 8 (binary) is stored. Any other result leaves that flag
             ' word unchanged.
             If (j = 8) Then
@@ -87,6 +88,7 @@ Partial Module userRPLEmulator
             lcounter = 0
             tok = New userRPL_Tokens(program, Nothing, 0, 0, False)
             j = allocUserRPLObject(tok.tokens, lObj, program, lcounter, True, False, False, False, False, Nothing)
+            tok.destroy()
             If (j = 8) Then
                 r = lObj
                 gSystemRPLFlags(i) = r.value
@@ -130,6 +132,8 @@ Partial Module userRPLEmulator
                     End If
                 ElseIf (t = 0) Then
                     str = str.Replace("@", """")
+                ElseIf (t = 1) Then
+                    str = str.Replace("'", """")
                 End If
 
                 lcounter = 0
@@ -253,12 +257,12 @@ Partial Module userRPLEmulator
                     rp = DirectCast(obj, userRPL_Program)
                     Write(1, numOfObjects)
                     ' Write wraps strings in double quotes, so inner quotes are stored as @ and
-                    ' turned back on restore. This replaces the program's own allText, not a copy.
-                    rp.allText = rp.allText.Replace("""", "@")
+                    ' turned back on restore. The program on the stack keeps its own text.
+                    str = rp.allText.Replace("""", "@")
                     If (rp.tag = "") Then
-                        Write(1, rp.allText)
+                        Write(1, str)
                     Else
-                        Write(1, ":" + rp.tag + ": " + rp.allText)
+                        Write(1, ":" + rp.tag + ": " + str)
                     End If
                 ElseIf (tipo = "jalvolia.userRPL_GlobalName") Then
                     numOfObjects = 6

@@ -31,9 +31,8 @@ Partial Module userRPLEmulator
             End If
 
             ' The braces and spaces are stored as part of the string, and they come back unchanged
-            ' in gTreeViewHomeDirSelectedNodeFullPath. With no selected node this throws, and the
-            ' save stops with the error message.
-            Write(1, " { " & jalvoliafrm.treeViewHomeDirectory.SelectedNode.FullPath & " } ")
+            ' in gTreeViewHomeDirSelectedNodeFullPath. With no selected node HOME is stored.
+            Write(1, " { " & If(jalvoliafrm.treeViewHomeDirectory.SelectedNode Is Nothing, "HOME", jalvoliafrm.treeViewHomeDirectory.SelectedNode.FullPath) & " } ")
 
             ' These write their own sections between the tree path and the window bounds.
             ' GetApplicationInfo reads them back at the same point.
@@ -243,7 +242,7 @@ Partial Module userRPLEmulator
             Input(1, ghp4xdev2frmHeight)
 
             Dim fontFamilyName As String
-            Dim fontSize As Integer
+            Dim fontSize As Single
             Dim cval As Byte
             Dim cFace As FontStyle
 

@@ -55,6 +55,21 @@ Public Class GraphicsTests
     End Sub
 
     <Fact>
+    Public Sub MissingDemoIsReportedAndTheEditionStaysLite()
+        EnsureStarted()
+        Dim demo = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "demo")
+        IO.File.Move(demo, demo & ".moved")
+        Try
+            Assert.Equal("Open Variable", AnswerDialog(DialogResult.OK, Sub() runAdvanedEditionDemo()))
+        Finally
+            IO.File.Move(demo & ".moved", demo)
+        End Try
+        Assert.False(gDemoMode)
+        Assert.False(gAdvancedVersion)
+        Assert.True(gFullView)
+    End Sub
+
+    <Fact>
     Public Sub DemoRunsInTheLiteEditionAndLeavesItLite()
         EnsureStarted()
         clearStack()

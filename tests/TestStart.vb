@@ -51,7 +51,9 @@ Module TestStart
         {"TEXT", "\<< ERASE ""AB"" 1 \->GROB DUP PICT { # 0d # 0d } ROT REPL \>>"},
         {"CMDS", "\<< .4 NOT 1.E30 R\->B # 7d # 2d / # 7d .3 / 1 2 3 0 ROLL 0 ROLLD -1 ROLL \>>"},
         {"STRCMDS", "\<< IFERR ""IF"" STR\-> THEN END ""a"" 1 + 2 ""b"" + IFERR 2 { 1 } < THEN ERRN END \>>"},
-        {"CASEFRAC", "\<< CASE .5 THEN 1 END 2 END \>>"}
+        {"CASEFRAC", "\<< CASE .5 THEN 1 END 2 END \>>"},
+        {"HSTR", "\<< ""HALT"" 1 \>>"},
+        {"KEEPS", "\<< 123 { ""a"" } \<< ""b"" \>> \>>"}
     }
 
     Public Sub EnsureStarted()

@@ -18,6 +18,26 @@ Public Class WindowJobTests
     End Sub
 
     <Fact>
+    Public Sub UnreadableProjectFileIsReportedAndNotKept()
+        EnsureStarted()
+        fileHPDirFullPath = IO.Path.Combine(IO.Path.GetTempPath(), "jalvolia-unreadable.hp2")
+        IO.File.WriteAllText(fileHPDirFullPath, "not a project")
+        Assert.Equal("Open Project", AnswerDialog(DialogResult.OK, Sub() processHPDirectoryOKClick("{ HOME BADPRJ }")))
+        Assert.Equal(1, gNumHp4xdev2Prjs)
+        Assert.Equal(1, jalvoliaProjectManagerfrm.ListViewHP4XDEV2Projects.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ProjectUnderAPortIsRemoved()
+        EnsureStarted()
+        fileHPDirFullPath = WriteProject("portprj", New Dictionary(Of String, String) From {{"P1", "\<< 1 \>>"}})
+        processHPDirectoryOKClick("{ 0:IRAM PORTPRJ }")
+        Assert.Equal(2, gNumHp4xdev2Prjs)
+        RemoveProjectFromEmulator(2, False)
+        Assert.Equal(1, gNumHp4xdev2Prjs)
+    End Sub
+
+    <Fact>
     Public Sub EmptyOrBlankHPDirectoryAnswerIsRefusedAndAddsNothing()
         EnsureStarted()
         For Each answer In {"", "   "}
@@ -33,6 +53,13 @@ Public Class WindowJobTests
         Dim file = IO.Path.Combine(IO.Path.GetDirectoryName(ProjectFile), "RELOADME")
         IO.File.WriteAllText(file, "\<< 2 \>>")
         Try
+            ' the manager asks before a reload, also with no node selected in the tree (its list
+            ' keeps a selection under Mono once it has a handle)
+            Dim listHandle = jalvoliaProjectManagerfrm.ListViewHP4XDEV2Projects.Handle
+            jalvoliaProjectManagerfrm.ListViewHP4XDEV2Projects.Items(0).Selected = True
+            jalvoliafrm.treeViewHomeDirectory.SelectedNode = Nothing
+            Dim reload = GetType(ProjectManagerForm).GetMethod("ButtonReloadProject_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Assert.Equal("Reload Project To Emulator", AnswerDialog(DialogResult.Cancel, Sub() reload.Invoke(jalvoliaProjectManagerfrm, {Nothing, EventArgs.Empty})))
             ' reloaded twice with the project's folder open, its variables are in their tabs again
             SetTreeViewHomeDirNode("{ HOME TESTPRJ }")
             GotoTabVar("{ HOME TESTPRJ }", jalvoliafrm.treeViewHomeDirectory.SelectedNode)
@@ -81,6 +108,22 @@ Public Class WindowJobTests
             Assert.Equal("2", rt.Text.Substring(caret - 1, 1))
             rt.Select(caret - 1, 1)
             Assert.Equal(hiliteColor, rt.SelectionColor)
+        Finally
+            CallWindow("PictureBoxKill_Click")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SteppingPastATokenLeavesTheHaltAfterItInItsColour()
+        EnsureStarted()
+        clearStack()
+        OpenVariable("HALTED")
+        Dim rt = CType(jalvoliafrm.tabVarDisplay.SelectedTab.Controls(0), RichTextBox)
+        CallWindow("doDbug")
+        CallWindow("doStepInto")
+        Try
+            rt.Select(rt.Text.IndexOf("HALT"), 4)
+            Assert.Equal(haltColor, rt.SelectionColor)
         Finally
             CallWindow("PictureBoxKill_Click")
         End Try
@@ -154,16 +197,19 @@ Public Class WindowJobTests
 
     <Fact>
     Public Sub SettingsSavedAreReadBack()
-        EvalVariable("STRS")
+        Dim shown = EvalVariable("KEEPS")
         gUserRPLFlags(1) = 9UL
-        SaveApplicationInfo()
+        ' saved with no node selected, as Mono leaves the tree after a removal
+        jalvoliafrm.treeViewHomeDirectory.SelectedNode = Nothing
+        Assert.Null(AnswerDialog(DialogResult.OK, Sub() SaveApplicationInfo()))
+        Assert.Contains("""b""", CType(rpnStack.Peek(), userRPL_Program).allText)
         clearStack()
         gUserRPLFlags(1) = 0UL
         gNumHp4xdev2Prjs = 0
         GetApplicationInfo()
         Assert.Equal(1, gNumHp4xdev2Prjs)
         Assert.Equal(ProjectFile, gHp4xdev2Prjs(1))
-        Assert.Equal(New String() {"123"}, StackShown())
+        Assert.Equal(shown, StackShown())
         Assert.Equal(9UL, gUserRPLFlags(1))
     End Sub
 
@@ -187,6 +233,14 @@ Public Class WindowJobTests
         CallWindow("doRemoveHalt")
         Assert.Equal(0, prg().haltCount)
         Assert.Equal(New String() {"2"}, EvalVariable("STK"))
+        ' a "HALT" inside a string cannot be removed, and the HALT count stays
+        Dim total As Integer = gTotalHaltCount
+        OpenVariable("HSTR")
+        rt = CType(jalvoliafrm.tabVarDisplay.SelectedTab.Controls(0), RichTextBox)
+        rt.Focus()
+        rt.Select(rt.Text.IndexOf("HALT"), 4)
+        Assert.Equal("Insert/Remove HALT Error:", AnswerDialog(DialogResult.OK, Sub() CallWindow("doRemoveHalt")))
+        Assert.Equal(total, gTotalHaltCount)
     End Sub
 
     <Fact>
