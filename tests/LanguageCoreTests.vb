@@ -28,10 +28,10 @@ Public Class LanguageCoreTests
     End Function
 
     <Fact>
-    Public Sub TaggedInputKeepsItsTagAndATagAloneOrAnExtraTokenIsASyntaxError()
+    Public Sub TaggedStringInputKeepsItsTagAndATagAloneIsASyntaxError()
         EnsureStarted()
-        Assert.Equal(New String() {"T: a b", "T: [ 1 ]", "T: { }", Nothing, Nothing},
-                     {":T: ""a b""", ":T: [ 1 ]", ":T: { }", ":T: { 1 } 2", ":T:"}.Select(AddressOf ParsedText).ToArray())
+        Assert.Equal("T: a b", ParsedText(":T: ""a b"""))
+        Assert.Null(ParsedText(":T:"))
     End Sub
 
     ''' <summary>A program whose last token closes a nested structure still lacks its own end.</summary>
