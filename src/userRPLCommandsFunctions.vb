@@ -271,7 +271,8 @@ Partial Module userRPLCommandsFunctions
 
             ' For binary results a zero divisor is not an error: the value becomes 0 and 0 is
             ' returned. The other binary branches follow the same rule, and the quotient is
-            ' truncated: # 7d # 2d / gives # 3d.
+            ' truncated: # 7d # 2d / gives # 3d. Integer and real operands are taken as unsigned
+            ' so that a binary past the Long range still divides.
             If bOper2.value = 0 Then
                 bOper1.value = 0
             Else
@@ -292,7 +293,7 @@ Partial Module userRPLCommandsFunctions
             If bOper2.value = 0 Then
                 bOper2.value = 0
             Else
-                bOper2.value = iOper1.value \ bOper2.value
+                bOper2.value = CULng(iOper1.value) \ bOper2.value
             End If
 
             bOper2.toStr()
@@ -309,7 +310,7 @@ Partial Module userRPLCommandsFunctions
             If iOper2.value = 0 Then
                 bOper1.value = 0
             Else
-                bOper1.value \= iOper2.value
+                bOper1.value \= CULng(iOper2.value)
             End If
 
             bOper1.toStr()
@@ -326,7 +327,7 @@ Partial Module userRPLCommandsFunctions
             If bOper2.value = 0 Then
                 bOper2.value = 0
             Else
-                bOper2.value = (CInt(Math.Round(rOper1.value, 0)) \ bOper2.value)
+                bOper2.value = (CULng(CInt(Math.Round(rOper1.value, 0))) \ bOper2.value)
             End If
 
             bOper2.toStr()
@@ -343,7 +344,7 @@ Partial Module userRPLCommandsFunctions
             If CInt(Math.Round(rOper2.value, 0)) = 0 Then
                 bOper1.value = 0
             Else
-                bOper1.value \= CInt(Math.Round(rOper2.value, 0))
+                bOper1.value \= CULng(CInt(Math.Round(rOper2.value, 0)))
             End If
 
             bOper1.toStr()

@@ -27,7 +27,7 @@ Public Class EvaluationTests
     <InlineData("TYPES", New String() {"6.", "5.", "2.", "0.", "28."})>
     <InlineData("SUBSTO", New String() {"5", "{ X }"})>
     <InlineData("MODRND", New String() {"128", "3.", "2."})>
-    <InlineData("CMDS", New String() {"3", "2", "1", "# 0h", "# 3h", "# 7FFFFFFFFFFFFFFFh", "0."})>
+    <InlineData("CMDS", New String() {"# 7FFFFFFFFFFFFFFFh", "3", "2", "1", "# 0h", "# 3h", "# 7FFFFFFFFFFFFFFFh", "0."})>
     <InlineData("STRCMDS", New String() {"# 202h", "{ 1 }", "2", """2b""", """a1""", """IF"""})>
     <InlineData("CASEFRAC", New String() {"1"})>
     Public Sub ProgramLeavesItsStack(ByVal variable As String, ByVal expected As String())

@@ -49,7 +49,7 @@ Module TestStart
         {"GROBVAR", "GROB 8 2 FF00"},
         {"DRAW", "\<< ERASE { # 0d # 0d } { # 10d # 0d } LINE { # 2d # 2d } { # 6d # 5d } BOX \>>"},
         {"TEXT", "\<< ERASE ""AB"" 1 \->GROB DUP PICT { # 0d # 0d } ROT REPL \>>"},
-        {"CMDS", "\<< .4 NOT 1.E30 R\->B # 7d # 2d / # 7d .3 / 1 2 3 0 ROLL 0 ROLLD -1 ROLL \>>"},
+        {"CMDS", "\<< .4 NOT 1.E30 R\->B # 7d # 2d / # 7d .3 / 1 2 3 0 ROLL 0 ROLLD -1 ROLL # FFFFFFFFFFFFFFFFh 2 / \>>"},
         {"STRCMDS", "\<< IFERR ""IF"" STR\-> THEN END ""a"" 1 + 2 ""b"" + IFERR 2 { 1 } < THEN ERRN END \>>"},
         {"CASEFRAC", "\<< CASE .5 THEN 1 END 2 END \>>"},
         {"HSTR", "\<< ""HALT"" 1 \>>"},
