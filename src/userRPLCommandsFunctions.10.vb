@@ -20,10 +20,10 @@ Partial Module userRPLCommandsFunctions
         ' Stack.ToArray lists the top first, so sArray index i is stack level i + 1. Index 0 is
         ' the count argument.
         sArray = rpnStack.ToArray
-        If objType = 10 Then
+        If objType = USER_RPL_INTEGER_TYPE Then
             objs = sArray.GetValue(0)
             rse = objs.value
-        ElseIf objType = 3 Then
+        ElseIf objType = USER_RPL_REAL_TYPE Then
             objs_r = sArray.GetValue(0)
             rse = objs_r.value
         Else
@@ -72,11 +72,11 @@ Partial Module userRPLCommandsFunctions
 
         ' Type 5 is an array, type 1 a list and type 4 a string. Any other type fails before the
         ' stack is touched.
-        If objType = 5 Then
+        If objType = USER_RPL_REAL_ARRAY_TYPE Then
             Return userRPLCmdFuncARRY_TO()
-        ElseIf objType = 1 Then
+        ElseIf objType = USER_RPL_LIST_TYPE Then
             Return userRPLCmdFuncLIST_TO()
-        ElseIf objType = 4 Then
+        ElseIf objType = USER_RPL_STRING_TYPE Then
             Return userRPLCmdFuncSTR_TO()
         Else
             Return ERR_BADARGTYPE
@@ -91,7 +91,7 @@ Partial Module userRPLCommandsFunctions
         If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
 
         objType = getStackElementType(1)
-        If objType = 4 Then 'It is a string, good for us!
+        If objType = USER_RPL_STRING_TYPE Then 'It is a string, good for us!
             tmpStr = rpnStack.Pop
             ' Wrapping the text in program delimiters makes it tokenize as one program object,
             ' which eval then runs.
@@ -134,7 +134,7 @@ Partial Module userRPLCommandsFunctions
         objType = getStackElementType(1)
         sArray = rpnStack.ToArray
 
-        If objType = 5 Then 'It is an array -> OK
+        If objType = USER_RPL_REAL_ARRAY_TYPE Then 'It is an array -> OK
             arrayObj = sArray.GetValue(0)
             objr = New userRPL_Real(0.0)
 
@@ -171,7 +171,7 @@ Partial Module userRPLCommandsFunctions
         objType = getStackElementType(1)
         sArray = rpnStack.ToArray
 
-        If objType = 1 Then 'It is a list -> OK
+        If objType = USER_RPL_LIST_TYPE Then 'It is a list -> OK
             listObj = sArray.GetValue(0)
             objr = New userRPL_Real(0.0)
 
@@ -212,7 +212,7 @@ Partial Module userRPLCommandsFunctions
         objType = getStackElementType(1)
         sArray = rpnStack.ToArray
 
-        If objType = 10 Then 'It is an integer
+        If objType = USER_RPL_INTEGER_TYPE Then 'It is an integer
             objt = sArray.GetValue(0)
             ' optSig is 0 for negative, 1 for positive and 2 for zero. For zero, setValue is never
             ' called on the result.
@@ -223,7 +223,7 @@ Partial Module userRPLCommandsFunctions
             Else
                 optSig = 2
             End If
-        ElseIf objType = 3 Then 'It is a real number
+        ElseIf objType = USER_RPL_REAL_TYPE Then 'It is a real number
             objr = sArray.GetValue(0)
             If objr.value < 0 Then
                 optSig = 0
@@ -232,7 +232,7 @@ Partial Module userRPLCommandsFunctions
             Else
                 optSig = 2
             End If
-        ElseIf objType = 1 Then
+        ElseIf objType = USER_RPL_LIST_TYPE Then
             listObj = sArray.GetValue(0)
             If listObj.list.Count = 0 Then
                 Return ERR_BADARGTYPE
@@ -259,7 +259,7 @@ Partial Module userRPLCommandsFunctions
                         'Move back items into the stack.
                         userObj = listObj.list(x)
                         objType = listObj.types(x)
-                        If objType = 3 Then
+                        If objType = USER_RPL_REAL_TYPE Then
                             rpnStack.Push(dup(userObj))
                         Else
                             objt = userObj
@@ -277,7 +277,7 @@ Partial Module userRPLCommandsFunctions
                     ' gives {-1 0 1}.
                     For x = 0 To listObj.list.Count - 1
                         objType = listObj.types(x)
-                        If objType = 3 Then
+                        If objType = USER_RPL_REAL_TYPE Then
                             objrn = listObj.list(x)
                             If objrn.value < 0 Then
                                 optSig = 0
@@ -354,7 +354,7 @@ Partial Module userRPLCommandsFunctions
         objType = getStackElementType(1)
 
         ' Only types 7 and 6 are accepted, and evalNameObj resolves them to the stored value.
-        If objType = 7 Or
+        If objType = USER_RPL_LOCAL_NAME_TYPE Or
             objType = 6 Then
             'Let's call a subroutine.
             logerr2 = evalNameObj(objType,
@@ -445,8 +445,8 @@ Partial Module userRPLCommandsFunctions
         objType = getStackElementType(1)
         sArray = rpnStack.ToArray
 
-        If objType <> 7 And
-            objType <> 6 Then
+        If objType <> USER_RPL_LOCAL_NAME_TYPE And
+            objType <> USER_RPL_GLOBAL_NAME_TYPE Then
             'Bad argument
             Return ERR_BADARGTYPE
         Else

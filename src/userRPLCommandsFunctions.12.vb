@@ -9,24 +9,24 @@ Partial Module userRPLCommandsFunctions
         Dim arr As Array = rpnStack.ToArray
 
         'check PURGEable arguments
-        If rpnStack.Count = 0 Then Return 513
+        If rpnStack.Count = 0 Then Return ERR_TOOFEWARGS
 
         objtype = getStackElementType(1)
-        If Not objtype = 1 And Not objtype = 6 Then Return 514
+        If Not objtype = USER_RPL_LIST_TYPE And Not objtype = USER_RPL_GLOBAL_NAME_TYPE Then Return ERR_BADARGTYPE
 
         'check type of argument content in case it is a list
-        If objtype = 1 Then
+        If objtype = USER_RPL_LIST_TYPE Then
             ' ToArray lists the stack top first, so arr(0) is level 1, the list being checked.
             listobj = arr(0)
             For x = 0 To listobj.list.Count - 1
                 If listobj.types(x) <> 6 Then
-                    Return 514
+                    Return ERR_BADARGTYPE
                 End If
             Next
         End If
 
         'purge object requested
-        If objtype = 6 Then
+        If objtype = USER_RPL_GLOBAL_NAME_TYPE Then
             globalobj = rpnStack.Pop
             purgeGlobalVariable(globalobj.value, gHPDirectory)
             ' The name object itself is purged after its variable has been removed from the
@@ -82,7 +82,7 @@ Partial Module userRPLCommandsFunctions
         Dim obj As Object
 
         'check arguments
-        If rpnStack.Count = 0 Then Return 513
+        If rpnStack.Count = 0 Then Return ERR_TOOFEWARGS
 
         'result
         userrpltype = userRPLVarType(getStackElementType(1))
@@ -107,10 +107,10 @@ Partial Module userRPLCommandsFunctions
         Dim objtype As Integer
 
         'check arguments
-        If rpnStack.Count = 0 Then Return 513
+        If rpnStack.Count = 0 Then Return ERR_TOOFEWARGS
 
         objtype = getStackElementType(1)
-        If Not objtype = 6 And Not objtype = 7 Then Return 514
+        If Not objtype = USER_RPL_GLOBAL_NAME_TYPE And Not objtype = USER_RPL_LOCAL_NAME_TYPE Then Return ERR_BADARGTYPE
 
         Dim objc As Object
         Dim objct As userRPL_Real
@@ -124,7 +124,7 @@ Partial Module userRPLCommandsFunctions
 
         ' Local names are looked up among their defining program's local variables, not in the
         ' current directory.
-        If objtype = 7 Then
+        If objtype = USER_RPL_LOCAL_NAME_TYPE Then
             objc = rpnStack.Pop
             localobj = objc
             dirobj = localobj.definedProg.locVars
@@ -178,7 +178,7 @@ Partial Module userRPLCommandsFunctions
         Dim numsec As Integer
 
         'check arguments
-        If rpnStack.Count = 0 Then Return 513
+        If rpnStack.Count = 0 Then Return ERR_TOOFEWARGS
 
         Select Case getStackElementType(1)
             Case 10
@@ -189,7 +189,7 @@ Partial Module userRPLCommandsFunctions
                 ' CInt rounds halves to even, so 2.5 waits 2 seconds and 3.5 waits 4.
                 numsec = CInt(robj.value)
             Case Else
-                Return 514
+                Return ERR_BADARGTYPE
         End Select
 
         gNumSecAccumulated = 0

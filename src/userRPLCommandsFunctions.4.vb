@@ -22,7 +22,7 @@ Partial Module userRPLCommandsFunctions
         Dim tmpStr1, tmpStr2 As userRPL_String
         Dim tmpRslt As userRPL_Real
         If userRPLEmulator.rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         tmpType1 = getStackElementType(1)
         tmpType2 = getStackElementType(2)
@@ -30,7 +30,7 @@ Partial Module userRPLCommandsFunctions
         rpnStackTmp = userRPLEmulator.rpnStack.ToArray
         ' Level 2 holds a name, so it is evaluated first. tmpObj2 keeps a copy of the original
         ' name so it can be put back on any failure.
-        If tmpType2 = 6 Or tmpType2 = 7 Then
+        If tmpType2 = USER_RPL_GLOBAL_NAME_TYPE Or tmpType2 = USER_RPL_LOCAL_NAME_TYPE Then
             tmpObj2 = dup(rpnStackTmp(1))
             rslt = evalNameObj(tmpType2, rpnStackTmp(1), True, tmpObject1, tmpLocalIndx)
             If rslt <> 0 Then
@@ -39,20 +39,20 @@ Partial Module userRPLCommandsFunctions
             End If
             If tmpObject1 Is Nothing Then
                 purgeObject(tmpObj2)
-                Return 514
+                Return ERR_BADARGTYPE
             End If
             ' Only values of types 3, 10, 8 or 4 can be compared. These are the real, integer,
             ' binary and string types used in the branches below.
             If tmpLocalIndx <> 3 And tmpLocalIndx <> 10 And tmpLocalIndx <> 8 And tmpLocalIndx <> 4 Then
                 purgeObject(tmpObject1)
                 rpnStackTmp(1) = tmpObj2
-                Return 514
+                Return ERR_BADARGTYPE
             End If
             tmpType2 = tmpLocalIndx
             rpnStackTmp(1) = tmpObject1
         End If
 
-        If tmpType1 = 6 Or tmpType1 = 7 Then
+        If tmpType1 = USER_RPL_GLOBAL_NAME_TYPE Or tmpType1 = USER_RPL_LOCAL_NAME_TYPE Then
             tmpObj1 = dup(rpnStackTmp(0))
             rslt = evalNameObj(tmpType1, rpnStackTmp(0), True, tmpObject1, tmpLocalIndx)
             If rslt <> 0 Then
@@ -61,51 +61,51 @@ Partial Module userRPLCommandsFunctions
             End If
             If tmpObject1 Is Nothing Then
                 purgeObject(tmpObj1)
-                Return 514
+                Return ERR_BADARGTYPE
             End If
             If tmpLocalIndx <> 3 And tmpLocalIndx <> 10 And tmpLocalIndx <> 8 And tmpLocalIndx <> 4 Then
                 purgeObject(tmpObject1)
                 rpnStackTmp(0) = tmpObj1
-                Return 514
+                Return ERR_BADARGTYPE
             End If
             tmpType1 = tmpLocalIndx
             rpnStackTmp(0) = tmpObject1
         End If
         '
         Dim tmpInt As userRPL_Integer
-        If tmpType1 = 10 Then
+        If tmpType1 = USER_RPL_INTEGER_TYPE Then
             ' Integers and reals can be mixed with each other. Binaries compare only with
             ' binaries, and strings only with strings.
-            If tmpType2 <> 10 And tmpType2 <> 3 Then GoTo DEFAULT1STMT
+            If tmpType2 <> USER_RPL_INTEGER_TYPE And tmpType2 <> USER_RPL_REAL_TYPE Then GoTo DEFAULT1STMT
             tmpInt = rpnStackTmp(0)
             num1 = tmpInt.value
-            If tmpType2 = 10 Then
+            If tmpType2 = USER_RPL_INTEGER_TYPE Then
                 tmpnum2 = rpnStackTmp(1)
                 num2 = tmpnum2.value
             Else
                 tmpnum1 = rpnStackTmp(1)
                 num2 = tmpnum1.value
             End If
-        ElseIf tmpType1 = 3 Then
-            If tmpType2 <> 10 And tmpType2 <> 3 Then GoTo DEFAULT1STMT
+        ElseIf tmpType1 = USER_RPL_REAL_TYPE Then
+            If tmpType2 <> USER_RPL_INTEGER_TYPE And tmpType2 <> USER_RPL_REAL_TYPE Then GoTo DEFAULT1STMT
             tmpnum3 = rpnStackTmp(0)
             num1 = tmpnum3.value
-            If tmpType2 = 10 Then
+            If tmpType2 = USER_RPL_INTEGER_TYPE Then
                 tmpnum2 = rpnStackTmp(1)
                 num2 = tmpnum2.value
             Else
                 tmpnum1 = rpnStackTmp(1)
                 num2 = tmpnum1.value
             End If
-        ElseIf tmpType1 = 8 Then
-            If tmpType2 <> 8 Then GoTo DEFAULT1STMT
+        ElseIf tmpType1 = USER_RPL_BINARY_TYPE Then
+            If tmpType2 <> USER_RPL_BINARY_TYPE Then GoTo DEFAULT1STMT
             tmpnum4 = rpnStackTmp(0)
             num1 = tmpnum4.value
             tmpnum5 = rpnStackTmp(1)
             num2 = tmpnum5.value
 
-        ElseIf tmpType1 = 4 Then
-            If tmpType2 <> 4 Then GoTo DEFAULT1STMT
+        ElseIf tmpType1 = USER_RPL_STRING_TYPE Then
+            If tmpType2 <> USER_RPL_STRING_TYPE Then GoTo DEFAULT1STMT
             tmpStr1 = rpnStackTmp(0)
             str1 = tmpStr1.value
             tmpStr2 = rpnStackTmp(1)
@@ -121,7 +121,7 @@ Partial Module userRPLCommandsFunctions
         tmpRslt = New userRPL_Real(0.0#)
         ' The string branch runs only when level 1 is a string, and the check above guarantees
         ' that level 2 is one too.
-        If tmpType1 <> 4 Then
+        If tmpType1 <> USER_RPL_STRING_TYPE Then
             ' num2 comes from level 2 and num1 from level 1. For example, 3 then 5 with option 1
             ' tests 3 < 5 and pushes 1.
             Select Case compareOption
@@ -186,7 +186,7 @@ DEFAULT1STMT:
             purgeObject(rpnStackTmp(0))
             rpnStackTmp(0) = tmpObj1
         End If
-        Return 514
+        Return ERR_BADARGTYPE
 
     End Function
     ''' <summary>
@@ -200,26 +200,26 @@ DEFAULT1STMT:
         Dim tmpType1 As Integer
 
         If userRPLEmulator.rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         tmpType1 = getStackElementType(1)
-        If tmpType1 = 10 Then
+        If tmpType1 = USER_RPL_INTEGER_TYPE Then
             tmpObject1 = userRPLEmulator.rpnStack.Pop
             tmpInt = tmpObject1
             flagNum = tmpInt.value
-        ElseIf tmpType1 = 3 Then
+        ElseIf tmpType1 = USER_RPL_REAL_TYPE Then
             tmpObject1 = userRPLEmulator.rpnStack.Pop
             tmpNum1 = tmpObject1
             flagNum = tmpNum1.value
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
         ' Zero or an out-of-range number pushes the argument back and returns 515, so a failed
         ' call leaves the stack unchanged.
         If (flagNum > 0 And flagNum <= 128) Or (flagNum < 0 And flagNum >= -128) Then
         Else
             userRPLEmulator.rpnStack.Push(tmpObject1)
-            Return 515
+            Return ERR_BAD_ARGUMENT_VALUE
         End If
         purgeObject(tmpObject1)
         Return 0
@@ -246,10 +246,10 @@ DEFAULT1STMT:
         Dim rslt As Integer
         Dim tmpType As Integer
         If userRPLEmulator.rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         tmpType = getStackElementType(1)
-        If tmpType = 4 Then
+        If tmpType = USER_RPL_STRING_TYPE Then
             askStr = userRPLEmulator.rpnStack.Pop
             tmpStr = askStr.value
             ' An empty string gives code 0 instead of an error.
@@ -262,7 +262,7 @@ DEFAULT1STMT:
             rsltNum = New userRPL_Real(rslt)
             userRPLEmulator.rpnStack.Push(rsltNum)
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
         Return 0
     End Function
@@ -274,10 +274,10 @@ DEFAULT1STMT:
         Dim rsltObj As userRPL_String
         Dim tmpType As Integer
         If userRPLEmulator.rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         tmpType = getStackElementType(1)
-        If tmpType = 10 Then
+        If tmpType = USER_RPL_INTEGER_TYPE Then
             arg1O = userRPLEmulator.rpnStack.Pop
             arg1 = arg1O.value
             purgeObject(arg1O)
@@ -285,7 +285,7 @@ DEFAULT1STMT:
             If arg1 < 0 Or arg1 > 255 Then
                 arg1 = 0
             End If
-        ElseIf tmpType = 3 Then
+        ElseIf tmpType = USER_RPL_REAL_TYPE Then
             arg2O = userRPLEmulator.rpnStack.Pop
             arg1 = arg2O.value
             purgeObject(arg2O)
@@ -293,7 +293,7 @@ DEFAULT1STMT:
                 arg1 = 0
             End If
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
 
         ' Chr maps 128 to 255 through the current ANSI code page.
@@ -314,19 +314,19 @@ DEFAULT1STMT:
         Dim arg1 As Integer
         Dim tmpType As Integer
         If userRPLEmulator.rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         tmpType = getStackElementType(1)
-        If tmpType <> 4 And tmpType <> 8 And tmpType <> 10 And tmpType <> 3 Then
-            Return 514
+        If tmpType <> USER_RPL_STRING_TYPE And tmpType <> USER_RPL_BINARY_TYPE And tmpType <> USER_RPL_INTEGER_TYPE And tmpType <> USER_RPL_REAL_TYPE Then
+            Return ERR_BADARGTYPE
         End If
-        If tmpType = 4 Then
+        If tmpType = USER_RPL_STRING_TYPE Then
             arg1O_Str = userRPLEmulator.rpnStack.Pop
             gERRMUser = arg1O_Str.value
             purgeObject(arg1O_Str)
             gERRFuncCmd = "User-Defined"
             Return 458752
-        ElseIf tmpType = 8 Then
+        ElseIf tmpType = USER_RPL_BINARY_TYPE Then
             arg1O_Bin = userRPLEmulator.rpnStack.Pop
             arg1 = arg1O_Bin.value
             ' Zero is turned into -1 because 0 is the success code. A user error must never look
@@ -335,14 +335,14 @@ DEFAULT1STMT:
             purgeObject(arg1O_Bin)
             gERRFuncCmd = "User-Defined"
             Return arg1
-        ElseIf tmpType = 10 Then
+        ElseIf tmpType = USER_RPL_INTEGER_TYPE Then
             arg1O_Int = userRPLEmulator.rpnStack.Pop
             arg1 = arg1O_Int.value
             If arg1 = 0 Then arg1 = -1
             purgeObject(arg1O_Int)
             gERRFuncCmd = "User-Defined"
             Return arg1
-        ElseIf tmpType = 3 Then
+        ElseIf tmpType = USER_RPL_REAL_TYPE Then
             arg1O_Real = userRPLEmulator.rpnStack.Pop
             arg1 = arg1O_Real.value
             If arg1 = 0 Then arg1 = -1
@@ -362,7 +362,7 @@ DEFAULT1STMT:
     Public Function userRPLCmdFuncDROP() As Integer
         Dim tmpObj As Object
         If userRPLEmulator.rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         tmpObj = userRPLEmulator.rpnStack.Pop
         purgeObject(tmpObj)
@@ -371,7 +371,7 @@ DEFAULT1STMT:
     Public Function userRPLCmdFuncDROP2() As Integer
         Dim tmpObj As Object
         If userRPLEmulator.rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         tmpObj = userRPLEmulator.rpnStack.Pop
         purgeObject(tmpObj)
@@ -385,17 +385,17 @@ DEFAULT1STMT:
         Dim arg1O As userRPL_Integer
         Dim tmpObj As Object
         If userRPLEmulator.rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         arrayObj = userRPLEmulator.rpnStack.ToArray
         If getStackElementType(1) <> 10 Then
-            Return 514
+            Return ERR_BADARGTYPE
         End If
         arg1O = arrayObj(0)
         ' The count at level 1 may not exceed the number of items below it. A zero or negative
         ' count removes only the count itself.
         If arg1O.value > arrayObj.Length - 1 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         arg1O = userRPLEmulator.rpnStack.Pop
         For ctr = 1 To arg1O.value
@@ -408,7 +408,7 @@ DEFAULT1STMT:
     Public Function userRPLCmdFuncDUP() As Integer
         Dim tmpObj, rsltObj As Object
         If userRPLEmulator.rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         tmpObj = userRPLEmulator.rpnStack.Peek
         rsltObj = dup(tmpObj)
@@ -419,7 +419,7 @@ DEFAULT1STMT:
         Dim tmpObj, rsltObj As Object
         Dim arrayObj As Array
         If userRPLEmulator.rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         ' Level 2 is copied and pushed first, then level 1, so the pair keeps its order: a b
         ' becomes a b a b.
@@ -437,7 +437,7 @@ DEFAULT1STMT:
         Dim tmpNum, ctr As Integer
         Dim rslt As Integer
         If userRPLEmulator.rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         ' The snapshot is taken before the count is popped. Index 0 is the count, and indexes 1 to
         ' n are the items to copy.
@@ -448,7 +448,7 @@ DEFAULT1STMT:
             Return rslt
         End If
         If tmpNum > arrayObj.Length - 1 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         purgeObject(userRPLEmulator.rpnStack.Pop())
         ' Pushing from the deepest item up keeps the original order. For example, a b 2 becomes a

@@ -15,7 +15,7 @@ Partial Friend Module userRPLCommandsFunctions
         Dim err As Integer
         Dim indx As Integer
 
-        If rpnStack.Count < 2 Then Return 513
+        If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS
         Dim ntype As Integer = getStackElementType(2)
         ' Stack.ToArray returns items top first, so a(0) is level 1 (the index) and a(1) is level
         ' 2 (the list or array).
@@ -33,7 +33,7 @@ Partial Friend Module userRPLCommandsFunctions
 
         Dim dupvar1 As Object
 
-        If ntype = 6 Or ntype = 7 Then
+        If ntype = USER_RPL_GLOBAL_NAME_TYPE Or ntype = USER_RPL_LOCAL_NAME_TYPE Then
             Dim evalErr As Integer
             dupvar1 = dup(a(1))
 
@@ -45,19 +45,19 @@ Partial Friend Module userRPLCommandsFunctions
 
             If macval1 Is Nothing Then
                 purgeObject(dupvar1)
-                Return 514
+                Return ERR_BADARGTYPE
             End If
             ' errnum holds the type of the recalled value. Only a list (1) or an array (5) is
             ' accepted, and anything else is purged and reported as 514.
             If errnum <> 1 And errnum <> 5 Then
                 purgeObject(macval1)
                 a(1) = dupvar1
-                Return 514
+                Return ERR_BADARGTYPE
             End If
             ntype = errnum
             a(1) = macval1
         End If
-        If ntype = 1 Then
+        If ntype = USER_RPL_LIST_TYPE Then
             'LIST
             If dupvar1 Is Nothing Then
                 dupvar1 = dup(a(1))
@@ -72,7 +72,7 @@ Partial Friend Module userRPLCommandsFunctions
                     purgeObject(macval1)
                     a(1) = dupvar1
                 End If
-                Return 515
+                Return ERR_BAD_ARGUMENT_VALUE
             End If
             Dim indx2 As Integer
             ulist2.getListMember(indx, obj1, indx2)
@@ -85,7 +85,7 @@ Partial Friend Module userRPLCommandsFunctions
             purgeObject(dupvar1)
             Return 0
 
-        ElseIf ntype = 5 Then
+        ElseIf ntype = USER_RPL_REAL_ARRAY_TYPE Then
             'array
             If dupvar1 Is Nothing Then
                 dupvar1 = dup(a(1))
@@ -98,7 +98,7 @@ Partial Friend Module userRPLCommandsFunctions
                     purgeObject(macval1)
                     a(1) = dupvar1
                 End If
-                Return 515
+                Return ERR_BAD_ARGUMENT_VALUE
             End If
             Dim indx2 As Integer
             rlist2.getListMember(indx, obj1, indx2)
@@ -109,7 +109,7 @@ Partial Friend Module userRPLCommandsFunctions
             purgeObject(dupvar1)
             Return 0
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
 
     End Function
@@ -117,11 +117,11 @@ Partial Friend Module userRPLCommandsFunctions
         Dim a As Array = rpnStack.ToArray()
         Dim indx As Integer
         Dim ntype As Integer = getStackElementType(level)
-        If ntype <> 10 And ntype <> 3 Then
-            err = 514
+        If ntype <> USER_RPL_INTEGER_TYPE And ntype <> USER_RPL_REAL_TYPE Then
+            err = ERR_BADARGTYPE
             Return -1
         End If
-        If ntype = 10 Then
+        If ntype = USER_RPL_INTEGER_TYPE Then
             Dim iobj1 As userRPL_Integer = a(level - 1)
             indx = iobj1.value
         Else
@@ -129,13 +129,13 @@ Partial Friend Module userRPLCommandsFunctions
             ' A real index is rejected with 515 when it has a fraction: 2.5 fails and 3 passes.
             ' An integral real is then converted to Integer.
             If robj1.value <> Int(robj1.value) Then
-                err = 515
+                err = ERR_BAD_ARGUMENT_VALUE
                 Return -1
             End If
             indx = robj1.value
         End If
         ' -1 is the failure mark, so an index of -1 is reported as a bad index.
-        If indx = -1 Then err = 515
+        If indx = -1 Then err = ERR_BAD_ARGUMENT_VALUE
         Return indx
 
     End Function
@@ -150,7 +150,7 @@ Partial Friend Module userRPLCommandsFunctions
         Dim err As Integer
         Dim indx As Integer
 
-        If rpnStack.Count < 2 Then Return 513
+        If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS
         Dim ntype As Integer = getStackElementType(2)
         a = rpnStack.ToArray()
         indx = getCmdFuncIndx(1, "GETI", err)
@@ -166,7 +166,7 @@ Partial Friend Module userRPLCommandsFunctions
 
         Dim dupvar1 As Object
 
-        If ntype = 6 Or ntype = 7 Then
+        If ntype = USER_RPL_GLOBAL_NAME_TYPE Or ntype = USER_RPL_LOCAL_NAME_TYPE Then
             Dim evalErr As Integer
             dupvar1 = dup(a(1))
 
@@ -178,17 +178,17 @@ Partial Friend Module userRPLCommandsFunctions
 
             If macval1 Is Nothing Then
                 purgeObject(dupvar1)
-                Return 514
+                Return ERR_BADARGTYPE
             End If
             If errnum <> 1 And errnum <> 5 Then
                 purgeObject(macval1)
                 a(1) = dupvar1
-                Return 514
+                Return ERR_BADARGTYPE
             End If
             ntype = errnum
             a(1) = macval1
         End If
-        If ntype = 1 Then
+        If ntype = USER_RPL_LIST_TYPE Then
             'LIST
             If dupvar1 Is Nothing Then
                 dupvar1 = dup(a(1))
@@ -201,7 +201,7 @@ Partial Friend Module userRPLCommandsFunctions
                     purgeObject(macval1)
                     a(1) = dupvar1
                 End If
-                Return 515
+                Return ERR_BAD_ARGUMENT_VALUE
             End If
             Dim indx2 As Integer
             ulist2.getListMember(indx, obj1, indx2)
@@ -220,7 +220,7 @@ Partial Friend Module userRPLCommandsFunctions
             purgeObject(dupvar1)
             Return 0
 
-        ElseIf ntype = 5 Then
+        ElseIf ntype = USER_RPL_REAL_ARRAY_TYPE Then
             'array
             If dupvar1 Is Nothing Then
                 dupvar1 = dup(a(1))
@@ -233,7 +233,7 @@ Partial Friend Module userRPLCommandsFunctions
                     purgeObject(macval1)
                     a(1) = dupvar1
                 End If
-                Return 515
+                Return ERR_BAD_ARGUMENT_VALUE
             End If
             Dim indx2 As Integer
             rlist2.getListMember(indx, obj2, indx2)
@@ -249,7 +249,7 @@ Partial Friend Module userRPLCommandsFunctions
             purgeObject(dupvar1)
             Return 0
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
 
     End Function
@@ -316,12 +316,12 @@ Partial Friend Module userRPLCommandsFunctions
         Dim stacklevel1 As Integer
         Dim stacklevel2 As Integer
 
-        If rpnStack.Count < 2 Then Return 513
+        If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS
         stacklevel1 = getStackElementType(1)
         stacklevel2 = getStackElementType(2)
         a = rpnStack.ToArray()
 
-        If stacklevel2 <> 10 And stacklevel2 <> 3 Then Return 514
+        If stacklevel2 <> 10 And stacklevel2 <> 3 Then Return ERR_BADARGTYPE
 
         elseS = a(0)
         ifS = a(1)
@@ -361,12 +361,12 @@ Partial Friend Module userRPLCommandsFunctions
         Dim stacklevel3 As Integer
         Dim ret As Integer
 
-        If rpnStack.Count < 3 Then Return 513
+        If rpnStack.Count < 3 Then Return ERR_TOOFEWARGS
         stacklevel1 = getStackElementType(1)
         stacklevel2 = getStackElementType(2)
         stacklevel3 = getStackElementType(3)
         a = rpnStack.ToArray()
-        If stacklevel3 <> 10 And stacklevel3 <> 3 Then Return 514
+        If stacklevel3 <> 10 And stacklevel3 <> 3 Then Return ERR_BADARGTYPE
 
         ifS = a(2)
         If stacklevel3 = 10 Then
@@ -471,13 +471,13 @@ Partial Friend Module userRPLCommandsFunctions
         Dim val1 As Double
         Dim val2 As Double
 
-        If rpnStack.Count < 2 Then Return 513
+        If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS
         zzR1 = getStackElementType(1)
         zzI1 = getStackElementType(2)
         ' And binds tighter than Or, so this reads as "level 1 is not a number, or level 2 is not
         ' a number", where 10 is an integer and 3 is a real.
         If zzR1 <> 10 And zzR1 <> 3 Or zzI1 <> 10 And zzI1 <> 3 Then
-            Return 514
+            Return ERR_BADARGTYPE
         End If
         If zzR1 = 10 Then
             z1 = rpnStack.Pop()
@@ -515,11 +515,11 @@ Partial Friend Module userRPLCommandsFunctions
         Dim num As Integer
         Dim val As Double
 
-        If rpnStack.Count < 2 Then Return 513
+        If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS
         z1 = getStackElementType(1)
         z2 = getStackElementType(2)
         If z1 <> 10 And z1 <> 3 Or z2 <> 10 And z2 <> 3 Then
-            Return 514
+            Return ERR_BADARGTYPE
         End If
         If z1 = 10 Then
             iobj = rpnStack.Pop()
@@ -562,11 +562,11 @@ Partial Friend Module userRPLCommandsFunctions
         Dim m1 As Double
         Dim m2 As Double
 
-        If rpnStack.Count < 2 Then Return 513
+        If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS
         z1 = getStackElementType(1)
         z2 = getStackElementType(2)
         If z1 <> 10 And z1 <> 3 Or z2 <> 10 And z2 <> 3 Then
-            Return 514
+            Return ERR_BADARGTYPE
         End If
         If z1 = 10 Then
             iobj = rpnStack.Pop()
@@ -606,10 +606,10 @@ Partial Friend Module userRPLCommandsFunctions
         Dim zI As Integer
         Dim zD As Double
 
-        If rpnStack.Count = 0 Then Return 513
+        If rpnStack.Count = 0 Then Return ERR_TOOFEWARGS
         z1 = getStackElementType(1)
         If z1 <> 10 And z1 <> 3 Then
-            Return 514
+            Return ERR_BADARGTYPE
         End If
 
         ' Unlike MIN, the integer type is kept: an integer gives an integer and a real gives a

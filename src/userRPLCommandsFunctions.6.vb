@@ -9,19 +9,19 @@ Partial Module userRPLCommandsFunctions
         Dim rl As userRPL_Real
 
         If rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         Dim elType As Integer = getStackElementType(1)
         Dim asArray() As Object = rpnStack.ToArray
         Dim item As Object = asArray(0)
 
-        If elType <> 10 Then
-            If elType <> 3 Then
-                Return 514   'BAD ARG TYPE
+        If elType <> USER_RPL_INTEGER_TYPE Then
+            If elType <> USER_RPL_REAL_TYPE Then
+                Return ERR_BADARGTYPE
             End If
         End If
 
-        If elType = 10 Then
+        If elType = USER_RPL_INTEGER_TYPE Then
             itm = item
             indx = itm.value
         Else
@@ -33,7 +33,7 @@ Partial Module userRPLCommandsFunctions
         ' The count sits at level 1 and is counted in rpnStack.Count, so n may be at most Count -
         ' 1. With three objects under a count of 2, Count is 4 and asArray(2) is taken.
         If indx >= rpnStack.Count Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         ' A zero or negative count only drops the count itself and copies nothing.
@@ -58,17 +58,17 @@ Partial Module userRPLCommandsFunctions
 
     Public Function userRPLCmdFuncRDZ() As Integer
         If rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         Dim elType As Integer = getStackElementType(1)
-        If elType <> 10 And elType <> 3 Then Return 514 'BAD ARG TYPE
+        If elType <> USER_RPL_INTEGER_TYPE And elType <> USER_RPL_REAL_TYPE Then Return ERR_BADARGTYPE
         Dim dbl As Double
-        If elType = 10 Then 'bint
+        If elType = USER_RPL_INTEGER_TYPE Then 'bint
             Dim bint As userRPL_Integer = rpnStack.Pop()
             dbl = bint.value
             Call purgeObject(bint)
         End If
-        If elType = 3 Then 'real
+        If elType = USER_RPL_REAL_TYPE Then
             Dim dblr As userRPL_Real = rpnStack.Pop()
             dbl = dblr.value
             Call purgeObject(dblr)
@@ -81,10 +81,10 @@ Partial Module userRPLCommandsFunctions
     Public Function userRPLCmdFuncRCLALARM() As Integer
         Dim rl As userRPL_List
         If rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         Dim elType As Integer = getStackElementType(1)
-        If elType <> 3 And elType <> 10 Then Return 514 'BAD ARG TYPE
+        If elType <> USER_RPL_REAL_TYPE And elType <> USER_RPL_INTEGER_TYPE Then Return ERR_BADARGTYPE
         ' Any real or binary integer argument is dropped and replaced by an empty list.
         purgeObject(rpnStack.Pop())
         rl = New userRPL_List("")
@@ -100,14 +100,14 @@ Partial Module userRPLCommandsFunctions
         Dim itm As userRPL_Integer
         Dim rlr As userRPL_Real
         If rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         Dim elType As Integer = getStackElementType(1)
         Dim asArray() As Object = rpnStack.ToArray
         Select Case elType
             Case 1, 3, 10
             Case Else
-                Return 514
+                Return ERR_BADARGTYPE
         End Select
 
         Dim item As Object
@@ -116,13 +116,13 @@ Partial Module userRPLCommandsFunctions
                 item = asArray(0)
                 ll = item
                 ' The list form must hold exactly a real date and a real time.
-                If ll.list.Count <> 2 Then Return 515
+                If ll.list.Count <> 2 Then Return ERR_BAD_ARGUMENT_VALUE
                 Call ll.getListMember(1, item, isNum)
-                If isNum <> 3 Then Return 514
+                If isNum <> 3 Then Return ERR_BADARGTYPE
                 rlr = item
-                If checkDateValidity(rlr.value, 0, 0, 0) <> 0 Then Return 3329
+                If checkDateValidity(rlr.value, 0, 0, 0) <> 0 Then Return ERR_DT
                 Call ll.getListMember(2, item, isNum)
-                If isNum <> 3 Then Return 514
+                If isNum <> 3 Then Return ERR_BADARGTYPE
                 rlr = item
                 val2 = rlr.value
                 If checkTimeValidity(val2) <> 0 Then Return 3330
@@ -132,14 +132,14 @@ Partial Module userRPLCommandsFunctions
                 ' A real date of 0 is accepted without a date check.
                 If rlr.value <> 0D Then
                     If checkDateValidity(rlr.value, 0, 0, 0) <> 0 Then
-                        Return 3329
+                        Return ERR_DT
                     End If
                 End If
             Case 10
                 item = asArray(0)
                 itm = item
                 ' A binary integer is accepted only when it is zero.
-                If itm.value <> 0 Then Return 3329
+                If itm.value <> 0 Then Return ERR_DT
         End Select
 
         ' Every accepted argument ends in a result of real 0.
@@ -158,31 +158,31 @@ Partial Module userRPLCommandsFunctions
         Dim itm As userRPL_Integer
         Dim rlr As userRPL_Real
         If rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         Dim elType As Integer = getStackElementType(1)
         Dim asArray() As Object = rpnStack.ToArray
-        If elType <> 1 Then Return 514 'BAD ARG TYPE
+        If elType <> USER_RPL_LIST_TYPE Then Return ERR_BADARGTYPE
         Dim item As Object = asArray(0)
         ll = item
         ' Two to four items are allowed. Items 1 and 2 must be a real date and time, item 3 is not
         ' checked, and item 4 must be a real or a binary integer when present.
-        If ll.list.Count < 2 Or ll.list.Count > 4 Then Return 515
+        If ll.list.Count < 2 Or ll.list.Count > 4 Then Return ERR_BAD_ARGUMENT_VALUE
 
         Call ll.getListMember(1, item, isNum)
-        If isNum <> 3 Then Return 514
+        If isNum <> 3 Then Return ERR_BADARGTYPE
         rlr = item
-        If checkDateValidity(rlr.value, 0, 0, 0) <> 0 Then Return 3329
+        If checkDateValidity(rlr.value, 0, 0, 0) <> 0 Then Return ERR_DT
 
         Call ll.getListMember(2, item, isNum)
-        If isNum <> 3 Then Return 514
+        If isNum <> 3 Then Return ERR_BADARGTYPE
         rlr = item
         val2 = rlr.value
         If checkTimeValidity(val2) <> 0 Then Return 3330
 
         If ll.list.Count = 4 Then 'msg
             Call ll.getListMember(4, item, isNum)
-            If isNum <> 3 And isNum <> 10 Then Return 514
+            If isNum <> 3 And isNum <> 10 Then Return ERR_BADARGTYPE
         End If
 
         Call purgeObject(rpnStack.Pop())
@@ -286,7 +286,7 @@ Partial Module userRPLCommandsFunctions
         Dim tmp As Integer
 
         If userRPLEmulator.rpnStack.Count < 3 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         Dim elType As Integer = getStackElementType(3)
@@ -306,7 +306,7 @@ Partial Module userRPLCommandsFunctions
         ' A global or local name is replaced by the object it is bound to. rpnBinding holds a dup
         ' of the name so that slot 2 of the snapshot can be restored when the bound object turns
         ' out to be the wrong type.
-        If elType = 6 Or elType = 7 Then
+        If elType = USER_RPL_GLOBAL_NAME_TYPE Or elType = USER_RPL_LOCAL_NAME_TYPE Then
             rpnBinding = CType(dup(rpnStack(2)), Object)
             Dim nameAdr As Object = rpnStack(2)
             Dim nameType As Integer
@@ -318,13 +318,13 @@ Partial Module userRPLCommandsFunctions
             Else
                 If xObj Is Nothing Then
                     Call purgeObject(rpnBinding)
-                    Return 514
+                    Return ERR_BADARGTYPE
                 Else
                     ' Only a list (1) or a real array (5) may be stored into through a name.
-                    If nameType <> 1 And nameType <> 5 Then
+                    If nameType <> USER_RPL_LIST_TYPE And nameType <> USER_RPL_REAL_ARRAY_TYPE Then
                         Call purgeObject(xObj)
                         rpnStack(2) = rpnBinding
-                        Return 514
+                        Return ERR_BADARGTYPE
                     End If
                     elType = nameType
                     rpnStack(2) = xObj
@@ -332,7 +332,7 @@ Partial Module userRPLCommandsFunctions
             End If
         End If
         'common code for type 1 and type 5
-        If elType = 1 Then 'list
+        If elType = USER_RPL_LIST_TYPE Then 'list
             If rpnBinding Is Nothing Then rpnBinding = CType(dup(rpnStack(2)), Object)
             Dim ll As userRPL_List = CType(dup(rpnStack(2)), userRPL_List)
             ' The index is 1-based and must lie in 1..Count. For a three-item list, 0 and 4 both
@@ -345,7 +345,7 @@ Partial Module userRPLCommandsFunctions
                     Call purgeObject(ll)
                     rpnStack(2) = rpnBinding
                 End If
-                Return 515
+                Return ERR_BAD_ARGUMENT_VALUE
             Else
                 Dim item1 As Object
                 Dim itemType As Integer
@@ -362,7 +362,7 @@ Partial Module userRPLCommandsFunctions
                 Call purgeObject(rpnBinding)
                 Return 0
             End If
-        ElseIf elType = 5 Then 'array
+        ElseIf elType = USER_RPL_REAL_ARRAY_TYPE Then 'array
             If rpnBinding Is Nothing Then rpnBinding = CType(dup(rpnStack(2)), Object)
             Dim rla As userRPL_RealArray = CType(dup(rpnStack(2)), userRPL_RealArray)
             If cmdId > rla.list.Count Or cmdId <= 0 Then
@@ -373,16 +373,16 @@ Partial Module userRPLCommandsFunctions
                     Call purgeObject(rla)
                     rpnStack(2) = rpnBinding
                 End If
-                Return 515
+                Return ERR_BAD_ARGUMENT_VALUE
             Else
                 elType = getStackElementType(1)
                 ' A real array takes only a binary integer or a real as its new element.
-                If elType <> 10 And elType <> 3 Then 'BAD ARG TYPE
+                If elType <> USER_RPL_INTEGER_TYPE And elType <> USER_RPL_REAL_TYPE Then 'BAD ARG TYPE
                     If xObj Is Nothing Then
                     Else
                         Call purgeObject(xObj)
                     End If
-                    Return 514
+                    Return ERR_BADARGTYPE
                 Else
                     Dim item1 As Object
                     Dim itemType As Integer
@@ -398,7 +398,7 @@ Partial Module userRPLCommandsFunctions
                 End If
             End If
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
     End Function
     Public Function userRPLCmdFuncPUTI() As Integer
@@ -410,7 +410,7 @@ Partial Module userRPLCommandsFunctions
         Dim rlr As userRPL_Real
 
         If userRPLEmulator.rpnStack.Count < 3 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         Dim elType As Integer = getStackElementType(3)
@@ -423,7 +423,7 @@ Partial Module userRPLCommandsFunctions
         If cmdId = -1 Then
             Return tmp
         End If
-        If elType = 6 Or elType = 7 Then
+        If elType = USER_RPL_GLOBAL_NAME_TYPE Or elType = USER_RPL_LOCAL_NAME_TYPE Then
             rpnBinding = CType(dup(rpnStack(2)), Object)
             Dim nameAdr As Object = rpnStack(2)
             Dim nameType As Integer
@@ -435,12 +435,12 @@ Partial Module userRPLCommandsFunctions
             Else
                 If xObj Is Nothing Then
                     Call purgeObject(rpnBinding)
-                    Return 514
+                    Return ERR_BADARGTYPE
                 Else
-                    If nameType <> 1 And nameType <> 5 Then
+                    If nameType <> USER_RPL_LIST_TYPE And nameType <> USER_RPL_REAL_ARRAY_TYPE Then
                         Call purgeObject(xObj)
                         rpnStack(2) = rpnBinding
-                        Return 514
+                        Return ERR_BADARGTYPE
                     End If
                     elType = nameType
                     rpnStack(2) = xObj
@@ -448,7 +448,7 @@ Partial Module userRPLCommandsFunctions
             End If
         End If
         'common code for type 1 and type 5
-        If elType = 1 Then
+        If elType = USER_RPL_LIST_TYPE Then
             If rpnBinding Is Nothing Then rpnBinding = CType(dup(rpnStack(2)), Object)
             Dim ll As userRPL_List = CType(dup(rpnStack(2)), userRPL_List)
             If cmdId > ll.list.Count Or cmdId <= 0 Then
@@ -459,7 +459,7 @@ Partial Module userRPLCommandsFunctions
                     Call purgeObject(ll)
                     rpnStack(2) = rpnBinding
                 End If
-                Return 515
+                Return ERR_BAD_ARGUMENT_VALUE
             Else
                 Dim item1 As Object
                 Dim itemType As Integer
@@ -479,7 +479,7 @@ Partial Module userRPLCommandsFunctions
                 Call purgeObject(rpnBinding)
                 Return 0
             End If
-        ElseIf elType = 5 Then
+        ElseIf elType = USER_RPL_REAL_ARRAY_TYPE Then
             If rpnBinding Is Nothing Then rpnBinding = CType(dup(rpnStack(2)), Object)
             Dim rla As userRPL_RealArray = CType(dup(rpnStack(2)), userRPL_RealArray)
             If cmdId > rla.list.Count Or cmdId <= 0 Then
@@ -490,15 +490,15 @@ Partial Module userRPLCommandsFunctions
                     Call purgeObject(rla)
                     rpnStack(2) = rpnBinding
                 End If
-                Return 515
+                Return ERR_BAD_ARGUMENT_VALUE
             Else
                 elType = getStackElementType(1)
-                If elType <> 10 And elType <> 3 Then 'BAD ARG TYPE
+                If elType <> USER_RPL_INTEGER_TYPE And elType <> USER_RPL_REAL_TYPE Then 'BAD ARG TYPE
                     If xObj Is Nothing Then
                     Else
                         Call purgeObject(xObj)
                     End If
-                    Return 514
+                    Return ERR_BADARGTYPE
                 Else
                     Dim item1 As Object
                     Dim itemType As Integer
@@ -519,19 +519,19 @@ Partial Module userRPLCommandsFunctions
                 End If
             End If
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
     End Function
 
     Public Function userRPLCmdFuncB_R() As Integer
         If rpnStack.Count < 1 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         Dim obj As Object
         Dim isNum As Integer = getStackElementType(1)
         Dim b As userRPL_Binary
         ' Only binary integers (type 8) are accepted.
-        If isNum <> 8 Then Return 514
+        If isNum <> 8 Then Return ERR_BADARGTYPE
         obj = CType(rpnStack.Pop(), Object)
         b = obj
         Dim r As New userRPL_Real(0)
@@ -543,7 +543,7 @@ Partial Module userRPLCommandsFunctions
 
     Public Function userRPLCmdFuncR_B() As Integer
         If rpnStack.Count < 1 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         Dim obj As Object
         Dim isNum As Integer = getStackElementType(1)
@@ -560,7 +560,7 @@ Partial Module userRPLCommandsFunctions
             ' CLng rounds half to even; a real past the Long range gives the largest Long.
             If r.value >= Long.MaxValue Then num = Long.MaxValue Else num = CLng(r.value)
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
         Dim b As New userRPL_Binary(CULng(Long.Parse("0")))
         ' Negative values become 0 before the conversion to an unsigned value.

@@ -19,7 +19,7 @@ Partial Module userRPLCommandsFunctions
 
         ' 513 is the error code returned when there are too few arguments.
         If rpnStack.Count < 1 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         type = getStackElementType(1)
@@ -119,7 +119,7 @@ Partial Module userRPLCommandsFunctions
 
 
         If rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         objType = getStackElementType(1)
@@ -204,7 +204,7 @@ Partial Module userRPLCommandsFunctions
         Dim tempStr As String
 
         If rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         Dim type2 As Integer = getStackElementType(1)
@@ -252,7 +252,7 @@ Partial Module userRPLCommandsFunctions
         Dim type As Integer
 
         If rpnStack.Count < 1 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         type = getStackElementType(1)
@@ -469,7 +469,7 @@ Partial Module userRPLCommandsFunctions
         Dim stackElements As Array
 
         If rpnStack.Count < 1 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         type = getStackElementType(1)
         stackElements = rpnStack.ToArray()
@@ -520,7 +520,7 @@ Partial Module userRPLCommandsFunctions
         Dim stackElements As Array
 
         If rpnStack.Count < 1 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         type = getStackElementType(1)

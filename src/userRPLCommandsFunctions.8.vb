@@ -2,14 +2,14 @@ Partial Module userRPLCommandsFunctions
 
     Public Function processLINE_TLINE(tline As Boolean, prgObj As userRPL_Program) As Integer
         If rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         Dim valueType1 As Integer = getStackElementType(1)
         Dim valueType2 As Integer = getStackElementType(2)
         ' ToArray puts the top of the stack at index 0. ls2 (level 1) is the end point and ls1
         ' (level 2) is the start point.
         Dim valueArr As Array = rpnStack.ToArray()
-        If valueType1 = 1 And valueType2 = 1 Then
+        If valueType1 = USER_RPL_LIST_TYPE And valueType2 = USER_RPL_LIST_TYPE Then
             Dim resp As Integer
             Dim ls1 As userRPL_List = valueArr(1)
             Dim ls2 As userRPL_List = valueArr(0)
@@ -23,7 +23,7 @@ Partial Module userRPLCommandsFunctions
             Dim type2 As Integer
             ls1.getListMember(1, xObj, type1)
             ls1.getListMember(2, yObj, type2)
-            If type1 = 8 And type2 = 8 Then
+            If type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_BINARY_TYPE Then
                 xPos = xObj
                 xStart = CInt(xPos.value)
                 yPos = yObj
@@ -31,25 +31,25 @@ Partial Module userRPLCommandsFunctions
                 ' Only the upper limit of the 131x80 screen is checked here. Each coordinate must
                 ' be a binary integer (type 8), otherwise 514 is returned.
                 If xStart > 130 Or yStart > 79 Then
-                    Return 515
+                    Return ERR_BAD_ARGUMENT_VALUE
                 End If
             Else
-                Return 514
+                Return ERR_BADARGTYPE
             End If
             Dim xEnd As Integer
             Dim yEnd As Integer
             ls2.getListMember(1, xObj, type1)
             ls2.getListMember(2, yObj, type2)
-            If type1 = 8 And type2 = 8 Then
+            If type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_BINARY_TYPE Then
                 xPos = xObj
                 xEnd = CInt(xPos.value)
                 yPos = yObj
                 yEnd = CInt(yPos.value)
                 If xEnd > 130 Or yEnd > 79 Then
-                    Return 515
+                    Return ERR_BAD_ARGUMENT_VALUE
                 End If
             Else
-                Return 514
+                Return ERR_BADARGTYPE
             End If
             resp = 1
             Dim newGROBFlag As Boolean = True
@@ -77,7 +77,7 @@ Partial Module userRPLCommandsFunctions
             purgeObject(rpnStack.Pop)
             purgeObject(rpnStack.Pop)
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
 
         Return 0
@@ -109,7 +109,7 @@ Partial Module userRPLCommandsFunctions
         Dim colorsBkp As Array
         Dim str As String
         Dim drawPixel As Boolean
-        If valueType1 = 1 And valueType2 = 1 Then
+        If valueType1 = USER_RPL_LIST_TYPE And valueType2 = USER_RPL_LIST_TYPE Then
             Dim ls1 As userRPL_List = valueArr(1)
             Dim ls2 As userRPL_List = valueArr(0)
             Dim xObj As Object
@@ -122,25 +122,25 @@ Partial Module userRPLCommandsFunctions
             Dim type2 As Integer
             ls1.getListMember(1, xObj, type1)
             ls1.getListMember(2, yObj, type2)
-            If type1 = 8 And type2 = 8 Then
+            If type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_BINARY_TYPE Then
                 xPos = xObj
                 xStart = CInt(xPos.value)
                 yPos = yObj
                 yStart = CInt(yPos.value)
             Else
-                Return 514
+                Return ERR_BADARGTYPE
             End If
             Dim xEnd As Integer
             Dim yEnd As Integer
             ls2.getListMember(1, xObj, type1)
             ls2.getListMember(2, yObj, type2)
-            If type1 = 8 And type2 = 8 Then
+            If type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_BINARY_TYPE Then
                 xPos = xObj
                 xEnd = CInt(xPos.value)
                 yPos = yObj
                 yEnd = CInt(yPos.value)
             Else
-                Return 514
+                Return ERR_BADARGTYPE
             End If
             Dim xMin As Integer
             Dim yMin As Integer
@@ -218,7 +218,7 @@ Partial Module userRPLCommandsFunctions
             ' box lies past the right or bottom edge. A box that is partly off-screen is clamped
             ' below instead.
             If xMin > w - 1 And xMax > w - 1 Or yMin > h - 1 And yMax > h - 1 Then
-                Return 515
+                Return ERR_BAD_ARGUMENT_VALUE
             End If
             If Not subFlag Then
                 drawPixel = True
@@ -324,7 +324,7 @@ Partial Module userRPLCommandsFunctions
                 purgeObject(rpnStack.Pop)
             End If
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
 
         Return 0
@@ -340,11 +340,11 @@ Partial Module userRPLCommandsFunctions
         Dim valueArr As Array = rpnStack.ToArray()
         ' The type of level 3 is not checked here. SUB routes only lists (type 1) and strings
         ' (type 4) to this function.
-        If valueType2 = 10 Or valueType2 = 3 Then
-            If valueType1 = 10 Or valueType1 = 3 Then
+        If valueType2 = USER_RPL_INTEGER_TYPE Or valueType2 = USER_RPL_REAL_TYPE Then
+            If valueType1 = USER_RPL_INTEGER_TYPE Or valueType1 = USER_RPL_REAL_TYPE Then
                 Dim n1 As Integer
                 Dim n2 As Integer
-                If valueType2 = 10 Then
+                If valueType2 = USER_RPL_INTEGER_TYPE Then
                     Dim bint As userRPL_Integer = valueArr(1)
                     n1 = bint.value
                 Else
@@ -356,7 +356,7 @@ Partial Module userRPLCommandsFunctions
                     n1 = 1
                 End If
 
-                If valueType1 = 10 Then
+                If valueType1 = USER_RPL_INTEGER_TYPE Then
                     Dim bint As userRPL_Integer = valueArr(0)
                     n2 = bint.value
                 Else
@@ -413,10 +413,10 @@ Partial Module userRPLCommandsFunctions
                     rpnStack.Push(strObj)
                 End If
             Else
-                Return 514
+                Return ERR_BADARGTYPE
             End If
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
 
         Return 0
@@ -427,7 +427,7 @@ Partial Module userRPLCommandsFunctions
 
     Public Function userRPLCmdFuncBOX(prgObj As userRPL_Program) As Integer
         If rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         Return processPICT_GROB_SUBFunction(False, False, prgObj)
     End Function
@@ -437,7 +437,7 @@ Partial Module userRPLCommandsFunctions
 
     Public Function userRPLCmdFuncSUB(prgObj As userRPL_Program) As Integer
         If rpnStack.Count < 3 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         Dim valueType1 As Integer = getStackElementType(1)
         Dim valueType2 As Integer = getStackElementType(2)
@@ -445,26 +445,26 @@ Partial Module userRPLCommandsFunctions
         Dim valueArr As Array = rpnStack.ToArray()
         ' A builtin command on level 3 is accepted only if it is PICT. Any other builtin returns
         ' 515.
-        If valueType3 = 13 Then
+        If valueType3 = USER_RPL_BUILTIN_COMMAND_TYPE Then
             Dim str As userRPL_BuiltinCommand = valueArr(2)
             If str.str = "PICT" Then
                 Return processPICT_GROB_SUBFunction(True, True, prgObj)
             Else
-                Return 515
+                Return ERR_BAD_ARGUMENT_VALUE
             End If
         Else
             ' Type 2 is a GROB source, handled by the same region code as PICT but clipped to the
             ' GROB's size.
-            If valueType3 = 2 Then
+            If valueType3 = USER_RPL_GROB_TYPE Then
                 Return processPICT_GROB_SUBFunction(False, True, prgObj)
             Else
-                If valueType3 = 1 Then
+                If valueType3 = USER_RPL_LIST_TYPE Then
                     Return processLIST_STR_SUBFunction(True)
                 Else
-                    If valueType3 = 4 Then
+                    If valueType3 = USER_RPL_STRING_TYPE Then
                         Return processLIST_STR_SUBFunction(False)
                     Else
-                        Return 514
+                        Return ERR_BADARGTYPE
                     End If
                 End If
             End If
@@ -473,7 +473,7 @@ Partial Module userRPLCommandsFunctions
 
     Public Function userRPLCmdFuncGOR() As Integer
         If rpnStack.Count < 3 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         Dim valueType1 As Integer = getStackElementType(1)
         Dim valueType2 As Integer = getStackElementType(2)
@@ -481,42 +481,42 @@ Partial Module userRPLCommandsFunctions
         Dim valueArr As Array = rpnStack.ToArray()
         ' A PICT target goes to processGROBFunctions and a GROB target goes to
         ' processGROBFunctions2. Both receive the same mode argument, 2 here and 3 in GXOR.
-        If valueType3 = 13 Then
+        If valueType3 = USER_RPL_BUILTIN_COMMAND_TYPE Then
             Dim str As userRPL_BuiltinCommand = valueArr(2)
             If str.str = "PICT" Then
                 Return processGROBFunctions(2)
             Else
-                Return 515
+                Return ERR_BAD_ARGUMENT_VALUE
             End If
         Else
-            If valueType3 = 2 Then
+            If valueType3 = USER_RPL_GROB_TYPE Then
                 Return processGROBFunctions2(2)
             Else
-                Return 514
+                Return ERR_BADARGTYPE
             End If
         End If
     End Function
 
     Public Function userRPLCmdFuncGXOR() As Integer
         If rpnStack.Count < 3 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
         Dim valueType1 As Integer = getStackElementType(1)
         Dim valueType2 As Integer = getStackElementType(2)
         Dim valueType3 As Integer = getStackElementType(3)
         Dim valueArr As Array = rpnStack.ToArray()
-        If valueType3 = 13 Then
+        If valueType3 = USER_RPL_BUILTIN_COMMAND_TYPE Then
             Dim str As userRPL_BuiltinCommand = valueArr(2)
             If str.str = "PICT" Then
                 Return processGROBFunctions(3)
             Else
-                Return 515
+                Return ERR_BAD_ARGUMENT_VALUE
             End If
         Else
-            If valueType3 = 2 Then
+            If valueType3 = USER_RPL_GROB_TYPE Then
                 Return processGROBFunctions2(3)
             Else
-                Return 514
+                Return ERR_BADARGTYPE
             End If
         End If
     End Function

@@ -17,7 +17,7 @@ Partial Module userRPLCommandsFunctions
         Dim i As Integer
         Dim rpnStackArray() As Object
 
-        If rpnStack.Count < 3 Then Return 513 'Too few arguments
+        If rpnStack.Count < 3 Then Return ERR_TOOFEWARGS
         lvl1Type = getStackElementType(1)
         lvl2Type = getStackElementType(2)
         lvl3Type = getStackElementType(3)
@@ -26,29 +26,29 @@ Partial Module userRPLCommandsFunctions
         rpnStackArray = rpnStack.ToArray()
 
         ' Type 13 is a built-in command object; only the name PICT is accepted as a target here.
-        If lvl3Type = 13 Then 'Replacing in PICT
+        If lvl3Type = USER_RPL_BUILTIN_COMMAND_TYPE Then 'Replacing in PICT
             Dim ob As userRPL_BuiltinCommand = rpnStackArray(2)
             If ob.str = "PICT" Then Return processGROBFunctions(1)
-            Return 515 'Bad argument value
+            Return ERR_BAD_ARGUMENT_VALUE
         End If
-        If lvl3Type = 2 Then Return processGROBFunctions2(1) 'replacing <subGROB> in a GROB object
+        If lvl3Type = USER_RPL_GROB_TYPE Then Return processGROBFunctions2(1) 'replacing <subGROB> in a GROB object
 
-        If lvl3Type = 4 Then
+        If lvl3Type = USER_RPL_STRING_TYPE Then
             Dim replacedString As String = CType(rpnStackArray(2), userRPL_String).value 'String to be replaced (modified)
             Dim replacementString As String
             Dim replaceIndex As Integer
 
-            If lvl2Type <> 10 And lvl2Type <> 3 Then Return 514 'Bad argument type
-            If lvl2Type = 10 Then
+            If lvl2Type <> USER_RPL_INTEGER_TYPE And lvl2Type <> USER_RPL_REAL_TYPE Then Return ERR_BADARGTYPE
+            If lvl2Type = USER_RPL_INTEGER_TYPE Then
                 replaceIndex = CType(rpnStackArray(1), userRPL_Integer).value
             Else
                 replaceIndex = CType(rpnStackArray(1), userRPL_Real).value
             End If
             ' Positions count from 1; zero or negative is rejected.
-            If replaceIndex <= 0 Then Return 515 'Bad argument value
+            If replaceIndex <= 0 Then Return ERR_BAD_ARGUMENT_VALUE
             replaceIndex = CType(replaceIndex, Decimal)
 
-            If lvl1Type <> 4 Then Return 514 'Bad argument type
+            If lvl1Type <> USER_RPL_STRING_TYPE Then Return ERR_BADARGTYPE
             replacementString = CType(rpnStackArray(0), userRPL_String).value
             ' A start past the end appends, e.g. "ABC" with 5 and "XY" gives "ABCXY".
             If replaceIndex > replacedString.Length Then
@@ -74,7 +74,7 @@ Partial Module userRPLCommandsFunctions
             Return 0
         End If
 
-        If lvl3Type = 1 Then
+        If lvl3Type = USER_RPL_LIST_TYPE Then
             Dim replacedList As userRPL_List = CType(rpnStackArray(2), userRPL_List) 'List to be replaced (modified)
             Dim replacementList As userRPL_List
             Dim replaceIndex As Integer
@@ -84,16 +84,16 @@ Partial Module userRPLCommandsFunctions
             Dim replacedItems As Object
             Dim sourceIndex As Integer
 
-            If lvl2Type <> 10 And lvl2Type <> 3 Then Return 514 'Bad argument type
-            If lvl2Type = 10 Then
+            If lvl2Type <> USER_RPL_INTEGER_TYPE And lvl2Type <> USER_RPL_REAL_TYPE Then Return ERR_BADARGTYPE
+            If lvl2Type = USER_RPL_INTEGER_TYPE Then
                 replaceIndex = CType(rpnStackArray(1), userRPL_Integer).value
             Else
                 replaceIndex = CType(rpnStackArray(1), userRPL_Real).value
             End If
-            If replaceIndex <= 0 Then Return 515 'Bad argument value
+            If replaceIndex <= 0 Then Return ERR_BAD_ARGUMENT_VALUE
             replaceIndex = CType(replaceIndex, Decimal)
 
-            If lvl1Type <> 1 Then Return 514 'Bad argument type
+            If lvl1Type <> USER_RPL_LIST_TYPE Then Return ERR_BADARGTYPE
             replacementList = CType(rpnStackArray(0), userRPL_List)
             ' The result is a dup of the target with dups of the replacement items appended;
             ' copies are used because the argument lists go to purgeObject below.
@@ -141,14 +141,14 @@ Partial Module userRPLCommandsFunctions
             Return 0
         End If
 
-        Return 514
+        Return ERR_BADARGTYPE
     End Function
 
     ''' <summary>
     ''' OVER pushes a dup of level 2, so the two levels do not share one object.
     ''' </summary>
     Public Function userRPLCmdFuncOVER() As Integer
-        If rpnStack.Count < 2 Then Return 513
+        If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS
         Dim rpnStackArray() As Object = rpnStack.ToArray()
         Dim ob = dup(rpnStackArray(1))
         rpnStack.Push(ob)
@@ -160,7 +160,7 @@ Partial Module userRPLCommandsFunctions
     ''' purged.
     ''' </summary>
     Public Function userRPLCmdFuncROT() As Integer
-        If rpnStack.Count < 3 Then Return 513
+        If rpnStack.Count < 3 Then Return ERR_TOOFEWARGS
         Dim lvl1Obj = rpnStack.Pop()
         Dim lvl2Obj = rpnStack.Pop()
         Dim lvl3Obj = rpnStack.Pop()
@@ -189,12 +189,12 @@ Partial Module userRPLCommandsFunctions
         ' gone.
         rpnStackArray = rpnStack.ToArray()
 
-        If rpnStack.Count < 2 Then Return 513 'Too few arguments
+        If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS
 
         lvl1Obj = rpnStackArray(0) : lvl1Type = getStackElementType(1)
-        If lvl1Type <> 10 And lvl1Type <> 3 Then Return 514 'Bad argument type
+        If lvl1Type <> USER_RPL_INTEGER_TYPE And lvl1Type <> USER_RPL_REAL_TYPE Then Return ERR_BADARGTYPE
 
-        If lvl1Type = 10 Then
+        If lvl1Type = USER_RPL_INTEGER_TYPE Then
             lvl1Integer = lvl1Obj
             rollLevels = lvl1Integer.value
         Else
@@ -202,7 +202,7 @@ Partial Module userRPLCommandsFunctions
             rollLevels = lvl1Real.value
         End If
         ' Count includes n itself, so n levels must exist below it.
-        If rollLevels >= rpnStack.Count Then Return 513 'Too few arguments
+        If rollLevels >= rpnStack.Count Then Return ERR_TOOFEWARGS
         ' A zero or negative count only drops the count itself and moves nothing.
         If rollLevels <= 0 Then
             purgeObject(rpnStack.Pop())
@@ -238,19 +238,19 @@ Partial Module userRPLCommandsFunctions
 
         rpnStackArray = rpnStack.ToArray()
 
-        If rpnStack.Count < 2 Then Return 513 'Too few arguments
+        If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS
 
         lvl1Obj = rpnStackArray(0) : lvl1Type = getStackElementType(1)
-        If lvl1Type <> 10 And lvl1Type <> 3 Then Return 514 'Bad argument type
+        If lvl1Type <> USER_RPL_INTEGER_TYPE And lvl1Type <> USER_RPL_REAL_TYPE Then Return ERR_BADARGTYPE
 
-        If lvl1Type = 10 Then
+        If lvl1Type = USER_RPL_INTEGER_TYPE Then
             lvl1Integer = lvl1Obj
             rollLevels = lvl1Integer.value
         Else
             lvl1Real = lvl1Obj
             rollLevels = lvl1Real.value
         End If
-        If rollLevels >= rpnStack.Count Then Return 513 'Too few arguments
+        If rollLevels >= rpnStack.Count Then Return ERR_TOOFEWARGS
         ' A zero or negative count only drops the count itself and moves nothing.
         If rollLevels <= 0 Then
             purgeObject(rpnStack.Pop())
@@ -282,7 +282,7 @@ Partial Module userRPLCommandsFunctions
     End Function
 
     Public Function userRPLCmdFuncEVAL() As Integer
-        If rpnStack.Count < 1 Then Return 513
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
         Return eval()
     End Function
 
@@ -439,18 +439,18 @@ Partial Module userRPLCommandsFunctions
         Dim angleStack As Double
         Dim angle As Double
 
-        If rpnStack.Count < 1 Then Return 513 'Too few arguments
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
         lvl1Type = getStackElementType(1)
 
         rpnStackArray = rpnStack.ToArray()
-        If lvl1Type = 10 Then 'item in stack is an integer
+        If lvl1Type = USER_RPL_INTEGER_TYPE Then 'item in stack is an integer
             lvl1Integer = rpnStackArray(0)
             angleStack = lvl1Integer.value
-        ElseIf lvl1Type = 3 Then
+        ElseIf lvl1Type = USER_RPL_REAL_TYPE Then
             lvl1Real = rpnStackArray(0)
             angleStack = lvl1Real.value
         Else
-            Return 514 'Bad argument type
+            Return ERR_BADARGTYPE
         End If
         If opt = 0 Then
             angle = Math.Asin(angleStack)
@@ -483,18 +483,18 @@ Partial Module userRPLCommandsFunctions
         Dim angleStack As Double
         Dim angle As Double
 
-        If rpnStack.Count < 1 Then Return 513 'Too few arguments
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
         lvl1Type = getStackElementType(1)
 
         rpnStackArray = rpnStack.ToArray()
-        If lvl1Type = 10 Then 'item in stack is an integer
+        If lvl1Type = USER_RPL_INTEGER_TYPE Then 'item in stack is an integer
             lvl1Integer = rpnStackArray(0)
             angleStack = lvl1Integer.value
-        ElseIf lvl1Type = 3 Then
+        ElseIf lvl1Type = USER_RPL_REAL_TYPE Then
             lvl1Real = rpnStackArray(0)
             angleStack = lvl1Real.value
         Else
-            Return 514 'Bad argument type
+            Return ERR_BADARGTYPE
         End If
         angle = Math.PI * angleStack / 180
         If opt = 0 Then
@@ -542,33 +542,33 @@ Partial Module userRPLCommandsFunctions
         'The argument stored as a real or an integer is converted to an inputX real value
         'and then the transformation is applied
         If opt = 7 Then
-            If rpnStack.Count < 2 Then Return 513 'Too few arguments
+            If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS
             lvl1Type = getStackElementType(1)
             lvl2Type = getStackElementType(2)
         Else
-            If rpnStack.Count < 1 Then Return 513 'Too few arguments
+            If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
             lvl1Type = getStackElementType(1)
         End If
         ' Both argument types are checked before any pop, so a 514 leaves the stack untouched.
         rpnStackArray = rpnStack.ToArray()
-        If lvl1Type = 10 Then 'item in stack is an integer
+        If lvl1Type = USER_RPL_INTEGER_TYPE Then 'item in stack is an integer
             lvl1Integer = rpnStackArray(0)
             inputX = lvl1Integer.value
-        ElseIf lvl1Type = 3 Then
+        ElseIf lvl1Type = USER_RPL_REAL_TYPE Then
             lvl1Real = rpnStackArray(0)
             inputX = lvl1Real.value
         Else
-            Return 514 'Bad argument type
+            Return ERR_BADARGTYPE
         End If
         If opt = 7 Then
-            If lvl2Type = 10 Then
+            If lvl2Type = USER_RPL_INTEGER_TYPE Then
                 lvl2Integer = rpnStackArray(1)
                 inputY = lvl2Integer.value
-            ElseIf lvl2Type = 3 Then
+            ElseIf lvl2Type = USER_RPL_REAL_TYPE Then
                 lvl2Real = rpnStackArray(1)
                 inputY = lvl2Real.value
             Else
-                Return 514 'Bad argument type
+                Return ERR_BADARGTYPE
             End If
         End If
         Select Case opt
@@ -626,19 +626,19 @@ Partial Module userRPLCommandsFunctions
         Dim lvl1Object As Object
         Dim dummy As Integer, i As Integer
 
-        If rpnStack.Count < 1 Then Return 513 'Too few arguments
+        If rpnStack.Count < 1 Then Return ERR_TOOFEWARGS
         lvl1Type = getStackElementType(1)
-        If lvl1Type <> 1 Then Return 514 'Bad argument type
+        If lvl1Type <> USER_RPL_LIST_TYPE Then Return ERR_BADARGTYPE
 
         ' The list is popped before validation, so each failing check pushes it back to leave the
         ' stack as it was.
         flagVectorList = rpnStack.Pop()
-        If flagVectorList.list.Count <> 4 Then rpnStack.Push(flagVectorList) : Return 515 'Bad argument value
+        If flagVectorList.list.Count <> 4 Then rpnStack.Push(flagVectorList) : Return ERR_BAD_ARGUMENT_VALUE
         For i = 0 To flagVectorList.list.Count - 1
             ' Type 8 is a binary integer; every element must be one.
             If flagVectorList.types(i) <> 8 Then
                 rpnStack.Push(flagVectorList)
-                Return 515 'Bad argument value
+                Return ERR_BAD_ARGUMENT_VALUE
             End If
         Next i
         lvl1Object = ob

@@ -12,7 +12,7 @@ Partial Module userRPLCommandsFunctions
         Dim type1 As Integer, type2 As Integer
 
         If userRPLEmulator.rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         type1 = userRPLEmulator.getStackElementType(1)
@@ -20,13 +20,13 @@ Partial Module userRPLCommandsFunctions
 
         ' This is checked before the type pairs, so type 6 in either level yields 516 rather than
         ' 514.
-        If type1 = 6 Or type2 = 6 Then
+        If type1 = USER_RPL_GLOBAL_NAME_TYPE Or type2 = USER_RPL_GLOBAL_NAME_TYPE Then
             Return 516
         End If
 
         Dim arrayObjects As Array = userRPLEmulator.rpnStack.ToArray()
 
-        If type1 = 10 And type2 = 10 Then
+        If type1 = USER_RPL_INTEGER_TYPE And type2 = USER_RPL_INTEGER_TYPE Then
             iOper2 = userRPLEmulator.rpnStack.Pop()
             iOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -38,7 +38,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper2)
 
             Return 0
-        ElseIf type1 = 3 And type2 = 3 Then
+        ElseIf type1 = USER_RPL_REAL_TYPE And type2 = USER_RPL_REAL_TYPE Then
             rOper2 = userRPLEmulator.rpnStack.Pop()
             rOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -50,7 +50,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(rOper2)
 
             Return 0
-        ElseIf type1 = 10 And type2 = 3 Then
+        ElseIf type1 = USER_RPL_INTEGER_TYPE And type2 = USER_RPL_REAL_TYPE Then
             iOper2 = userRPLEmulator.rpnStack.Pop()
             rOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -62,7 +62,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper2)
 
             Return 0
-        ElseIf type1 = 3 And type2 = 10 Then
+        ElseIf type1 = USER_RPL_REAL_TYPE And type2 = USER_RPL_INTEGER_TYPE Then
             rOper2 = userRPLEmulator.rpnStack.Pop()
             iOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -76,7 +76,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper1)
 
             Return 0
-        ElseIf type1 = 8 And type2 = 8 Then
+        ElseIf type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_BINARY_TYPE Then
             bOper2 = userRPLEmulator.rpnStack.Pop()
             bOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -88,7 +88,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(bOper2)
 
             Return 0
-        ElseIf type1 = 8 And type2 = 10 Then
+        ElseIf type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_INTEGER_TYPE Then
             bOper2 = userRPLEmulator.rpnStack.Pop()
             iOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -101,7 +101,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper1)
 
             Return 0
-        ElseIf type1 = 10 And type2 = 8 Then
+        ElseIf type1 = USER_RPL_INTEGER_TYPE And type2 = USER_RPL_BINARY_TYPE Then
             iOper2 = userRPLEmulator.rpnStack.Pop()
             bOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -113,7 +113,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper2)
 
             Return 0
-        ElseIf type1 = 8 And type2 = 3 Then
+        ElseIf type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_REAL_TYPE Then
             bOper2 = userRPLEmulator.rpnStack.Pop()
             rOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -127,7 +127,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(rOper1)
 
             Return 0
-        ElseIf type1 = 3 And type2 = 8 Then
+        ElseIf type1 = USER_RPL_REAL_TYPE And type2 = USER_RPL_BINARY_TYPE Then
             rOper2 = userRPLEmulator.rpnStack.Pop()
             bOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -140,7 +140,7 @@ Partial Module userRPLCommandsFunctions
 
             Return 0
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
     End Function
 
@@ -156,19 +156,19 @@ Partial Module userRPLCommandsFunctions
         Dim type1 As Integer, type2 As Integer
 
         If userRPLEmulator.rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         type1 = userRPLEmulator.getStackElementType(1)
         type2 = userRPLEmulator.getStackElementType(2)
 
-        If type1 = 6 Or type2 = 6 Then
+        If type1 = USER_RPL_GLOBAL_NAME_TYPE Or type2 = USER_RPL_GLOBAL_NAME_TYPE Then
             Return 516
         End If
 
         Dim arrayObjects As Array = userRPLEmulator.rpnStack.ToArray()
 
-        If type1 = 10 And type2 = 10 Then
+        If type1 = USER_RPL_INTEGER_TYPE And type2 = USER_RPL_INTEGER_TYPE Then
             iOper2 = userRPLEmulator.rpnStack.Pop()
             iOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -196,7 +196,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper1)
 
             Return 0
-        ElseIf type1 = 3 And type2 = 3 Then
+        ElseIf type1 = USER_RPL_REAL_TYPE And type2 = USER_RPL_REAL_TYPE Then
             rOper2 = userRPLEmulator.rpnStack.Pop()
             rOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -216,7 +216,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(rOper2)
 
             Return 0
-        ElseIf type1 = 10 And type2 = 3 Then
+        ElseIf type1 = USER_RPL_INTEGER_TYPE And type2 = USER_RPL_REAL_TYPE Then
             iOper2 = userRPLEmulator.rpnStack.Pop()
             rOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -242,7 +242,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper2)
 
             Return 0
-        ElseIf type1 = 3 And type2 = 10 Then
+        ElseIf type1 = USER_RPL_REAL_TYPE And type2 = USER_RPL_INTEGER_TYPE Then
             rOper2 = userRPLEmulator.rpnStack.Pop()
             iOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -265,7 +265,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper1)
 
             Return 0
-        ElseIf type1 = 8 And type2 = 8 Then
+        ElseIf type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_BINARY_TYPE Then
             bOper2 = userRPLEmulator.rpnStack.Pop()
             bOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -286,7 +286,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(bOper2)
 
             Return 0
-        ElseIf type1 = 8 And type2 = 10 Then
+        ElseIf type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_INTEGER_TYPE Then
             bOper2 = userRPLEmulator.rpnStack.Pop()
             iOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -303,7 +303,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper1)
 
             Return 0
-        ElseIf type1 = 10 And type2 = 8 Then
+        ElseIf type1 = USER_RPL_INTEGER_TYPE And type2 = USER_RPL_BINARY_TYPE Then
             iOper2 = userRPLEmulator.rpnStack.Pop()
             bOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -320,7 +320,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper2)
 
             Return 0
-        ElseIf type1 = 8 And type2 = 3 Then
+        ElseIf type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_REAL_TYPE Then
             bOper2 = userRPLEmulator.rpnStack.Pop()
             rOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -337,7 +337,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(rOper1)
 
             Return 0
-        ElseIf type1 = 3 And type2 = 8 Then
+        ElseIf type1 = USER_RPL_REAL_TYPE And type2 = USER_RPL_BINARY_TYPE Then
             rOper2 = userRPLEmulator.rpnStack.Pop()
             bOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -355,7 +355,7 @@ Partial Module userRPLCommandsFunctions
 
             Return 0
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
     End Function
 
@@ -370,19 +370,19 @@ Partial Module userRPLCommandsFunctions
         Dim type1 As Integer, type2 As Integer
 
         If userRPLEmulator.rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         type1 = userRPLEmulator.getStackElementType(1)
         type2 = userRPLEmulator.getStackElementType(2)
 
-        If type1 = 6 Or type2 = 6 Then
+        If type1 = USER_RPL_GLOBAL_NAME_TYPE Or type2 = USER_RPL_GLOBAL_NAME_TYPE Then
             Return 516
         End If
 
         Dim arrayObjects As Array = userRPLEmulator.rpnStack.ToArray()
 
-        If type1 = 10 And type2 = 10 Then
+        If type1 = USER_RPL_INTEGER_TYPE And type2 = USER_RPL_INTEGER_TYPE Then
             iOper2 = userRPLEmulator.rpnStack.Pop()
             iOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -394,7 +394,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper2)
 
             Return 0
-        ElseIf type1 = 3 And type2 = 3 Then
+        ElseIf type1 = USER_RPL_REAL_TYPE And type2 = USER_RPL_REAL_TYPE Then
             rOper2 = userRPLEmulator.rpnStack.Pop()
             rOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -406,7 +406,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(rOper2)
 
             Return 0
-        ElseIf type1 = 10 And type2 = 3 Then
+        ElseIf type1 = USER_RPL_INTEGER_TYPE And type2 = USER_RPL_REAL_TYPE Then
             iOper2 = userRPLEmulator.rpnStack.Pop()
             rOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -418,7 +418,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper2)
 
             Return 0
-        ElseIf type1 = 3 And type2 = 10 Then
+        ElseIf type1 = USER_RPL_REAL_TYPE And type2 = USER_RPL_INTEGER_TYPE Then
             rOper2 = userRPLEmulator.rpnStack.Pop()
             iOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -430,7 +430,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper1)
 
             Return 0
-        ElseIf type1 = 8 And type2 = 8 Then
+        ElseIf type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_BINARY_TYPE Then
             bOper2 = userRPLEmulator.rpnStack.Pop()
             bOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -442,7 +442,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(bOper2)
 
             Return 0
-        ElseIf type1 = 8 And type2 = 10 Then
+        ElseIf type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_INTEGER_TYPE Then
             bOper2 = userRPLEmulator.rpnStack.Pop()
             iOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -454,7 +454,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper1)
 
             Return 0
-        ElseIf type1 = 10 And type2 = 8 Then
+        ElseIf type1 = USER_RPL_INTEGER_TYPE And type2 = USER_RPL_BINARY_TYPE Then
             iOper2 = userRPLEmulator.rpnStack.Pop()
             bOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -466,7 +466,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(iOper2)
 
             Return 0
-        ElseIf type1 = 8 And type2 = 3 Then
+        ElseIf type1 = USER_RPL_BINARY_TYPE And type2 = USER_RPL_REAL_TYPE Then
             bOper2 = userRPLEmulator.rpnStack.Pop()
             rOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -478,7 +478,7 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(rOper1)
 
             Return 0
-        ElseIf type1 = 3 And type2 = 8 Then
+        ElseIf type1 = USER_RPL_REAL_TYPE And type2 = USER_RPL_BINARY_TYPE Then
             rOper2 = userRPLEmulator.rpnStack.Pop()
             bOper1 = userRPLEmulator.rpnStack.Pop()
 
@@ -491,7 +491,7 @@ Partial Module userRPLCommandsFunctions
 
             Return 0
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
     End Function
 
@@ -506,7 +506,7 @@ Partial Module userRPLCommandsFunctions
         Dim arg1 As Double, arg2 As Double
 
         If userRPLEmulator.rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         type1 = userRPLEmulator.getStackElementType(1)
@@ -514,24 +514,24 @@ Partial Module userRPLCommandsFunctions
 
         Dim arrayObjects As Array = userRPLEmulator.rpnStack.ToArray()
 
-        If type1 = 3 Then
+        If type1 = USER_RPL_REAL_TYPE Then
             rOper1 = arrayObjects(0)
             arg1 = processHMSTo(rOper1.value)
-        ElseIf type1 = 10 Then
+        ElseIf type1 = USER_RPL_INTEGER_TYPE Then
             iOper = arrayObjects(0)
             arg1 = processHMSTo(iOper.value)
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
 
-        If type2 = 3 Then
+        If type2 = USER_RPL_REAL_TYPE Then
             rOper1 = arrayObjects(1)
             arg2 = processHMSTo(rOper1.value)
-        ElseIf type2 = 10 Then
+        ElseIf type2 = USER_RPL_INTEGER_TYPE Then
             iOper = arrayObjects(1)
             arg2 = processHMSTo(iOper.value)
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
 
         If oper = 1 Then ' "+"
@@ -598,7 +598,7 @@ Partial Module userRPLCommandsFunctions
         Dim type1 As Integer, type2 As Integer
 
         If userRPLEmulator.rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         type1 = userRPLEmulator.getStackElementType(1)
@@ -606,14 +606,14 @@ Partial Module userRPLCommandsFunctions
 
         Dim arrayObjects As Array = userRPLEmulator.rpnStack.ToArray()
 
-        If (type1 = 10 Or type1 = 3) And (type2 = 10 Or type2 = 3) Then
+        If (type1 = USER_RPL_INTEGER_TYPE Or type1 = USER_RPL_REAL_TYPE) And (type2 = USER_RPL_INTEGER_TYPE Or type2 = USER_RPL_REAL_TYPE) Then
             userRPLEmulator.purgeObject(userRPLEmulator.rpnStack.Pop())
             userRPLEmulator.purgeObject(userRPLEmulator.rpnStack.Pop())
             Beep()
             Return 0
         End If
 
-        Return 514
+        Return ERR_BADARGTYPE
     End Function
 
     Public Function userRPLCmdFuncHMSTo() As Integer
@@ -622,24 +622,24 @@ Partial Module userRPLCommandsFunctions
         Dim type1 As Integer
 
         If userRPLEmulator.rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         type1 = userRPLEmulator.getStackElementType(1)
 
         Dim arrayObjects As Array = userRPLEmulator.rpnStack.ToArray()
 
-        If type1 = 3 Then
+        If type1 = USER_RPL_REAL_TYPE Then
             rOper1 = arrayObjects(0)
             hmsVal = rOper1.value
             rOper2 = New userRPL_Real(processHMSTo(hmsVal))
-        ElseIf type1 = 10 Then
+        ElseIf type1 = USER_RPL_INTEGER_TYPE Then
             iOper = arrayObjects(0)
             ' An integer is already whole hours, so it is pushed back as a real without
             ' conversion.
             rOper2 = New userRPL_Real(iOper.value)
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
 
         userRPLEmulator.purgeObject(userRPLEmulator.rpnStack.Pop())
@@ -659,7 +659,7 @@ Partial Module userRPLCommandsFunctions
 
         hms = Fix(val) 'xxx from val=xxx.ww
 
-        If type1 = 3 Then
+        If type1 = USER_RPL_REAL_TYPE Then
             ' The fraction of an hour becomes minutes. For val = 2.25, min = 15 and hms becomes
             ' 2.15.
             min = (val * 1000 - hms * 1000) / 1000 * 60
@@ -698,21 +698,21 @@ Partial Module userRPLCommandsFunctions
         Dim type1 As Integer
 
         If userRPLEmulator.rpnStack.Count = 0 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         type1 = userRPLEmulator.getStackElementType(1)
 
         Dim arrayObjects As Array = userRPLEmulator.rpnStack.ToArray()
 
-        If type1 = 10 Then
+        If type1 = USER_RPL_INTEGER_TYPE Then
             iOper = arrayObjects(0)
             val = iOper.value
-        ElseIf type1 = 3 Then
+        ElseIf type1 = USER_RPL_REAL_TYPE Then
             rOper1 = arrayObjects(0)
             val = rOper1.value
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
 
         ' The type code is passed on so that an integer comes back unchanged, as a real, and only
@@ -748,18 +748,18 @@ Partial Module userRPLCommandsFunctions
         Dim cOper As userRPL_BuiltinCommand
 
         If userRPLEmulator.rpnStack.Count < 2 Then
-            Return 513
+            Return ERR_TOOFEWARGS
         End If
 
         type1 = userRPLEmulator.getStackElementType(1)
         type2 = userRPLEmulator.getStackElementType(2)
 
         ' Type 11 at level 1 is rejected before anything is popped.
-        If type1 = 11 Then
-            Return 514
+        If type1 = USER_RPL_INVALID_TYPE Then
+            Return ERR_BADARGTYPE
         End If
 
-        If type2 = 1 Then
+        If type2 = USER_RPL_LIST_TYPE Then
             oper1 = userRPLEmulator.rpnStack.Pop()
             lOper = userRPLEmulator.rpnStack.Pop()
 
@@ -821,10 +821,10 @@ Partial Module userRPLCommandsFunctions
             userRPLEmulator.purgeObject(lOper)
 
             userRPLEmulator.rpnStack.Push(rOper1)
-        ElseIf type2 = 4 Then
+        ElseIf type2 = USER_RPL_STRING_TYPE Then
             ' The type test comes before any pop, so a non-string item leaves the stack unchanged.
-            If type1 <> 4 Then
-                Return 514
+            If type1 <> USER_RPL_STRING_TYPE Then
+                Return ERR_BADARGTYPE
             End If
             sOper1 = userRPLEmulator.rpnStack.Pop()
             sOper2 = userRPLEmulator.rpnStack.Pop()
@@ -843,7 +843,7 @@ Partial Module userRPLCommandsFunctions
 
             userRPLEmulator.rpnStack.Push(rOper1)
         Else
-            Return 514
+            Return ERR_BADARGTYPE
         End If
 
         Return 0
