@@ -257,7 +257,7 @@ Partial Module userRPLEmulator
 
                 ' 9 is the directory type code, the same one createNewProjTabVar displays as a
                 ' directory.
-                If itemtype = 9 Then
+                If itemtype = USER_RPL_DIRECTORY_TYPE Then
 
                     dir = CType(thisobject, userRPL_Directory)
 
@@ -802,7 +802,7 @@ Partial Module userRPLEmulator
 
         ' A HALT written in the variable's file counts as an inserted one. It is counted anew each
         ' time the tab is made, so gTotalHaltCount stays the sum over all programs.
-        If objType = 0 Then
+        If objType = USER_RPL_PROGRAM_TYPE Then
             var_prog = CType(obj, userRPL_Program)
             gTotalHaltCount = gTotalHaltCount - var_prog.haltCount
             var_prog.haltCount = Array.FindAll(var_prog.tokens, Function(t As String) t = "HALT").Length
@@ -820,7 +820,7 @@ Partial Module userRPLEmulator
             jalvoliafrm.tabVarDisplay.TabPages(gvarEditorPage - 1).Font = varTabFont
             jalvoliafrm.tabVarDisplay.TabPages(gvarEditorPage - 1).Text = namestr
 
-            If objType = 0 Then
+            If objType = USER_RPL_PROGRAM_TYPE Then
 
                 var_prog = CType(obj, userRPL_Program)
 
@@ -848,7 +848,7 @@ Partial Module userRPLEmulator
 
         Else
 
-            If objType = 0 Then
+            If objType = USER_RPL_PROGRAM_TYPE Then
 
                 var_prog = CType(obj, userRPL_Program)
 

@@ -393,8 +393,8 @@ updateHaltMenus:
         If rpnStack.Count = 0 Then
             'If you get this error, press the CANCEL button
             gERRFuncCmd = "EVAL"
-            logError(513)
-            Return 513
+            logError(ERR_TOOFEWARGS)
+            Return ERR_TOOFEWARGS
         End If
         object1 = rpnStack.Pop
         ' Dispatch matches the full runtime type name, namespace included. Renaming the namespace
@@ -544,7 +544,7 @@ updateHaltMenus:
                 Catch ex As OverflowException
                     ' An Integer result beyond its range, such as 100000 100000 *, is reported
                     ' as a bad argument value.
-                    retVal = 515
+                    retVal = ERR_BAD_ARGUMENT_VALUE
                 End Try
                 purgeObject(object1)
             Case "jalvolia.userRPL_BuiltinCommand"
@@ -629,7 +629,7 @@ updateHaltMenus:
             If rpnStack.Count < expTokens Then
                 'too few Arguments
                 gERRFuncCmd = "\->"
-                Return 513
+                Return ERR_TOOFEWARGS
             End If
             ' A new directory on every call replaces any earlier bindings.
             prgObj.locVars = New userRPL_Directory 'create a new directory for the local variables

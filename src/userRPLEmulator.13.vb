@@ -303,7 +303,7 @@ processIfThen:
             ' An empty stack at THEN reports error 513. gERRFuncCmd names the command that failed.
             If rpnStack.Count = 0 Then
                 gERRFuncCmd = "THEN"
-                Return 513 '' Too Few Arguments
+                Return ERR_TOOFEWARGS
             End If
             Dim tmpTokenType As Integer = getStackElementType(1)
 
@@ -312,7 +312,7 @@ processIfThen:
                 tmpRetVal = userRPLObj.value
 
                 purgeObject(userRPLObj)
-            ElseIf tmpTokenType = 3 Then '' real
+            ElseIf tmpTokenType = USER_RPL_REAL_TYPE Then
                 Dim userRPLObj As userRPL_Real = CType(rpnStack.Pop(), userRPL_Real)
                 ' CInt rounds to the nearest integer, with ties going to the even number. A real
                 ' test value of 0.4 or 0.5 therefore becomes 0 and counts as false, while 1.5
@@ -323,7 +323,7 @@ processIfThen:
                 purgeObject(userRPLObj)
             Else
                 gERRFuncCmd = "THEN"
-                Return 514 '' Bad Argument Type
+                Return ERR_BADARGTYPE
             End If
             prgObj.progInfo.if_check_value = tmpRetVal
             prgObj.progInfo.if_value_checked = True
@@ -460,7 +460,7 @@ processIfThen:
 processWhileTest:
         If rpnStack.Count = 0 Then
             gERRFuncCmd = "REPEAT"
-            Return 513 '' Too Few Arguments
+            Return ERR_TOOFEWARGS
         End If
         Dim tmpTokenType As Integer = getStackElementType(1)
         If tmpTokenType = USER_RPL_INTEGER_TYPE Then
@@ -469,14 +469,14 @@ processWhileTest:
             testVal = userRPLObj.value
 
             purgeObject(userRPLObj)
-        ElseIf tmpTokenType = 3 Then '' real
+        ElseIf tmpTokenType = USER_RPL_REAL_TYPE Then
             Dim userRPLObj As userRPL_Real = CType(rpnStack.Pop(), userRPL_Real)
             testVal = CInt(userRPLObj.value)
 
             purgeObject(userRPLObj)
         Else
             gERRFuncCmd = "REPEAT"
-            Return 514 '' Bad Argument Type
+            Return ERR_BADARGTYPE
         End If
         ' The result is cached only in step mode, because later ticks need it. In run mode the
         ' caller uses testVal directly.
@@ -700,7 +700,7 @@ processWhileLoop:
             ''UnDoc 6
             If rpnStack.Count = 0 Then
                 gERRFuncCmd = "END"
-                Return 513 '' Too Few Arguments
+                Return ERR_TOOFEWARGS
             End If
             tmpTokenType = getStackElementType(1)
             If tmpTokenType = USER_RPL_INTEGER_TYPE Then
@@ -708,14 +708,14 @@ processWhileLoop:
                 tmpCheckVal = userRPLObj.value
 
                 purgeObject(userRPLObj)
-            ElseIf tmpTokenType = 3 Then '' real
+            ElseIf tmpTokenType = USER_RPL_REAL_TYPE Then
                 Dim userRPLObj As userRPL_Real = CType(rpnStack.Pop(), userRPL_Real)
                 tmpCheckVal = CInt(userRPLObj.value)
 
                 purgeObject(userRPLObj)
             Else
                 gERRFuncCmd = "END"
-                Return 514 '' Bad Argument Type
+                Return ERR_BADARGTYPE
             End If
 
             If tmpCheckVal <> 0 Then
@@ -817,7 +817,7 @@ processWhileLoop:
                 Else
                     gERRFuncCmd = "START"
                 End If
-                Return 513 '' Too Few Arguments
+                Return ERR_TOOFEWARGS
             End If
 
 
@@ -826,21 +826,21 @@ processWhileLoop:
             type1 = getStackElementType(1)
             type2 = getStackElementType(2)
 
-            If (type1 <> USER_RPL_INTEGER_TYPE AndAlso type1 <> 3) _
-                    OrElse (type2 <> USER_RPL_INTEGER_TYPE AndAlso type2 <> 3) Then
+            If (type1 <> USER_RPL_INTEGER_TYPE AndAlso type1 <> USER_RPL_REAL_TYPE) _
+                    OrElse (type2 <> USER_RPL_INTEGER_TYPE AndAlso type2 <> USER_RPL_REAL_TYPE) Then
                 If forFlag Then
                     gERRFuncCmd = "FOR"
                 Else
                     gERRFuncCmd = "START"
                 End If
-                Return 514 '' Bad Argument Type
+                Return ERR_BADARGTYPE
             End If
 
             If type1 = USER_RPL_INTEGER_TYPE Then
                 Dim userRPLObj As userRPL_Integer = CType(rpnStack.Pop(), userRPL_Integer)
                 finish = userRPLObj.value
 
-            ElseIf type1 = 3 Then '' real
+            ElseIf type1 = USER_RPL_REAL_TYPE Then
                 Dim userRPLObj As userRPL_Real = CType(rpnStack.Pop(), userRPL_Real)
                 finish = CInt(userRPLObj.value)
 
@@ -850,7 +850,7 @@ processWhileLoop:
                 begin = userRPLObj.value
 
                 purgeObject(userRPLObj)
-            ElseIf type2 = 3 Then '' real
+            ElseIf type2 = USER_RPL_REAL_TYPE Then
                 Dim userRPLObj As userRPL_Real = CType(rpnStack.Pop(), userRPL_Real)
                 begin = CInt(userRPLObj.value)
 
@@ -1057,20 +1057,20 @@ skip_init:
                     ' The step value is popped after every body run. An empty stack gives error
                     ' 513, and a non-numeric value gives error 514.
                     gERRFuncCmd = "STEP"
-                    Return 513 '' Too Few Arguments
+                    Return ERR_TOOFEWARGS
                 End If
 
                 type1 = getStackElementType(1)
-                If (type1 <> USER_RPL_INTEGER_TYPE) AndAlso (type1 <> 3) Then
+                If (type1 <> USER_RPL_INTEGER_TYPE) AndAlso (type1 <> USER_RPL_REAL_TYPE) Then
                     gERRFuncCmd = "STEP"
-                    Return 514 '' Bad Argument Type
+                    Return ERR_BADARGTYPE
                 End If
                 If type1 = USER_RPL_INTEGER_TYPE Then
                     Dim userRPLObj As userRPL_Integer = CType(rpnStack.Pop(), userRPL_Integer)
                     step_size = userRPLObj.value
 
                     purgeObject(userRPLObj)
-                ElseIf type1 = 3 Then '' real
+                ElseIf type1 = USER_RPL_REAL_TYPE Then
                     Dim userRPLObj As userRPL_Real = CType(rpnStack.Pop(), userRPL_Real)
                     step_size = CInt(userRPLObj.value)
 

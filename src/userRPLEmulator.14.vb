@@ -59,7 +59,7 @@ Partial Module userRPLEmulator
                         'pop stack to get conditional test
                         If rpnStack.Count = 0 Then
                             gERRFuncCmd = "THEN"
-                            evalProgCASE = 513
+                            evalProgCASE = ERR_TOOFEWARGS
                             Exit Function
                         End If
                         tSBool = getStackElementType(1)
@@ -74,7 +74,7 @@ Partial Module userRPLEmulator
                             Call purgeObject(dBool)
                         Else
                             gERRFuncCmd = "THEN"
-                            evalProgCASE = 514
+                            evalProgCASE = ERR_BADARGTYPE
                             Exit Function
                         End If
                     Else
@@ -330,7 +330,7 @@ Partial Module userRPLEmulator
             ' Each parse must move i past the object it read, or the loop never ends. tokStart
             ' keeps the object's first token for error highlighting and childStartIndexInParent.
             objType = allocUserRPLObject(prgObj.tokens, obj, "", i, False, False, False, True, False, prgObj)
-            If objType = 0 Then
+            If objType = USER_RPL_PROGRAM_TYPE Then
                 childProg = CType(obj, userRPL_Program)
                 ' The parent link lets checkIfLocalName walk outward to local names defined by
                 ' enclosing programs.
@@ -338,7 +338,7 @@ Partial Module userRPLEmulator
                 childProg.hpPathVar = prgObj.hpPathVar
                 childProg.childStartIndexInParent = tokStart
             End If
-            If objType = 2 Then
+            If objType = USER_RPL_GROB_TYPE Then
                 grobObj = CType(obj, userRPL_GROB)
                 grobObj.progObj = prgObj
             End If
@@ -371,7 +371,7 @@ Partial Module userRPLEmulator
                     End If
 
                 Case 6, 12, 13
-                    If objType = 6 Then
+                    If objType = USER_RPL_GLOBAL_NAME_TYPE Then
                         Call checkIfLocalName(obj, prgObj, definedProg)
                         If definedProg Is Nothing Then
                         Else
@@ -484,7 +484,7 @@ Partial Module userRPLEmulator
                                 labelIndx = CInt(cmdObj.progObj.tokens(i))
                                 i = i + 1
                                 objType = allocUserRPLObject(prgObj.tokens, obj, "", i, False, False, False, True, False, prgObj)
-                                If objType <> 4 Then Return 262
+                                If objType <> USER_RPL_STRING_TYPE Then Return 262
                                 strObj = CType(obj, userRPL_String)
                                 labelCtrl = CType(keyLabelsLabelControls(labelIndx), Label)
                                 labelCtrl.TextAlign = ContentAlignment.MiddleCenter

@@ -31,7 +31,7 @@ Partial Module userRPLEmulator
 
         ' Type 7 is a local name, searched through program local variables. Any other type is
         ' handled as a global name and searched through directories.
-        If oType = 7 Then
+        If oType = USER_RPL_LOCAL_NAME_TYPE Then
 
             vname = obj
 
@@ -96,7 +96,7 @@ Partial Module userRPLEmulator
                                     'for progs let's postpone the execution
                                     'until their nextState is executed in FULLEval
 
-                                    If varTypeFoundAt <> 0 Then
+                                    If varTypeFoundAt <> USER_RPL_PROGRAM_TYPE Then
                                         rpnStack.Push(dup(varObj))
 
 
@@ -235,7 +235,7 @@ Partial Module userRPLEmulator
                 Do While Not redoToSearchParentProg
                     'search from current dir to top HOME
                     varObj = dirObj.getItem(varTypeFoundAt, gname.value, "")
-                    If varTypeFoundAt = 9 Then
+                    If varTypeFoundAt = USER_RPL_DIRECTORY_TYPE Then
 
                         ' directoriesCount has already been reduced once for each parent searched.
                         ' So the new current directory is the directory where the name was found,
@@ -289,8 +289,8 @@ Partial Module userRPLEmulator
 
                         End If
 
-                    ElseIf varTypeFoundAt = 7 _
-                        Or varTypeFoundAt = 6 Then
+                    ElseIf varTypeFoundAt = USER_RPL_LOCAL_NAME_TYPE _
+                        Or varTypeFoundAt = USER_RPL_GLOBAL_NAME_TYPE Then
                         'RECURSIVE evaluate this object until we find that is pointing
                         '(but hopefully won't point to the same global name)
 
@@ -329,7 +329,7 @@ Partial Module userRPLEmulator
 
                             'for progs let's postpone the execution
                             'until their nextState is executed in FULLEval
-                            If varTypeFoundAt <> 0 Then
+                            If varTypeFoundAt <> USER_RPL_PROGRAM_TYPE Then
 
                                 rpnStack.Push(dup(varObj))
                             Else
@@ -1064,7 +1064,7 @@ Partial Module userRPLEmulator
         'tmp in case a program is calling a program with
         'same name and variables does not print the
         'values when nested
-        If varTypeFound = 0 Then
+        If varTypeFound = USER_RPL_PROGRAM_TYPE Then
             'tabvardislay reserved for LOCAL VARS
             SetMenuItemState(True)
             SetDbugState(1)

@@ -1078,7 +1078,7 @@ Partial Module userRPLEmulator
 
                         End Select
 
-                        refTypeNew = 9
+                        refTypeNew = USER_RPL_DIRECTORY_TYPE
 
                     Else
                         dummyString = CType(dirObj, userRPL_Directory).getItem(refTypeNew, hpDirPathtokens(i), "")
@@ -1088,7 +1088,7 @@ Partial Module userRPLEmulator
                     ' its str is empty. Anything else gives Nothing.
                     If i = start_pos Then
 
-                        If refTypeNew = 9 Then
+                        If refTypeNew = USER_RPL_DIRECTORY_TYPE Then
 
                             dirObj = CType(dummyString, userRPL_Directory)
 

@@ -92,7 +92,7 @@ Partial Module userRPLEmulator
 
                     istart = istart + 1
 
-                Case USER_RPL_INTEGER_TYPE 'integer
+                Case USER_RPL_INTEGER_TYPE
                     If iflag = True Then
                         ' if first token is a name, it should also be the last token
                         If tname = "" Then
@@ -458,7 +458,7 @@ Partial Module userRPLEmulator
                         tstr = Mid(tokens(istart), 2, Len(tokens(istart)) - 2)
                     End If
 
-                    If tokenType = 6 Then
+                    If tokenType = USER_RPL_GLOBAL_NAME_TYPE Then
                         'global name
                         Dim gObj As userRPL_GlobalName
                         gObj = New userRPL_GlobalName(tstr, tname)
@@ -645,7 +645,7 @@ ECS:
                 errStr = allText & vbCrLf & vbCrLf & "***** Invalid Syntax *****" & vbCrLf
                 ' Program errors add a location: up to 10 tokens from a token index, or up to 10
                 ' characters from a character offset.
-                If tokenType = 0 Then
+                If tokenType = USER_RPL_PROGRAM_TYPE Then
                     errStr = errStr & "Error Info: index = " & Abs(gPrgErrStart).ToString & _
                         "  command = " & gPrgCmdType & vbCrLf
                     errStr = errStr & "Error found near: "

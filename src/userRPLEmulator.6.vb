@@ -147,7 +147,7 @@ Partial Module userRPLEmulator
                         Return 0
                     End If
 
-                    If tobjType = 7 Then
+                    If tobjType = USER_RPL_LOCAL_NAME_TYPE Then
                         If iCnt = 0 Then iCnt = 1
                     ElseIf tokens(istart) = "\<<" And nestedPrgSemi = False Then
                         If iCnt <> 1 Then

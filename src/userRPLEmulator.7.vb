@@ -35,7 +35,7 @@ Partial Module userRPLEmulator
                 j = allocUserRPLObject(tok.tokens, lObj, program, lcounter, True, False, False, False, False, Nothing)
 
                 ' Programs have their full text rebuilt after parsing.
-                If (varType = 0) Then ReFormAllText(lObj)
+                If (varType = USER_RPL_PROGRAM_TYPE) Then ReFormAllText(lObj)
                 lGlobalName = New userRPL_GlobalName(varName, "")
                 gGeneratedGlobalVarList.addItem(lGlobalName, lObj, z)
                 tok.destroy()
