@@ -161,46 +161,46 @@ Public Class userRPL_Directory
         Dim type As Object = types(indx)
         ' These type codes must agree with the ones addItem assigns. A value with an unlisted code
         ' gets no destroy call.
-        If type = 3 Then
+        If type = USER_RPL_REAL_TYPE Then
             Dim realObj As userRPL_Real = CType(o, userRPL_Real)
             realObj.destroy()
-        ElseIf type = 10 Then
+        ElseIf type = USER_RPL_INTEGER_TYPE Then
             Dim IntObj As userRPL_Integer = CType(o, userRPL_Integer)
             IntObj.destroy()
-        ElseIf type = 8 Then
+        ElseIf type = USER_RPL_BINARY_TYPE Then
             Dim binObj As userRPL_Binary = CType(o, userRPL_Binary)
             binObj.destroy()
-        ElseIf type = 2 Then
+        ElseIf type = USER_RPL_GROB_TYPE Then
             Dim grobObj As userRPL_GROB = CType(o, userRPL_GROB)
             grobObj.destroy()
-        ElseIf type = 4 Then
+        ElseIf type = USER_RPL_STRING_TYPE Then
             Dim sObj As userRPL_String = CType(o, userRPL_String)
             sObj.destroy()
-        ElseIf type = 0 Then
+        ElseIf type = USER_RPL_PROGRAM_TYPE Then
             Dim pObj As userRPL_Program = CType(o, userRPL_Program)
             pObj.destroy()
-        ElseIf type = 6 Then
+        ElseIf type = USER_RPL_GLOBAL_NAME_TYPE Then
             Dim gObj As userRPL_GlobalName = CType(o, userRPL_GlobalName)
             gObj.destroy()
-        ElseIf type = 7 Then
+        ElseIf type = USER_RPL_LOCAL_NAME_TYPE Then
             Dim lObj As userRPL_LocalName = CType(o, userRPL_LocalName)
             lObj.destroy()
-        ElseIf type = 1 Then
+        ElseIf type = USER_RPL_LIST_TYPE Then
             Dim lst As userRPL_List = CType(o, userRPL_List)
             lst.destroy()
-        ElseIf type = 5 Then
+        ElseIf type = USER_RPL_REAL_ARRAY_TYPE Then
             Dim arr As userRPL_RealArray = CType(o, userRPL_RealArray)
             arr.destroy()
-        ElseIf type = 9 Then
+        ElseIf type = USER_RPL_DIRECTORY_TYPE Then
             Dim dir As userRPL_Directory = CType(o, userRPL_Directory)
             dir.destroy()
-        ElseIf type = 11 Then
+        ElseIf type = USER_RPL_INVALID_TYPE Then
             Dim ivt As userRPL_InvalidType = CType(o, userRPL_InvalidType)
             ivt.destroy()
-        ElseIf type = 13 Then
+        ElseIf type = USER_RPL_BUILTIN_COMMAND_TYPE Then
             Dim bic As userRPL_BuiltinCommand = CType(o, userRPL_BuiltinCommand)
             bic.destroy()
-        ElseIf type = 12 Then
+        ElseIf type = USER_RPL_BUILTIN_FUNCTION_TYPE Then
             Dim bif As userRPL_BuiltinFunction = CType(o, userRPL_BuiltinFunction)
             bif.destroy()
         Else
