@@ -244,8 +244,7 @@ Partial Module userRPLCommandsFunctions
         Dim tnc As TreeNodeCollection = currSelN.Nodes
         Dim newAdd As Boolean = True
 
-        If tnc Is Nothing Then
-        Else
+        If tnc IsNot Nothing Then
             ' After Exit For, treeNd still points to the matching node and is reused below.
             For Each treeNd In tnc
                 If treeNd.Text = gObj.value Then

@@ -87,7 +87,7 @@ Partial Module userRPLCommandsFunctions
         'result
         userrpltype = userRPLVarType(getStackElementType(1))
         ' A tagged argument reports the type mapped from code 14, whatever the tagged content is.
-        If gIsTag Then userrpltype = userRPLVarType(14)
+        If gIsTag Then userrpltype = userRPLVarType(USER_RPL_TAG_TYPE)
         outobj = New userRPL_Real(userrpltype)
 
         'pops arguments

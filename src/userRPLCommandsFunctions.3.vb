@@ -79,7 +79,7 @@ Partial Module userRPLCommandsFunctions
                 ' Keep a duplicate of the name before evaluation so it can be purged if
                 ' evalNameObj fails. Nothing has been popped yet, so an error return leaves both
                 ' arguments on the stack.
-                n1tempVar = dup(CType(localStack(0), Object))
+                n1tempVar = dup(localStack(0))
                 err = evalNameObj(type1, localStack(0), True, evaledName1Obj, nType)
                 If (err = 0) Then
                     ' From here on type1 describes the evaluated value, not the name.
@@ -87,20 +87,20 @@ Partial Module userRPLCommandsFunctions
                     localStack(0) = evaledName1Obj
                 Else
                     'error
-                    purgeObject(CType(n1tempVar, Object))
+                    purgeObject(n1tempVar)
                     Return err
                 End If
             End If
             Dim evaledName2Obj As Object = Nothing
             If ((type2 = USER_RPL_GLOBAL_NAME_TYPE Or type2 = USER_RPL_LOCAL_NAME_TYPE) And (compareSame = False)) Then
-                n2tempVar = dup(CType(localStack(1), Object))
+                n2tempVar = dup(localStack(1))
                 err = evalNameObj(type2, localStack(1), True, evaledName2Obj, nType)
                 If (err = 0) Then
                     type2 = nType
                     localStack(1) = evaledName2Obj
                 Else
                     'error
-                    purgeObject(CType(n2tempVar, Object))
+                    purgeObject(n2tempVar)
                     Return err
                 End If
             End If
@@ -113,13 +113,11 @@ Partial Module userRPLCommandsFunctions
                     If ((type1 = USER_RPL_INTEGER_TYPE) And (type2 = USER_RPL_REAL_TYPE)) Then
                         ' Release the name duplicates before jumping, because the labels below
                         ' never purge them.
-                        If ((n1tempVar Is Nothing)) Then
-                        Else
-                            purgeObject(CType(n1tempVar, Object))
+                        If n1tempVar IsNot Nothing Then
+                            purgeObject(n1tempVar)
                         End If
-                        If ((n2tempVar Is Nothing)) Then
-                        Else
-                            purgeObject(CType(n2tempVar, Object))
+                        If n2tempVar IsNot Nothing Then
+                            purgeObject(n2tempVar)
                         End If
                         With CType(localStack(0), userRPL_Integer)
                             If (.value = CType(localStack(1), userRPL_Real).value) Then
@@ -128,13 +126,11 @@ Partial Module userRPLCommandsFunctions
                         End With
                         GoTo COMPARE_NOT_EQUAL
                     ElseIf ((type2 = USER_RPL_INTEGER_TYPE) And (type1 = USER_RPL_REAL_TYPE)) Then
-                        If ((n1tempVar Is Nothing)) Then
-                        Else
-                            purgeObject(CType(n1tempVar, Object))
+                        If n1tempVar IsNot Nothing Then
+                            purgeObject(n1tempVar)
                         End If
-                        If ((n2tempVar Is Nothing)) Then
-                        Else
-                            purgeObject(CType(n2tempVar, Object))
+                        If n2tempVar IsNot Nothing Then
+                            purgeObject(n2tempVar)
                         End If
                         With CType(localStack(1), userRPL_Integer)
                             If (.value = CType(localStack(0), userRPL_Real).value) Then
@@ -145,14 +141,12 @@ Partial Module userRPLCommandsFunctions
                     End If
                 End If
 
-                If ((evaledName1Obj Is Nothing)) Then
-                Else
-                    purgeObject(CType(evaledName1Obj, Object))
+                If evaledName1Obj IsNot Nothing Then
+                    purgeObject(evaledName1Obj)
                     localStack(0) = n1tempVar
                 End If
-                If ((evaledName2Obj Is Nothing)) Then
-                Else
-                    purgeObject(CType(evaledName2Obj, Object))
+                If evaledName2Obj IsNot Nothing Then
+                    purgeObject(evaledName2Obj)
                     localStack(1) = n2tempVar
                 End If
 
@@ -160,13 +154,11 @@ Partial Module userRPLCommandsFunctions
 
             End If
 
-            If ((n1tempVar Is Nothing)) Then
-            Else
-                purgeObject(CType(n1tempVar, Object))
+            If n1tempVar IsNot Nothing Then
+                purgeObject(n1tempVar)
             End If
-            If ((n2tempVar Is Nothing)) Then
-            Else
-                purgeObject(CType(n2tempVar, Object))
+            If n2tempVar IsNot Nothing Then
+                purgeObject(n2tempVar)
             End If
 
             ' Both types are equal here. A type with no Case below reaches FINISH_EVAL_COMPARE and
@@ -228,8 +220,8 @@ Partial Module userRPLCommandsFunctions
 ' equal and not-equal tests.
 FINISH_EVAL_COMPARE:
             'the two objects are the same
-            purgeObject(CType(rpnStack.Pop, Object))
-            purgeObject(CType(rpnStack.Pop, Object))
+            purgeObject(rpnStack.Pop)
+            purgeObject(rpnStack.Pop)
             If (compareEqual = True) Then
                 rpnStack.Push(New userRPL_Real(1)) 'same objects - TRUE
             Else
@@ -243,8 +235,8 @@ FINISH_EVAL_COMPARE:
 ' Reached on a mismatch, and also when varsArePure skipped the block above.
 COMPARE_NOT_EQUAL:
         'the two objects are different
-        purgeObject(CType(rpnStack.Pop, Object))
-        purgeObject(CType(rpnStack.Pop, Object))
+        purgeObject(rpnStack.Pop)
+        purgeObject(rpnStack.Pop)
         If (compareEqual = True) Then
             rpnStack.Push(New userRPL_Real(0)) 'not same objects - FALSE
         Else
@@ -330,8 +322,8 @@ COMPARE_NOT_EQUAL:
                 nr.setValue(1)
             End If
 
-            purgeObject(CType(rpnStack.Pop, Object))
-            rpnStack.Push(CType(nr, Object))
+            purgeObject(rpnStack.Pop)
+            rpnStack.Push(nr)
 
         ElseIf (type1 = USER_RPL_BINARY_TYPE) Then
 
@@ -343,8 +335,8 @@ COMPARE_NOT_EQUAL:
             ' All 64 bits of the ULong are inverted.
             nr.setValue(Not val1d)
 
-            purgeObject(CType(rpnStack.Pop, Object))
-            rpnStack.Push(CType(nr, Object))
+            purgeObject(rpnStack.Pop)
+            rpnStack.Push(nr)
 
         Else
             Return ERR_BADARGTYPE
@@ -370,16 +362,16 @@ COMPARE_NOT_EQUAL:
             Dim val1 As Object
             If (type1 = USER_RPL_INTEGER_TYPE) Then
                 With CType(localStack(0), userRPL_Integer)
-                    val1 = CType(New userRPL_Integer(Math.Abs(.value)), Object)
+                    val1 = New userRPL_Integer(Math.Abs(.value))
                 End With
             Else
                 With CType(localStack(0), userRPL_Real)
-                    val1 = CType(New userRPL_Real(Math.Abs(.value)), Object)
+                    val1 = New userRPL_Real(Math.Abs(.value))
                 End With
             End If
 
-            purgeObject(CType(rpnStack.Pop, Object))
-            rpnStack.Push(CType(val1, Object))
+            purgeObject(rpnStack.Pop)
+            rpnStack.Push(val1)
 
         Else
             Return ERR_BADARGTYPE
@@ -460,9 +452,9 @@ COMPARE_NOT_EQUAL:
             End If
             nr.setValue(val1d)
 
-            purgeObject(CType(rpnStack.Pop, Object))
-            purgeObject(CType(rpnStack.Pop, Object))
-            rpnStack.Push(CType(nr, Object))
+            purgeObject(rpnStack.Pop)
+            purgeObject(rpnStack.Pop)
+            rpnStack.Push(nr)
 
         Else
             Return ERR_BADARGTYPE
@@ -526,9 +518,9 @@ COMPARE_NOT_EQUAL:
                 End If
             End If
 
-            purgeObject(CType(rpnStack.Pop, Object))
-            purgeObject(CType(rpnStack.Pop, Object))
-            rpnStack.Push(CType(nr, Object))
+            purgeObject(rpnStack.Pop)
+            purgeObject(rpnStack.Pop)
+            rpnStack.Push(nr)
 
         ElseIf ((type1 = USER_RPL_BINARY_TYPE) And (type2 = USER_RPL_BINARY_TYPE)) Then
 
@@ -550,9 +542,9 @@ COMPARE_NOT_EQUAL:
                 nr.setValue(val1d Xor val2d)
             End If
 
-            purgeObject(CType(rpnStack.Pop, Object))
-            purgeObject(CType(rpnStack.Pop, Object))
-            rpnStack.Push(CType(nr, Object))
+            purgeObject(rpnStack.Pop)
+            purgeObject(rpnStack.Pop)
+            rpnStack.Push(nr)
 
         Else
             Return ERR_BADARGTYPE

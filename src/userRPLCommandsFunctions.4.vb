@@ -164,25 +164,21 @@ Partial Module userRPLCommandsFunctions
         End If
 
         userRPLEmulator.rpnStack.Push(tmpRslt)
-        If tmpObj1 Is Nothing Then
-        Else
+        If tmpObj1 IsNot Nothing Then
             purgeObject(tmpObj1)
         End If
-        If tmpObj2 Is Nothing Then
-        Else
+        If tmpObj2 IsNot Nothing Then
             purgeObject(tmpObj2)
         End If
         Return 0
 ' Mismatched types end here with 514 and no pops. The saved name copies replace the evaluated
 ' values in the snapshot.
 DEFAULT1STMT:
-        If tmpObj2 Is Nothing Then
-        Else
+        If tmpObj2 IsNot Nothing Then
             purgeObject(rpnStackTmp(1))
             rpnStackTmp(1) = tmpObj2
         End If
-        If tmpObj1 Is Nothing Then
-        Else
+        If tmpObj1 IsNot Nothing Then
             purgeObject(rpnStackTmp(0))
             rpnStackTmp(0) = tmpObj1
         End If

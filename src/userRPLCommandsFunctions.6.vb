@@ -307,7 +307,7 @@ Partial Module userRPLCommandsFunctions
         ' of the name so that slot 2 of the snapshot can be restored when the bound object turns
         ' out to be the wrong type.
         If elType = USER_RPL_GLOBAL_NAME_TYPE Or elType = USER_RPL_LOCAL_NAME_TYPE Then
-            rpnBinding = CType(dup(rpnStack(2)), Object)
+            rpnBinding = dup(rpnStack(2))
             Dim nameAdr As Object = rpnStack(2)
             Dim nameType As Integer
             xOK = evalNameObj(elType, nameAdr, True, xObj, nameType)
@@ -333,7 +333,7 @@ Partial Module userRPLCommandsFunctions
         End If
         'common code for type 1 and type 5
         If elType = USER_RPL_LIST_TYPE Then 'list
-            If rpnBinding Is Nothing Then rpnBinding = CType(dup(rpnStack(2)), Object)
+            If rpnBinding Is Nothing Then rpnBinding = dup(rpnStack(2))
             Dim ll As userRPL_List = CType(dup(rpnStack(2)), userRPL_List)
             ' The index is 1-based and must lie in 1..Count. For a three-item list, 0 and 4 both
             ' return 515 and leave the stack unchanged.
@@ -363,7 +363,7 @@ Partial Module userRPLCommandsFunctions
                 Return 0
             End If
         ElseIf elType = USER_RPL_REAL_ARRAY_TYPE Then 'array
-            If rpnBinding Is Nothing Then rpnBinding = CType(dup(rpnStack(2)), Object)
+            If rpnBinding Is Nothing Then rpnBinding = dup(rpnStack(2))
             Dim rla As userRPL_RealArray = CType(dup(rpnStack(2)), userRPL_RealArray)
             If cmdId > rla.list.Count Or cmdId <= 0 Then
                 If xObj Is Nothing Then
@@ -378,8 +378,7 @@ Partial Module userRPLCommandsFunctions
                 elType = getStackElementType(1)
                 ' A real array takes only a binary integer or a real as its new element.
                 If elType <> USER_RPL_INTEGER_TYPE And elType <> USER_RPL_REAL_TYPE Then 'BAD ARG TYPE
-                    If xObj Is Nothing Then
-                    Else
+                    If xObj IsNot Nothing Then
                         Call purgeObject(xObj)
                     End If
                     Return ERR_BADARGTYPE
@@ -424,7 +423,7 @@ Partial Module userRPLCommandsFunctions
             Return tmp
         End If
         If elType = USER_RPL_GLOBAL_NAME_TYPE Or elType = USER_RPL_LOCAL_NAME_TYPE Then
-            rpnBinding = CType(dup(rpnStack(2)), Object)
+            rpnBinding = dup(rpnStack(2))
             Dim nameAdr As Object = rpnStack(2)
             Dim nameType As Integer
             xOK = evalNameObj(elType, nameAdr, True, xObj, nameType)
@@ -449,7 +448,7 @@ Partial Module userRPLCommandsFunctions
         End If
         'common code for type 1 and type 5
         If elType = USER_RPL_LIST_TYPE Then
-            If rpnBinding Is Nothing Then rpnBinding = CType(dup(rpnStack(2)), Object)
+            If rpnBinding Is Nothing Then rpnBinding = dup(rpnStack(2))
             Dim ll As userRPL_List = CType(dup(rpnStack(2)), userRPL_List)
             If cmdId > ll.list.Count Or cmdId <= 0 Then
                 If xObj Is Nothing Then
@@ -480,7 +479,7 @@ Partial Module userRPLCommandsFunctions
                 Return 0
             End If
         ElseIf elType = USER_RPL_REAL_ARRAY_TYPE Then
-            If rpnBinding Is Nothing Then rpnBinding = CType(dup(rpnStack(2)), Object)
+            If rpnBinding Is Nothing Then rpnBinding = dup(rpnStack(2))
             Dim rla As userRPL_RealArray = CType(dup(rpnStack(2)), userRPL_RealArray)
             If cmdId > rla.list.Count Or cmdId <= 0 Then
                 If xObj Is Nothing Then
@@ -494,8 +493,7 @@ Partial Module userRPLCommandsFunctions
             Else
                 elType = getStackElementType(1)
                 If elType <> USER_RPL_INTEGER_TYPE And elType <> USER_RPL_REAL_TYPE Then 'BAD ARG TYPE
-                    If xObj Is Nothing Then
-                    Else
+                    If xObj IsNot Nothing Then
                         Call purgeObject(xObj)
                     End If
                     Return ERR_BADARGTYPE
@@ -532,7 +530,7 @@ Partial Module userRPLCommandsFunctions
         Dim b As userRPL_Binary
         ' Only binary integers (type 8) are accepted.
         If isNum <> 8 Then Return ERR_BADARGTYPE
-        obj = CType(rpnStack.Pop(), Object)
+        obj = rpnStack.Pop()
         b = obj
         Dim r As New userRPL_Real(0)
         r.setValue(b.value)
@@ -551,11 +549,11 @@ Partial Module userRPLCommandsFunctions
         Dim p As userRPL_Integer
         Dim num As Long
         If isNum = 10 Then
-            obj = CType(rpnStack.Pop(), Object)
+            obj = rpnStack.Pop()
             p = obj
             num = p.value
         ElseIf isNum = 3 Then
-            obj = CType(rpnStack.Pop(), Object)
+            obj = rpnStack.Pop()
             r = obj
             ' CLng rounds half to even; a real past the Long range gives the largest Long.
             If r.value >= Long.MaxValue Then num = Long.MaxValue Else num = CLng(r.value)

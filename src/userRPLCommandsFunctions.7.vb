@@ -189,8 +189,7 @@ Partial Module userRPLCommandsFunctions
         purgeObject(rpnStack.Pop)
 
         newObj = string_to_grob(tempStr, mode, 1, 1)
-        If newObj Is Nothing Then
-        Else
+        If newObj IsNot Nothing Then
             rpnStack.Push(newObj)
         End If
 
