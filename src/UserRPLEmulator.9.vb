@@ -407,14 +407,12 @@ Partial Module userRPLEmulator
         Next
         If myPrgObj.parentProgObj Is Nothing Then
             '  Just one display
-            If myPrgObj.locVars Is Nothing Then
-            Else
+            If myPrgObj.locVars IsNot Nothing Then
                 locDir = myPrgObj.locVars
                 displayLocVarsInner(locDir)
             End If
         Else
-            If myPrgObj.locVars Is Nothing Then
-            Else
+            If myPrgObj.locVars IsNot Nothing Then
                 locDir = myPrgObj.locVars
                 displayLocVarsInner(locDir)
             End If
@@ -426,8 +424,7 @@ Partial Module userRPLEmulator
                 If myPrgObj Is Nothing Then
                     Exit While
                 End If
-                If myPrgObj.locVars Is Nothing Then
-                Else
+                If myPrgObj.locVars IsNot Nothing Then
                     displayLocVarsInner(myPrgObj.locVars)
                 End If
             End While

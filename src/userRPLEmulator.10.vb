@@ -384,7 +384,7 @@ Partial Module userRPLEmulator
         Do
             id = token1.getToken(tmpstr)
 
-            ' -4 is the getToken result that ends the loop, and it is not stored as a token.
+            ' The end of the tokens is not stored as a token.
             If id <> -4 Then
 
                 ReDim Preserve dir1tokens(i)
@@ -393,7 +393,7 @@ Partial Module userRPLEmulator
                 i = i + 1
             End If
 
-        Loop Until id = -4
+        Loop Until id = GET_TOKEN_END_REACHED
 
 
         i = 0
@@ -409,7 +409,7 @@ Partial Module userRPLEmulator
                 i = i + 1
             End If
 
-        Loop Until id = -4
+        Loop Until id = GET_TOKEN_END_REACHED
 
         token1.destroy()
         token2.destroy()
@@ -454,7 +454,7 @@ Partial Module userRPLEmulator
                 i = i + 1
 
             End If
-        Loop Until result = -4
+        Loop Until result = GET_TOKEN_END_REACHED
 
         token.destroy()
 

@@ -373,8 +373,7 @@ Partial Module userRPLEmulator
                 Case 6, 12, 13
                     If objType = USER_RPL_GLOBAL_NAME_TYPE Then
                         Call checkIfLocalName(obj, prgObj, definedProg)
-                        If definedProg Is Nothing Then
-                        Else
+                        If definedProg IsNot Nothing Then
                             'change to local name object
                             gNameObj = CType(obj, userRPL_GlobalName)
                             locNameObj = New userRPL_LocalName(gNameObj.value, gNameObj.tag)

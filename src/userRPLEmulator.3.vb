@@ -292,8 +292,7 @@ Partial Module userRPLEmulator
                 For i As Integer = 1 To num_var_var
                     Dim varNotInNodeList As Boolean = True
 
-                    If vinode Is Nothing Then
-                    Else
+                    If vinode IsNot Nothing Then
                         For Each inode In vinode 'make sure that we do not already have this node in treeveiw
                             If inode.Text = var_name_var(i) Then
                                 varNotInNodeList = False
@@ -357,8 +356,7 @@ Partial Module userRPLEmulator
                 For i As Integer = 1 To num_var_grob
                     Dim varNotInNodeList As Boolean = True
 
-                    If vinode Is Nothing Then
-                    Else
+                    If vinode IsNot Nothing Then
                         For Each inode In vinode 'make sure that we do not already have this node in treeveiw
                             If inode.Text = var_name_grob(i) Then
                                 varNotInNodeList = False
@@ -402,8 +400,7 @@ Partial Module userRPLEmulator
                         vinode2 = vtreeNode.Nodes()
                         Dim varNotInNodeList As Boolean = True
 
-                        If vinode2 Is Nothing Then
-                        Else
+                        If vinode2 IsNot Nothing Then
                             For Each inode In vinode2  'make sure that we do not already have this node in treeveiw
                                 If inode.Text = gname.value Then
                                     varNotInNodeList = False
