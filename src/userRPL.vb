@@ -24,7 +24,7 @@ Public Class userRPL_Directory
     ''' </summary>
     Public ReadOnly Property userRPLType() As Short
         Get
-            userRPLType = userRPLEmulator.userRPLVarType(9)
+            userRPLType = userRPLEmulator.userRPLVarType(USER_RPL_DIRECTORY_TYPE)
         End Get
     End Property
 
@@ -324,7 +324,7 @@ Public Class userRPL_Directory
         End If
 
         If match_found = False Then
-            addItem = -2
+            addItem = DIRECTORY_ADD_ITEM_INVALID_OBJ
             Exit Function
         End If
         ' name must be a userRPL_GlobalName; the cast throws for anything else.
@@ -373,7 +373,7 @@ Public Class userRPL_Program
     ''' </summary>
     Public ReadOnly Property userRPLType() As Short
         Get
-            userRPLType = userRPLEmulator.userRPLVarType(0)
+            userRPLType = userRPLEmulator.userRPLVarType(USER_RPL_PROGRAM_TYPE)
         End Get
     End Property
 
@@ -457,14 +457,10 @@ Public Class userRPL_Program
     End Function
 
     Public Sub destroy()
-        If locVars Is Nothing Then
-
-        Else
+        If locVars IsNot Nothing Then
             locVars.destroy()
         End If
-        If progInfo Is Nothing Then
-
-        Else
+        If progInfo IsNot Nothing Then
             progInfo.destroy()
         End If
         Me.Finalize()
@@ -474,7 +470,7 @@ Public Class userRPL_Program
 
         ' Returns -3 when there are no tokens to run.
         If tokens Is Nothing Then
-            Return -3
+            Return PROGRAM_NO_TOKEN_TO_EXECUTE
         End If
 
 
@@ -627,7 +623,7 @@ Public Class userRPL_Tokens
     ''' </summary>
     Public Function getToken(ByRef token As String) As Integer
         If tStart >= numToks Then
-            Return -4
+            Return GET_TOKEN_END_REACHED
         End If
 
         token = tokens(tStart)
@@ -639,7 +635,7 @@ Public Class userRPL_Tokens
     Public Sub printtokens()
         System.Console.WriteLine("Number of tokens: {0}", numToks)
         For i As Object = 0 To numToks - 1
-            System.Console.WriteLine("token #: {0} {1}", i, CType(tokens(i), Object))
+            System.Console.WriteLine("token #: {0} {1}", i, tokens(i))
         Next
     End Sub
 
@@ -681,7 +677,7 @@ Public Class userRPL_BuiltinCommand
     ''' </summary>
     Public ReadOnly Property userRPLType() As Short
         Get
-            userRPLType = userRPLEmulator.userRPLVarType(13)
+            userRPLType = userRPLEmulator.userRPLVarType(USER_RPL_BUILTIN_COMMAND_TYPE)
         End Get
     End Property
 
@@ -720,9 +716,7 @@ Public Class prog_Stack_Element
     Public Sub destroy()
         ' Errors from progObj.destroy are swallowed so this element is still finalized.
         Try
-            If progObj Is Nothing Then
-
-            Else
+            If progObj IsNot Nothing Then
                 progObj.destroy()
             End If
         Catch ex As Exception

@@ -10,7 +10,7 @@ Public Class userRPL_Real
 
     Public ReadOnly Property userRPLType() As Short
         Get
-            Return userRPLVarType(3)
+            Return userRPLVarType(USER_RPL_REAL_TYPE)
         End Get
     End Property
 
@@ -90,7 +90,7 @@ Public Class userRPL_Real
             If tag <> "" Then str = tag + ": " + str
         Catch
             ' When conversion fails, value and str are left as they were.
-            errCode = -2
+            errCode = REAL_PARSE_ERROR
         Finally
         End Try
         Return errCode
@@ -137,7 +137,7 @@ Public Class userRPL_Integer
 
     Public ReadOnly Property userRPLType() As Short
         Get
-            Return userRPLVarType(10)
+            Return userRPLVarType(USER_RPL_INTEGER_TYPE)
         End Get
     End Property
 
@@ -168,12 +168,12 @@ Public Class userRPL_Integer
         Try
             ' Text that is not numeric, is outside the Integer range or has a fraction (25E-1)
             ' fails, and the method returns -3 with value and str unchanged.
-            If CDbl(valStr) <> Int(CDbl(valStr)) Then Return -3
+            If CDbl(valStr) <> Int(CDbl(valStr)) Then Return INTEGER_PARSE_ERROR
             value = CInt(valStr)
             str = valStr
             If tag <> "" Then str = tag + ": " + str
         Catch
-            errCode = -3
+            errCode = INTEGER_PARSE_ERROR
         Finally
         End Try
         Return errCode
@@ -213,7 +213,7 @@ Public Class userRPL_Binary
 
     Public ReadOnly Property userRPLType() As Short
         Get
-            Return userRPLVarType(8)
+            Return userRPLVarType(USER_RPL_BINARY_TYPE)
         End Get
     End Property
 
@@ -276,7 +276,7 @@ Public Class userRPL_Binary
         Catch
             ' Empty, malformed or overflowing input returns -4. Any value already parsed
             ' before the failure stays stored.
-            errCode = -4
+            errCode = BINARY_PARSE_ERROR
         Finally
         End Try
 

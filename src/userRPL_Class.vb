@@ -14,7 +14,7 @@ Public Class userRPL_List
     ''' </summary>
     Public ReadOnly Property userRPLType() As Short
         Get
-            userRPLType = userRPLVarType(1)
+            userRPLType = userRPLVarType(USER_RPL_LIST_TYPE)
         End Get
     End Property
 
@@ -406,7 +406,7 @@ Public Class userRPL_RealArray
 
     Public ReadOnly Property userRPLType() As Short
         Get
-            userRPLType = userRPLVarType(5)
+            userRPLType = userRPLVarType(USER_RPL_REAL_ARRAY_TYPE)
         End Get
     End Property
     ''' <summary>
@@ -539,7 +539,7 @@ Public Class userRPL_InvalidType
 
     Public ReadOnly Property userRPLType() As Short
         Get
-            userRPLType = userRPLVarType(11)
+            userRPLType = userRPLVarType(USER_RPL_INVALID_TYPE)
         End Get
     End Property
     Public Sub New(ByVal s As String)
@@ -555,7 +555,7 @@ Public Class userRPL_BuiltinFunction ' Class should not have "details" property;
     Public progObj As userRPL_Program
     Public ReadOnly Property userRPLType() As Short
         Get
-            userRPLType = userRPLVarType(12)
+            userRPLType = userRPLVarType(USER_RPL_BUILTIN_FUNCTION_TYPE)
         End Get
     End Property
     Public Sub New(ByVal s As String, ByVal cmdFuncIndx As Integer)

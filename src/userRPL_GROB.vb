@@ -10,7 +10,7 @@ Public Class userRPL_GROB
     Public progObj As userRPL_Program
     Public ReadOnly Property userRPLType As Short
         Get
-            Return CShort(userRPLEmulator.userRPLVarType(2))
+            Return CShort(userRPLEmulator.userRPLVarType(USER_RPL_GROB_TYPE))
         End Get
     End Property
     ''' <summary>
@@ -28,7 +28,7 @@ Public Class userRPL_GROB
             grobData = tObj(3)
             toStr()
         Catch
-            status = -5
+            status = GROB_PARSE_ERROR
         Finally
         End Try
         Return status
@@ -86,7 +86,7 @@ Public Class userRPL_GROB
         Dim tObj() As String
         ' Non-numeric sizes return -6 before any field changes.
         If (Not IsNumeric(widStr)) Or (Not IsNumeric(hgtStr)) Then
-            Return -6
+            Return GROB_INPUT_ERROR
         End If
         Try
             width = CInt(widStr)
@@ -101,7 +101,7 @@ Public Class userRPL_GROB
                 Me.str1 = Me.tag & ": " & str1
             End If
         Catch
-            status = -6
+            status = GROB_INPUT_ERROR
         Finally
         End Try
         Return status

@@ -5,7 +5,7 @@ Public Class userRPL_GlobalName
     Public tag As String
     ReadOnly Property userRPLType As Short
         Get
-            Return CShort(userRPLEmulator.userRPLVarType(6))
+            Return CShort(userRPLEmulator.userRPLVarType(USER_RPL_GLOBAL_NAME_TYPE))
         End Get
     End Property
     Sub New(ByVal strValue As String, ByVal tagValue As String)

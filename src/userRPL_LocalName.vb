@@ -6,7 +6,7 @@ Public Class userRPL_LocalName
     Public tag As String
     ReadOnly Property userRPLType As Short
         Get
-            Return CShort(userRPLEmulator.userRPLVarType(7))
+            Return CShort(userRPLEmulator.userRPLVarType(USER_RPL_LOCAL_NAME_TYPE))
         End Get
     End Property
     Sub New(ByVal strValue As String, ByVal tagValue As String)

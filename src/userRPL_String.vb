@@ -4,7 +4,7 @@ Public Class userRPL_String
     Public tag As String
     ReadOnly Property userRPLType As Short
         Get
-            Return CShort(userRPLEmulator.userRPLVarType(4))
+            Return CShort(userRPLEmulator.userRPLVarType(USER_RPL_STRING_TYPE))
         End Get
     End Property
 
