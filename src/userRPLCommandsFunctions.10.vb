@@ -241,8 +241,8 @@ Partial Module userRPLCommandsFunctions
                 For x = 0 To listObj.list.Count - 1
                     ' Every member must be an integer (10) or a real (3). Exit For leaves x at the
                     ' first member that is neither.
-                    If listObj.types(x) <> 10 And
-                        listObj.types(x) <> 3 Then
+                    If listObj.types(x) <> USER_RPL_INTEGER_TYPE And
+                        listObj.types(x) <> USER_RPL_REAL_TYPE Then
                         actItm = x
                         filled = True
                         Exit For

@@ -384,7 +384,7 @@ Partial Module userRPLCommandsFunctions
         ' callers read them only after ERR_NONE.
         Dim monthDays() As Integer = New Integer(11) {31, 28, 31, 30, 31, 30, 31, 31, 30, 31, 30, 31}
         Dim nDays As Integer
-        Dim currentDateTim As System.DateTime = System.DateTime.Now
+        Dim currentDateTime As System.DateTime = System.DateTime.Now
 
         If dateVal < 0 Then Return 1
         month = CInt(Int(dateVal))
@@ -394,7 +394,7 @@ Partial Module userRPLCommandsFunctions
         day = CInt((dateVal - month) * 100)
         year = CInt(((dateVal - month) * 100 - day) * 10 ^ 4)
         ' A value without year digits means the current year.
-        If (year = 0) Then year = currentDateTim.Year
+        If (year = 0) Then year = currentDateTime.Year
         ' get the # of days in month
         nDays = monthDays(month - 1)
         ' Every year divisible by 4 gets a 29-day February.

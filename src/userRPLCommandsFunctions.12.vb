@@ -19,7 +19,7 @@ Partial Module userRPLCommandsFunctions
             ' ToArray lists the stack top first, so arr(0) is level 1, the list being checked.
             listobj = arr(0)
             For x = 0 To listobj.list.Count - 1
-                If listobj.types(x) <> 6 Then
+                If listobj.types(x) <> USER_RPL_GLOBAL_NAME_TYPE Then
                     Return ERR_BADARGTYPE
                 End If
             Next
@@ -58,11 +58,11 @@ Partial Module userRPLCommandsFunctions
         Dim numvars As Integer = dirobj.numOfMembers
 
         Dim vardontcare As Object
-        Dim dummcy As Integer
+        Dim dummy As Integer
         ' An empty directory still pushes an empty list.
         If numvars <> 0 Then
             For k As Integer = 1 To numvars
-                vardontcare = dirobj.getItem(vartocheck, dummcy, "", k)
+                vardontcare = dirobj.getItem(vartocheck, dummy, "", k)
                 globalvarobj = New userRPL_GlobalName(vartocheck, "")
                 ' Entries are added with type 6, the same type PURGE accepts inside a list.
                 Call varlist.add(globalvarobj, 6)
@@ -181,10 +181,10 @@ Partial Module userRPLCommandsFunctions
         If rpnStack.Count = 0 Then Return ERR_TOOFEWARGS
 
         Select Case getStackElementType(1)
-            Case 10
+            Case USER_RPL_INTEGER_TYPE
                 Dim intobj As userRPL_Integer = rpnStack.Pop
                 numsec = intobj.value
-            Case 3
+            Case USER_RPL_REAL_TYPE
                 Dim robj As userRPL_Real = rpnStack.Pop
                 ' CInt rounds halves to even, so 2.5 waits 2 seconds and 3.5 waits 4.
                 numsec = CInt(robj.value)

@@ -384,7 +384,7 @@ DEFAULT1STMT:
             Return ERR_TOOFEWARGS
         End If
         arrayObj = userRPLEmulator.rpnStack.ToArray
-        If getStackElementType(1) <> 10 Then
+        If getStackElementType(1) <> USER_RPL_INTEGER_TYPE Then
             Return ERR_BADARGTYPE
         End If
         arg1O = arrayObj(0)

@@ -466,20 +466,20 @@ Partial Friend Module userRPLCommandsFunctions
         Dim z2 As userRPL_Integer
         Dim r1 As userRPL_Real
         Dim r2 As userRPL_Real
-        Dim zzI1 As Integer
-        Dim zzR1 As Integer
+        Dim lvl2Type As Integer
+        Dim lvl1Type As Integer
         Dim val1 As Double
         Dim val2 As Double
 
         If rpnStack.Count < 2 Then Return ERR_TOOFEWARGS
-        zzR1 = getStackElementType(1)
-        zzI1 = getStackElementType(2)
+        lvl1Type = getStackElementType(1)
+        lvl2Type = getStackElementType(2)
         ' And binds tighter than Or, so this reads as "level 1 is not a number, or level 2 is not
-        ' a number", where 10 is an integer and 3 is a real.
-        If zzR1 <> 10 And zzR1 <> 3 Or zzI1 <> 10 And zzI1 <> 3 Then
+        ' a number".
+        If lvl1Type <> USER_RPL_INTEGER_TYPE And lvl1Type <> USER_RPL_REAL_TYPE Or lvl2Type <> USER_RPL_INTEGER_TYPE And lvl2Type <> USER_RPL_REAL_TYPE Then
             Return ERR_BADARGTYPE
         End If
-        If zzR1 = 10 Then
+        If lvl1Type = USER_RPL_INTEGER_TYPE Then
             z1 = rpnStack.Pop()
             val1 = z1.value
             purgeObject(z1)
@@ -488,7 +488,7 @@ Partial Friend Module userRPLCommandsFunctions
             val1 = r1.value
             purgeObject(r1)
         End If
-        If zzI1 = 10 Then
+        If lvl2Type = USER_RPL_INTEGER_TYPE Then
             z2 = rpnStack.Pop()
             val2 = z2.value
             purgeObject(z2)

@@ -105,14 +105,14 @@ Partial Module userRPLCommandsFunctions
         Dim elType As Integer = getStackElementType(1)
         Dim asArray() As Object = rpnStack.ToArray
         Select Case elType
-            Case 1, 3, 10
+            Case USER_RPL_LIST_TYPE, USER_RPL_REAL_TYPE, USER_RPL_INTEGER_TYPE
             Case Else
                 Return ERR_BADARGTYPE
         End Select
 
         Dim item As Object
         Select Case elType
-            Case 1
+            Case USER_RPL_LIST_TYPE
                 item = asArray(0)
                 ll = item
                 ' The list form must hold exactly a real date and a real time.
@@ -126,7 +126,7 @@ Partial Module userRPLCommandsFunctions
                 rlr = item
                 val2 = rlr.value
                 If checkTimeValidity(val2) <> 0 Then Return 3330
-            Case 3
+            Case USER_RPL_REAL_TYPE
                 item = asArray(0)
                 rlr = item
                 ' A real date of 0 is accepted without a date check.
@@ -135,7 +135,7 @@ Partial Module userRPLCommandsFunctions
                         Return ERR_DT
                     End If
                 End If
-            Case 10
+            Case USER_RPL_INTEGER_TYPE
                 item = asArray(0)
                 itm = item
                 ' A binary integer is accepted only when it is zero.

@@ -636,7 +636,7 @@ Partial Module userRPLCommandsFunctions
         If flagVectorList.list.Count <> 4 Then rpnStack.Push(flagVectorList) : Return ERR_BAD_ARGUMENT_VALUE
         For i = 0 To flagVectorList.list.Count - 1
             ' Type 8 is a binary integer; every element must be one.
-            If flagVectorList.types(i) <> 8 Then
+            If flagVectorList.types(i) <> USER_RPL_BINARY_TYPE Then
                 rpnStack.Push(flagVectorList)
                 Return ERR_BAD_ARGUMENT_VALUE
             End If

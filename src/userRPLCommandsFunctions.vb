@@ -771,40 +771,40 @@ Partial Module userRPLCommandsFunctions
                 ' type without a Case here never matches, so the result is 0.
                 If type1 = lOper.types(loc) Then
                     Select Case type1
-                        Case 3
+                        Case USER_RPL_REAL_TYPE
                             rOper1 = oper1
                             If rOper1.IsSame(lOper.list.Item(loc)) Then Exit For
-                        Case 10
+                        Case USER_RPL_INTEGER_TYPE
                             iOper = oper1
                             If iOper.IsSame(lOper.list.Item(loc)) Then Exit For
-                        Case 8
+                        Case USER_RPL_BINARY_TYPE
                             bOper = oper1
                             If bOper.IsSame(lOper.list.Item(loc)) Then Exit For
-                        Case 2
+                        Case USER_RPL_GROB_TYPE
                             eOper = oper1
                             If eOper.IsSame(lOper.list.Item(loc)) Then Exit For
-                        Case 4
+                        Case USER_RPL_STRING_TYPE
                             sOper = oper1
                             If sOper.IsSame(lOper.list.Item(loc)) Then Exit For
-                        Case 0
+                        Case USER_RPL_PROGRAM_TYPE
                             prOper = oper1
                             If prOper.IsSame(lOper.list.Item(loc)) Then Exit For
-                        Case 6
+                        Case USER_RPL_GLOBAL_NAME_TYPE
                             gnOper = oper1
                             If gnOper.IsSame(lOper.list.Item(loc)) Then Exit For
-                        Case 7
+                        Case USER_RPL_LOCAL_NAME_TYPE
                             lnOper = oper1
                             If lnOper.IsSame(lOper.list.Item(loc)) Then Exit For
-                        Case 1
+                        Case USER_RPL_LIST_TYPE
                             lOper1 = oper1
                             If lOper1.IsSame(lOper.list.Item(loc)) Then Exit For
-                        Case 12
+                        Case USER_RPL_BUILTIN_FUNCTION_TYPE
                             uOper = oper1
                             If uOper.IsSame(lOper.list.Item(loc)) Then Exit For
-                        Case 13
+                        Case USER_RPL_BUILTIN_COMMAND_TYPE
                             cOper = oper1
                             If cOper.IsSame(lOper.list.Item(loc)) Then Exit For
-                        Case 5
+                        Case USER_RPL_REAL_ARRAY_TYPE
                             aOper = oper1
                             If aOper.IsSame(lOper.list.Item(loc)) Then Exit For
                     End Select
