@@ -45,51 +45,51 @@ Public Class userRPL_List
         list.tag = Me.tag
         For q As Integer = 0 To Me.list.Count - 1
             Select Case Me.types.Item(q)
-                Case 3 '' Real variable 
+                Case USER_RPL_REAL_TYPE
                     Dim var As userRPL_Real
                     var = Me.list.Item(q)
                     obj = var.dup
-                Case 10 '' Integer variable 
+                Case USER_RPL_INTEGER_TYPE
                     Dim var As userRPL_Integer
                     var = Me.list.Item(q)
                     obj = var.dup
-                Case 8 '' Binary variable  
+                Case USER_RPL_BINARY_TYPE
                     Dim var As userRPL_Binary
                     var = Me.list.Item(q)
                     obj = var.dup
-                Case 2 '' GROB variable   
+                Case USER_RPL_GROB_TYPE
                     Dim var As userRPL_GROB
                     var = Me.list.Item(q)
                     obj = var.dup
-                Case 4 '' String variable   
+                Case USER_RPL_STRING_TYPE
                     Dim var As userRPL_String
                     var = Me.list.Item(q)
                     obj = var.dup
-                Case 0 '' Program variable  
+                Case USER_RPL_PROGRAM_TYPE
                     Dim var As userRPL_Program
                     var = Me.list.Item(q)
                     obj = var.dup
-                Case 6 '' Global name variable    
+                Case USER_RPL_GLOBAL_NAME_TYPE
                     Dim var As userRPL_GlobalName
                     var = Me.list.Item(q)
                     obj = var.dup
-                Case 7 '' Local name variable   
+                Case USER_RPL_LOCAL_NAME_TYPE
                     Dim var As userRPL_LocalName
                     var = Me.list.Item(q)
                     obj = var.dup
-                Case 1 '' List variable 
+                Case USER_RPL_LIST_TYPE
                     Dim var As userRPL_List
                     var = Me.list.Item(q)
                     obj = var.dup
-                Case 12 '' Function variable   
+                Case USER_RPL_BUILTIN_FUNCTION_TYPE '' Function variable   
                     Dim var As userRPL_BuiltinFunction
                     var = Me.list.Item(q)
                     obj = var.dup
-                Case 13 '' Command variable   
+                Case USER_RPL_BUILTIN_COMMAND_TYPE '' Command variable   
                     Dim var As userRPL_BuiltinCommand
                     var = Me.list.Item(q)
                     obj = var.dup
-                Case 5 '' Array variable 
+                Case USER_RPL_REAL_ARRAY_TYPE
                     Dim var As userRPL_RealArray
                     var = Me.list.Item(q)
                     obj = var.dup
@@ -109,64 +109,64 @@ Public Class userRPL_List
         If Me.list.Count <> obj.list.Count Then Return False
         For q As Integer = 0 To Me.list.Count - 1
             Select Case Me.types.Item(q)
-                Case 3 '' Real variable   
+                Case USER_RPL_REAL_TYPE
                     Dim var As userRPL_Real
                     var = Me.list.Item(q)
                     ' The type check comes before the typed IsSame, so a member of another class
                     ' is never passed to it.
                     If obj.types.Item(q) <> 3 Then Return False
                     If var.IsSame(obj.list.Item(q)) = False Then Return False
-                Case 10 '' Integer variable   
+                Case USER_RPL_INTEGER_TYPE
                     Dim var As userRPL_Integer
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 10 Then Return False
                     If var.IsSame(obj.list.Item(q)) = False Then Return False
-                Case 8 '' Binary variable   
+                Case USER_RPL_BINARY_TYPE
                     Dim var As userRPL_Binary
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 8 Then Return False
                     If var.IsSame(obj.list.Item(q)) = False Then Return False
-                Case 2 '' GROB variable   
+                Case USER_RPL_GROB_TYPE
                     Dim var As userRPL_GROB
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 2 Then Return False
                     If var.IsSame(obj.list.Item(q)) = False Then Return False
-                Case 4 '' String variable  
+                Case USER_RPL_STRING_TYPE
                     Dim var As userRPL_String
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 4 Then Return False
                     If var.IsSame(obj.list.Item(q)) = False Then Return False
-                Case 0 '' Program variable   
+                Case USER_RPL_PROGRAM_TYPE
                     Dim var As userRPL_Program
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 0 Then Return False
                     If var.IsSame(obj.list.Item(q)) = False Then Return False
-                Case 6 '' Global name variable  
+                Case USER_RPL_GLOBAL_NAME_TYPE
                     Dim var As userRPL_GlobalName
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 6 Then Return False
                     If var.IsSame(obj.list.Item(q)) = False Then Return False
-                Case 7 '' Local name variable   
+                Case USER_RPL_LOCAL_NAME_TYPE
                     Dim var As userRPL_LocalName
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 7 Then Return False
                     If var.IsSame(obj.list.Item(q)) = False Then Return False
-                Case 1 '' List variable   
+                Case USER_RPL_LIST_TYPE
                     Dim var As userRPL_List
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 1 Then Return False
                     If var.IsSame(obj.list.Item(q)) = False Then Return False
-                Case 12 '' Function variable   
+                Case USER_RPL_BUILTIN_FUNCTION_TYPE '' Function variable   
                     Dim var As userRPL_BuiltinFunction
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 12 Then Return False
                     If var.IsSame(obj.list.Item(q)) = False Then Return False
-                Case 13 '' Command variable   
+                Case USER_RPL_BUILTIN_COMMAND_TYPE '' Command variable   
                     Dim var As userRPL_BuiltinCommand
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 13 Then Return False
                     If var.IsSame(obj.list.Item(q)) = False Then Return False
-                Case 5 '' Array variable  
+                Case USER_RPL_REAL_ARRAY_TYPE
                     Dim var As userRPL_RealArray
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 5 Then Return False
@@ -188,23 +188,23 @@ Public Class userRPL_List
         str = "{"
         For q As Integer = 0 To list.Count - 1
             Select Case types.Item(q)
-                Case 3 '' Real variable 
+                Case USER_RPL_REAL_TYPE
                     Dim var As userRPL_Real
                     var = list.Item(q)
                     str &= " " & var.str
-                Case 10 '' Integer variable 
+                Case USER_RPL_INTEGER_TYPE
                     Dim var As userRPL_Integer
                     var = list.Item(q)
                     str &= " " & var.str
-                Case 8 '' Binary variable  
+                Case USER_RPL_BINARY_TYPE
                     Dim var As userRPL_Binary
                     var = list.Item(q)
                     str &= " " & var.str
-                Case 2 '' GROB variable  
+                Case USER_RPL_GROB_TYPE
                     Dim var As userRPL_GROB
                     var = list.Item(q)
                     str &= " " & var.str
-                Case 4 '' String variable  
+                Case USER_RPL_STRING_TYPE
                     Dim var As userRPL_String
                     var = list.Item(q)
                     ' Strings are shown in double quotes, Chr(34), and carry their own tag. Local
@@ -214,7 +214,7 @@ Public Class userRPL_List
                     Else
                         str = str & " :" & var.tag & ": " & Chr(34) & var.value & Chr(34)
                     End If
-                Case 0 '' Program variable 
+                Case USER_RPL_PROGRAM_TYPE
                     Dim var As userRPL_Program
                     var = list.Item(q)
                     If var.tag = "" Then
@@ -222,7 +222,7 @@ Public Class userRPL_List
                     Else
                         str = str & " :" & var.tag & ": " & var.allText
                     End If
-                Case 6 '' Global name variable  
+                Case USER_RPL_GLOBAL_NAME_TYPE
                     Dim var As userRPL_GlobalName
                     var = list.Item(q)
                     If var.tag = "" Then
@@ -230,24 +230,24 @@ Public Class userRPL_List
                     Else
                         str = str & " :" & var.tag & ": " & var.value
                     End If
-                Case 7 '' Local name variable  
+                Case USER_RPL_LOCAL_NAME_TYPE
                     Dim var As userRPL_LocalName
                     var = list.Item(q)
                     str &= " " & var.value
-                Case 1 '' List variable  
+                Case USER_RPL_LIST_TYPE
                     Dim var As userRPL_List
                     var = list.Item(q)
                     str &= " " & var.str
-                Case 12 '' Function variable
+                Case USER_RPL_BUILTIN_FUNCTION_TYPE '' Function variable
                     Dim var As userRPL_BuiltinFunction
                     var = list.Item(q)
                     str &= " " & var.str
 
-                Case 13 '' Command variable 
+                Case USER_RPL_BUILTIN_COMMAND_TYPE '' Command variable 
                     Dim var As userRPL_BuiltinCommand
                     var = list.Item(q)
                     str &= " " & var.str
-                Case 5 '' Array variable 
+                Case USER_RPL_REAL_ARRAY_TYPE
                     Dim var As userRPL_RealArray
                     var = list.Item(q)
                     str &= " " & var.str
@@ -267,25 +267,25 @@ Public Class userRPL_List
         str1 = "{"
         For q As Integer = 0 To list.Count - 1
             Select Case types.Item(q)
-                Case 3 '' Real variable 
+                Case USER_RPL_REAL_TYPE
                     Dim var As userRPL_Real
                     var = list.Item(q)
                     str1 &= " " & var.str
-                Case 10 '' Integer variable  
+                Case USER_RPL_INTEGER_TYPE
                     Dim var As userRPL_Integer
                     var = list.Item(q)
                     str1 &= " " & var.str
-                Case 8 '' Binary variable 
+                Case USER_RPL_BINARY_TYPE
                     Dim var As userRPL_Binary
                     var = list.Item(q)
                     str1 &= " " & var.str
-                Case 2 '' GROB variable 
+                Case USER_RPL_GROB_TYPE
                     Dim var As userRPL_GROB
                     var = list.Item(q)
                     ' GROBs contribute str1 here but str in toStr, so the two renderings of a list
                     ' differ for GROB members and nested lists.
                     str1 &= " " & var.str1
-                Case 4 '' String variable  
+                Case USER_RPL_STRING_TYPE
                     Dim var As userRPL_String
                     var = list.Item(q)
                     If var.tag = "" Then
@@ -293,7 +293,7 @@ Public Class userRPL_List
                     Else
                         str1 = str1 & " :" & var.tag & ": " & Chr(34) & var.value & Chr(34)
                     End If
-                Case 0 '' Program variable   
+                Case USER_RPL_PROGRAM_TYPE
                     Dim var As userRPL_Program
                     var = list.Item(q)
                     If var.tag = "" Then
@@ -301,7 +301,7 @@ Public Class userRPL_List
                     Else
                         str1 = str1 & " :" & var.tag & ": " & var.allText
                     End If
-                Case 6 '' Global name variable  
+                Case USER_RPL_GLOBAL_NAME_TYPE
                     Dim var As userRPL_GlobalName
                     var = list.Item(q)
                     If var.tag = "" Then
@@ -309,11 +309,11 @@ Public Class userRPL_List
                     Else
                         str1 = str1 & " :" & var.tag & ": " & var.value
                     End If
-                Case 7 '' Local name variable  
+                Case USER_RPL_LOCAL_NAME_TYPE
                     Dim var As userRPL_LocalName
                     var = list.Item(q)
                     str1 &= " " & var.value
-                Case 1 '' List variable   
+                Case USER_RPL_LIST_TYPE
                     Dim var As userRPL_List
                     var = list.Item(q)
                     ' Nested lists are re-rendered here before their str1 is read. toStr reads a
@@ -321,15 +321,15 @@ Public Class userRPL_List
                     ' own last rebuild.
                     var.toStr1()
                     str1 &= " " & var.str1
-                Case 12 '' Function variable
+                Case USER_RPL_BUILTIN_FUNCTION_TYPE '' Function variable
                     Dim var As userRPL_BuiltinFunction
                     var = list.Item(q)
                     str1 &= " " & var.str
-                Case 13 '' Command variable 
+                Case USER_RPL_BUILTIN_COMMAND_TYPE '' Command variable 
                     Dim var As userRPL_BuiltinCommand
                     var = list.Item(q)
                     str1 &= " " & var.str
-                Case 5 '' Array variable  
+                Case USER_RPL_REAL_ARRAY_TYPE
                     Dim var As userRPL_RealArray
                     var = list.Item(q)
                     str1 &= " " & var.str
@@ -444,12 +444,12 @@ Public Class userRPL_RealArray
         If Me.list.Count <> obj.list.Count Then Return False
         For q As Integer = 0 To Me.list.Count - 1
             Select Case Me.types.Item(q)
-                Case 3 '' Real variable   
+                Case USER_RPL_REAL_TYPE
                     Dim var As userRPL_Real
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 3 Then Return False
                     If var.IsSame(obj.list.Item(q)) = False Then Return False
-                Case 10 '' Integer variable  
+                Case USER_RPL_INTEGER_TYPE
                     Dim var As userRPL_Integer
                     var = Me.list.Item(q)
                     If obj.types.Item(q) <> 10 Then Return False
@@ -472,10 +472,10 @@ Public Class userRPL_RealArray
         list.tag = Me.tag
         For q = 0 To Me.list.Count - 1
             Select Case Me.types.Item(q)
-                Case 3 '' Real variable 
+                Case USER_RPL_REAL_TYPE
                     var1 = Me.list.Item(q)
                     obj = var1.dup
-                Case 10 '' Integer variable 
+                Case USER_RPL_INTEGER_TYPE
                     var = Me.list.Item(q)
                     obj = var.dup
                 Case Else
@@ -514,11 +514,11 @@ Public Class userRPL_RealArray
         str = "["
         For q As Integer = 0 To list.Count - 1
             Select Case types.Item(q)
-                Case 3 '' Real variable 
+                Case USER_RPL_REAL_TYPE
                     Dim var As userRPL_Real
                     var = list.Item(q)
                     str &= " " & var.str
-                Case 10 '' Integer variable  
+                Case USER_RPL_INTEGER_TYPE
                     Dim var As userRPL_Integer
                     var = list.Item(q)
                     str &= " " & var.str
