@@ -336,7 +336,7 @@ Partial Public Class jalvoliaForm
         clearStack()
     End Sub
 
-    Private Sub ButtonEvalOject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonEvalObject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim result As Integer = 0
         ' gEvalFromUI is 1 only for the duration of this eval call.
         gEvalFromUI = 1

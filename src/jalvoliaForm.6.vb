@@ -192,7 +192,7 @@ Partial Public Class jalvoliaForm
 
 #End Region
 
-#Region "Five Row"
+#Region "Fifth Row"
     Private Sub PictureBoxKeyON_Click(sender As System.Object, e As System.EventArgs) Handles PictureBoxKeyON.Click
         ' ON sets a flag instead of enqueueing a code. It never waits behind queued keys and does
         ' not change the key count.
@@ -461,7 +461,7 @@ Partial Public Class jalvoliaForm
             If gDemoMode Then
                 Exit Sub
             End If
-            runAdvanedEditionDemo()
+            runAdvancedEditionDemo()
         End If
     End Sub
 #End Region

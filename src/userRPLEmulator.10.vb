@@ -880,7 +880,7 @@ Partial Module userRPLEmulator
         ' Any other code leaves the tab's text as it was.
         Select Case objType
 
-            Case 3
+            Case USER_RPL_REAL_TYPE
 
                 var_rnum = CType(obj, userRPL_Real)
 
@@ -893,7 +893,7 @@ Partial Module userRPLEmulator
 
                 End If
 
-            Case 10
+            Case USER_RPL_INTEGER_TYPE
 
                 var_int = CType(obj, userRPL_Integer)
 
@@ -906,7 +906,7 @@ Partial Module userRPLEmulator
 
                 End If
 
-            Case 8
+            Case USER_RPL_BINARY_TYPE
 
                 var_bin = CType(obj, userRPL_Binary)
 
@@ -919,7 +919,7 @@ Partial Module userRPLEmulator
 
                 End If
 
-            Case 2
+            Case USER_RPL_GROB_TYPE
 
                 var_grob = CType(obj, userRPL_GROB)
 
@@ -932,7 +932,7 @@ Partial Module userRPLEmulator
 
                 End If
 
-            Case 4
+            Case USER_RPL_STRING_TYPE
 
                 var_str = CType(obj, userRPL_String)
 
@@ -946,7 +946,7 @@ Partial Module userRPLEmulator
 
                 End If
 
-            Case 0 ' program
+            Case USER_RPL_PROGRAM_TYPE
 
                 var_prog = CType(obj, userRPL_Program)
 
@@ -989,7 +989,7 @@ Partial Module userRPLEmulator
 
                 Loop Until found = True
 
-            Case 6
+            Case USER_RPL_GLOBAL_NAME_TYPE
 
                 var_gname = CType(obj, userRPL_GlobalName)
 
@@ -1003,7 +1003,7 @@ Partial Module userRPLEmulator
 
                 End If
 
-            Case 1
+            Case USER_RPL_LIST_TYPE
 
 
                 var_list = CType(obj, userRPL_List)
@@ -1018,7 +1018,7 @@ Partial Module userRPLEmulator
 
                 End If
 
-            Case 5
+            Case USER_RPL_REAL_ARRAY_TYPE
 
                 var_rarray = CType(obj, userRPL_RealArray)
 
@@ -1033,22 +1033,22 @@ Partial Module userRPLEmulator
                 End If
 
 
-            Case 9
+            Case USER_RPL_DIRECTORY_TYPE
 
                 dir = CType(obj, userRPL_Directory)
                 textb.Text = dir.str
 
-            Case 11
+            Case USER_RPL_INVALID_TYPE
 
                 var_invalid = CType(obj, userRPL_InvalidType)
                 textb.Text = var_invalid.str
 
-            Case 12
+            Case USER_RPL_BUILTIN_FUNCTION_TYPE
 
                 binBuiltinFunction = CType(obj, userRPL_BuiltinFunction)
                 textb.Text = binBuiltinFunction.str
 
-            Case 13
+            Case USER_RPL_BUILTIN_COMMAND_TYPE
 
                 binBuiltinCommand = CType(obj, userRPL_BuiltinCommand)
                 textb.Text = binBuiltinCommand.str

@@ -416,7 +416,7 @@ processIfThen:
 
 
     '' This Function Executes THe While Test Clause Of a While Loop
-    Public Function whileExecuetTestClause(ByVal prgObj As userRPL_Program, ByRef testVal As Integer) As Integer
+    Public Function whileExecuteTestClause(ByVal prgObj As userRPL_Program, ByRef testVal As Integer) As Integer
 
         Dim retVal As Integer
 
@@ -498,7 +498,7 @@ processWhileTest:
             ' A highlight past while_ce + 1 means the test was already decided on an earlier step
             ' tick, so its cached value is used instead of running it again.
             If prgObj.highliteIndx <= prgObj.progInfo.while_ce + 1 Then
-                retVal = whileExecuetTestClause(prgObj, tmpCheckVal)
+                retVal = whileExecuteTestClause(prgObj, tmpCheckVal)
                 If retVal <> 0 Then
                     Return retVal
                 End If
@@ -525,7 +525,7 @@ processWhileTest:
                 displayStack()
                 Return 0
             ElseIf Not prgObj.progInfo.while_value_checked Then
-                retVal = whileExecuetTestClause(prgObj, tmpCheckVal)
+                retVal = whileExecuteTestClause(prgObj, tmpCheckVal)
                 If prgObj.progInfo.while_value_checked Then
                     If tmpCheckVal <> 0 Then
                         ' A true test moves the highlight past the REPEAT keyword and into the
@@ -584,7 +584,7 @@ processWhileLoop:
                 prgObj.executeIndx = 0
                 prgObj.progInfo.while_value_checked = False
                 tmpCheckVal = 0
-                retVal = whileExecuetTestClause(prgObj, tmpCheckVal)
+                retVal = whileExecuteTestClause(prgObj, tmpCheckVal)
                 If retVal <> 0 Then
                     Return retVal
                 End If

@@ -344,7 +344,7 @@ Partial Module userRPLEmulator
             End If
 
             Select Case objType
-                Case 11
+                Case USER_RPL_INVALID_TYPE
                     ' Only the innermost failing program is highlighted and pushed on
                     ' progObjStack. Outer levels returning the same code see gErrHighlited and
                     ' just pass the code up.
@@ -359,7 +359,7 @@ Partial Module userRPLEmulator
                     End If
                     Return 262
 
-                Case 0
+                Case USER_RPL_PROGRAM_TYPE
                     ' A child whose first token is not "\<<" (for example a CASE or FOR block) is
                     ' evaluated at once. A "\<<" program is only pushed as data.
                     If childProg.tokens(0) <> "\<<" Then
@@ -370,7 +370,7 @@ Partial Module userRPLEmulator
                         rpnStack.Push(obj)
                     End If
 
-                Case 6, 12, 13
+                Case USER_RPL_GLOBAL_NAME_TYPE, USER_RPL_BUILTIN_FUNCTION_TYPE, USER_RPL_BUILTIN_COMMAND_TYPE
                     If objType = USER_RPL_GLOBAL_NAME_TYPE Then
                         Call checkIfLocalName(obj, prgObj, definedProg)
                         If definedProg IsNot Nothing Then
@@ -507,7 +507,7 @@ Partial Module userRPLEmulator
                     ' A GROB left on top of the stack by the evaluation is given the running
                     ' program as its progObj.
                     If rpnStack.Count <> 0 Then
-                        If getStackElementType(1) = 2 Then
+                        If getStackElementType(1) = USER_RPL_GROB_TYPE Then
                             stackGrob = CType(rpnStack.Pop(), userRPL_GROB)
                             stackGrob.progObj = prgObj
                             rpnStack.Push(stackGrob)

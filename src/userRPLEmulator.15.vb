@@ -405,7 +405,7 @@ Partial Module userRPLEmulator
                 tmpObj = dup(locObj.list.Item(i))
                 ' The dup result is pushed, not the list's own element.
                 rpnStack.Push(tmpObj)
-                If locObj.types(i) <> 1 Then
+                If locObj.types(i) <> USER_RPL_LIST_TYPE Then
                     'stop when eval returns an error
                     'or a halt condition
                     retVal = eval()

@@ -397,7 +397,7 @@ Partial Module userRPLEmulator
         Next
 
     End Sub
-    Sub runAdvanedEditionDemo()
+    Sub runAdvancedEditionDemo()
 
         Dim start_pos As Integer
         Dim cwd As String

@@ -279,10 +279,10 @@ Partial Module userRPLEmulator
             ' node is used instead.
             If tnode Is Nothing Then tnode = vtreeNode
 
-            Dim initalPRJNodeCount As Integer
+            Dim initialPRJNodeCount As Integer
 
 
-            initalPRJNodeCount = vtreeNode.Nodes.Count
+            initialPRJNodeCount = vtreeNode.Nodes.Count
             ' vtreeNode already points to the variable commpenent of the hp dir
             Dim vinode As System.Windows.Forms.TreeNodeCollection
             vinode = vtreeNode.Nodes
@@ -332,8 +332,8 @@ Partial Module userRPLEmulator
                             ' New nodes are always added at the end, so the count before adding
                             ' plus the number added, minus one, is the node just added. With 3
                             ' existing nodes and a second new variable, that is index 3+2-1 = 4.
-                            vtreeNode.Nodes.Item(initalPRJNodeCount + numOfVarsAdded - 1).ImageIndex = err + 2
-                            vtreeNode.Nodes.Item(initalPRJNodeCount + numOfVarsAdded - 1).SelectedImageIndex = err + 2
+                            vtreeNode.Nodes.Item(initialPRJNodeCount + numOfVarsAdded - 1).ImageIndex = err + 2
+                            vtreeNode.Nodes.Item(initialPRJNodeCount + numOfVarsAdded - 1).SelectedImageIndex = err + 2
                         Else
                             ' inode still points at the matching node because the search loop left
                             ' it with Exit For.
@@ -373,8 +373,8 @@ Partial Module userRPLEmulator
 
                     If err <> -1 Then
                         If varNotInNodeList Then
-                            vtreeNode.Nodes.Item(initalPRJNodeCount + numOfVarsAdded - 1).ImageIndex = err + 2
-                            vtreeNode.Nodes.Item(initalPRJNodeCount + numOfVarsAdded - 1).SelectedImageIndex = err + 2
+                            vtreeNode.Nodes.Item(initialPRJNodeCount + numOfVarsAdded - 1).ImageIndex = err + 2
+                            vtreeNode.Nodes.Item(initialPRJNodeCount + numOfVarsAdded - 1).SelectedImageIndex = err + 2
                         Else
                             inode.ImageIndex = err + 2
                             inode.SelectedImageIndex = err + 2
@@ -416,8 +416,8 @@ Partial Module userRPLEmulator
                         End If
 
                         If varNotInNodeList Then
-                            vtreeNode.Nodes.Item(initalPRJNodeCount + numOfVarsAdded - 1).ImageIndex = gGeneratedGlobalVarList.types(i) + 2
-                            vtreeNode.Nodes.Item(initalPRJNodeCount + numOfVarsAdded - 1).SelectedImageIndex = gGeneratedGlobalVarList.types(i) + 2
+                            vtreeNode.Nodes.Item(initialPRJNodeCount + numOfVarsAdded - 1).ImageIndex = gGeneratedGlobalVarList.types(i) + 2
+                            vtreeNode.Nodes.Item(initialPRJNodeCount + numOfVarsAdded - 1).SelectedImageIndex = gGeneratedGlobalVarList.types(i) + 2
                         Else
                             inode.ImageIndex = gGeneratedGlobalVarList.types(i) + 2
                             inode.SelectedImageIndex = gGeneratedGlobalVarList.types(i) + 2

@@ -64,7 +64,7 @@ Partial Module userRPLEmulator
         Try
             Select Case tokenType
 
-                Case 3 'real
+                Case USER_RPL_REAL_TYPE
                     ' With iflag the input must be exactly this token, plus the tag token if there
                     ' is one.
                     If iflag = True Then
@@ -112,7 +112,7 @@ Partial Module userRPLEmulator
 
                     istart = istart + 1
 
-                Case 8 'binary	
+                Case USER_RPL_BINARY_TYPE
 
                     If aflag = True Then GoTo ECS
                     If iflag = True Then
@@ -139,7 +139,7 @@ Partial Module userRPLEmulator
                     End If
                     istart = istart + 1
 
-                Case 2 'grob
+                Case USER_RPL_GROB_TYPE
                     If aflag = True Then GoTo ECS
                     If iflag = True Then
                         ' if first token is a name, it should also be the last token
@@ -204,7 +204,7 @@ Partial Module userRPLEmulator
                         End If
                     End If
 
-                Case 4 'string	
+                Case USER_RPL_STRING_TYPE
                     If aflag = True Then GoTo ECS
                     errStr = "" : isError = False : totalTokens = tokens.Length
                     If tname <> "" Then totalTokens -= 1
@@ -274,7 +274,7 @@ Partial Module userRPLEmulator
                     strObj = New userRPL_String(errStr, tname)
                     obj = strObj
 
-                Case 0 'program
+                Case USER_RPL_PROGRAM_TYPE
                     pObj = New prog_Info()
 
                     If aflag = True Then GoTo ECS
@@ -439,7 +439,7 @@ Partial Module userRPLEmulator
                         End If
                     End If
 
-                Case 6, 7 'name Global or Local
+                Case USER_RPL_GLOBAL_NAME_TYPE, USER_RPL_LOCAL_NAME_TYPE 'name Global or Local
                     If aflag = True Then GoTo ECS
                     If iflag = True Then
                         ' if first token is a name, it should also be the last token
@@ -473,7 +473,7 @@ Partial Module userRPLEmulator
                     End If
                     istart = istart + 1
 
-                Case 1 'list	
+                Case USER_RPL_LIST_TYPE
 
                     If aflag = True Then GoTo ECS
                     ' treat list as tagged object only in \pf or \lf.
@@ -547,7 +547,7 @@ Partial Module userRPLEmulator
                     lObj.toStr()
                     obj = lObj
 
-                Case 5 'array	
+                Case USER_RPL_REAL_ARRAY_TYPE
                     If aflag = True Then GoTo ECS
                     ' The smallest array is "[", one number and "]": three tokens from istart, which
                     ' is already past a tag.
@@ -598,7 +598,7 @@ Partial Module userRPLEmulator
                     raObj.toStr()
                     obj = raObj
 
-                Case 12 'builtin primitive	
+                Case USER_RPL_BUILTIN_FUNCTION_TYPE 'builtin primitive	
                     ' 'builtin primitive' is a type of command
 
                     If aflag = True Then GoTo ECS
@@ -623,7 +623,7 @@ Partial Module userRPLEmulator
                     obj = bcObj
                     istart += 1
 
-                Case 9 'directory object	
+                Case USER_RPL_DIRECTORY_TYPE
 
                     ' Stores the whole input text and does not advance istart.
                     dObj = New userRPL_Directory()

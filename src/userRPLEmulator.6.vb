@@ -11,7 +11,7 @@ Partial Module userRPLEmulator
         Dim nestedPrgSemi As Boolean = False
         ' Never assigned, so nested constructs are checked with Nothing and only the outermost
         ' construct's positions reach progInfo.
-        Dim nextedPrgInner As prog_Info = Nothing
+        Dim nestedPrgInner As prog_Info = Nothing
         Dim inPrgString As Boolean = False
         Dim bIfRet As Integer
         Dim bvarname As Boolean
@@ -61,7 +61,7 @@ Partial Module userRPLEmulator
                     End If
                     If Not inPrgString Then
                         If Array.BinarySearch(prgkeywords, tokens(istart)) >= 0 Then
-                            If checkPrgSyntax(tokens, istart, nextedPrgInner) = 0 Then Return 0
+                            If checkPrgSyntax(tokens, istart, nestedPrgInner) = 0 Then Return 0
                             ' The nested call has already moved istart past the inner construct's
                             ' closing token, so this flag stops the next pass from adding one more
                             ' and skipping a token; that pass also finds the end of the tokens.
@@ -117,7 +117,7 @@ Partial Module userRPLEmulator
                     If Not inPrgString Then
                         If Array.BinarySearch(prgkeywords, tokens(istart)) >= 0 Then
                             If iCnt = 2 Then
-                                If checkPrgSyntax(tokens, istart, nextedPrgInner) = 0 Then Return 0
+                                If checkPrgSyntax(tokens, istart, nestedPrgInner) = 0 Then Return 0
                                 nestedPrgSemi = True
                                 Continue Do
                             ElseIf tokens(istart) = "\<<" And iCnt = 1 Then
@@ -204,7 +204,7 @@ Partial Module userRPLEmulator
                         inPrgString = True
                     End If
                     If Not inPrgString And Array.BinarySearch(prgkeywords, tokens(istart)) >= 0 Then
-                        If checkPrgSyntax(tokens, istart, nextedPrgInner) = 0 Then Return 0
+                        If checkPrgSyntax(tokens, istart, nestedPrgInner) = 0 Then Return 0
                         nestedPrgSemi = True
                         Continue Do
                     ElseIf tokens(istart) = "THEN" Then
@@ -289,7 +289,7 @@ Partial Module userRPLEmulator
                     End If
                     If Not inPrgString Then
                         If Array.BinarySearch(prgkeywords, tokens(istart)) >= 0 Then
-                            If checkPrgSyntax(tokens, istart, nextedPrgInner) = 0 Then Return 0
+                            If checkPrgSyntax(tokens, istart, nestedPrgInner) = 0 Then Return 0
                             nestedPrgSemi = True
                             Continue Do
                         End If
@@ -379,7 +379,7 @@ Partial Module userRPLEmulator
                     End If
                     If Not inPrgString Then
                         If Array.BinarySearch(prgkeywords, tokens(istart)) >= 0 Then
-                            If checkPrgSyntax(tokens, istart, nextedPrgInner) = 0 Then Return 0
+                            If checkPrgSyntax(tokens, istart, nestedPrgInner) = 0 Then Return 0
                             nestedPrgSemi = True
                             Continue Do
                         End If
@@ -442,7 +442,7 @@ Partial Module userRPLEmulator
                     End If
                     If Not inPrgString Then
                         If Array.BinarySearch(prgkeywords, tokens(istart)) >= 0 Then
-                            If checkPrgSyntax(tokens, istart, nextedPrgInner) = 0 Then Return 0
+                            If checkPrgSyntax(tokens, istart, nestedPrgInner) = 0 Then Return 0
                             nestedPrgSemi = True
                             Continue Do
                         End If
@@ -490,7 +490,7 @@ Partial Module userRPLEmulator
                     End If
                     If Not inPrgString Then
                         If Array.BinarySearch(prgkeywords, tokens(istart)) >= 0 Then
-                            If checkPrgSyntax(tokens, istart, nextedPrgInner) = 0 Then Return 0
+                            If checkPrgSyntax(tokens, istart, nestedPrgInner) = 0 Then Return 0
                             nestedPrgSemi = True
                             Continue Do
                         End If
@@ -556,7 +556,7 @@ Partial Module userRPLEmulator
                     End If
                     If Not inPrgString Then
                         If Array.BinarySearch(prgkeywords, tokens(istart)) >= 0 Then
-                            If checkPrgSyntax(tokens, istart, nextedPrgInner) = 0 Then Return 0
+                            If checkPrgSyntax(tokens, istart, nestedPrgInner) = 0 Then Return 0
                             nestedPrgSemi = True
                             Continue Do
                         End If
@@ -615,11 +615,11 @@ Partial Module userRPLEmulator
             ' Finally closes it however the Try ends.
             FileOpen(1, fprojName, OpenMode.Input)
 
-            ' For "C:\p\a.prj", LastIndexOf gives 4, so filenameonly is 6 and folercheck is
+            ' For "C:\p\a.prj", LastIndexOf gives 4, so filenameonly is 6 and folderCheck is
             ' "C:\p", the folder without its trailing backslash. With no backslash the length
             ' passed to Mid$ is -1, which throws and makes the function return False.
             Dim filenameonly As Integer = fprojName.LastIndexOfAny("\/".ToCharArray()) + 2
-            Dim folercheck = Mid$(fprojName, 1, filenameonly - 2)
+            Dim folderCheck = Mid$(fprojName, 1, filenameonly - 2)
             Input(1, prj_last_sent_date)
 
             '--------------------------------------------------------
@@ -644,7 +644,7 @@ Partial Module userRPLEmulator
                     Input(1, var_path_var(entry))
                     ' An empty path stands for the project file's own folder.
                     If var_path_var(entry) = "" Then
-                        var_path_var(entry) = folercheck
+                        var_path_var(entry) = folderCheck
                     End If
                     Input(1, var_name_var(entry))
                     Input(1, var_edited_date_var(entry))
@@ -662,7 +662,7 @@ Partial Module userRPLEmulator
                 For entry = 1 To num_var_grob
                     Input(1, var_path_grob(entry))
                     If var_path_grob(entry) = "" Then
-                        var_path_grob(entry) = folercheck
+                        var_path_grob(entry) = folderCheck
                     End If
                     Input(1, var_name_grob(entry))
                     Input(1, var_edited_date_grob(entry))

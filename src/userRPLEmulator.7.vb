@@ -171,7 +171,7 @@ Partial Module userRPLEmulator
     Sub SaveStack()
         Dim x(), obj As Object
         Dim j, numOfObjects As Integer
-        Dim tipo As String
+        Dim typeName As String
         Dim r As userRPL_Real
         Dim rr As userRPL_Integer
         Dim rb As userRPL_Binary
@@ -204,8 +204,8 @@ Partial Module userRPLEmulator
                 ' Types are matched by their full name, including the namespace. The number
                 ' written before each text is the type code RestoreStack and
                 ' GetGeneratedGlobalVarList branch on.
-                tipo = obj.GetType.ToString
-                If (tipo = "jalvolia.userRPL_Real") Then
+                typeName = obj.GetType.ToString
+                If (typeName = "jalvolia.userRPL_Real") Then
                     numOfObjects = 3
                     r = DirectCast(obj, userRPL_Real)
                     Write(1, numOfObjects)
@@ -214,7 +214,7 @@ Partial Module userRPLEmulator
                     Else
                         Write(1, ":" + r.str)
                     End If
-                ElseIf (tipo = "jalvolia.userRPL_Integer") Then
+                ElseIf (typeName = "jalvolia.userRPL_Integer") Then
                     numOfObjects = USER_RPL_INTEGER_TYPE
                     rr = DirectCast(obj, userRPL_Integer)
                     Write(1, numOfObjects)
@@ -223,7 +223,7 @@ Partial Module userRPLEmulator
                     Else
                         Write(1, ":" + rr.str)
                     End If
-                ElseIf (tipo = "jalvolia.userRPL_Binary") Then
+                ElseIf (typeName = "jalvolia.userRPL_Binary") Then
                     numOfObjects = 8
                     rb = DirectCast(obj, userRPL_Binary)
                     Write(1, numOfObjects)
@@ -232,7 +232,7 @@ Partial Module userRPLEmulator
                     Else
                         Write(1, ":" + rb.str)
                     End If
-                ElseIf (tipo = "jalvolia.userRPL_GROB") Then
+                ElseIf (typeName = "jalvolia.userRPL_GROB") Then
                     numOfObjects = 2
                     rg = DirectCast(obj, userRPL_GROB)
                     Write(1, numOfObjects)
@@ -241,7 +241,7 @@ Partial Module userRPLEmulator
                     Else
                         Write(1, ":" + rg.str1)
                     End If
-                ElseIf (tipo = "jalvolia.userRPL_String") Then
+                ElseIf (typeName = "jalvolia.userRPL_String") Then
                     numOfObjects = 4
                     rs = DirectCast(obj, userRPL_String)
                     Write(1, numOfObjects)
@@ -252,7 +252,7 @@ Partial Module userRPLEmulator
                     Else
                         Write(1, "':" + rs.str + "'")
                     End If
-                ElseIf (tipo = "jalvolia.userRPL_Program") Then
+                ElseIf (typeName = "jalvolia.userRPL_Program") Then
                     numOfObjects = 0
                     rp = DirectCast(obj, userRPL_Program)
                     Write(1, numOfObjects)
@@ -264,7 +264,7 @@ Partial Module userRPLEmulator
                     Else
                         Write(1, ":" + rp.tag + ": " + str)
                     End If
-                ElseIf (tipo = "jalvolia.userRPL_GlobalName") Then
+                ElseIf (typeName = "jalvolia.userRPL_GlobalName") Then
                     numOfObjects = 6
                     rv = DirectCast(obj, userRPL_GlobalName)
                     Write(1, numOfObjects)
@@ -273,7 +273,7 @@ Partial Module userRPLEmulator
                     Else
                         Write(1, ":" + rv.str)
                     End If
-                ElseIf (tipo = "jalvolia.userRPL_LocalName") Then
+                ElseIf (typeName = "jalvolia.userRPL_LocalName") Then
                     numOfObjects = 7
                     rlv = DirectCast(obj, userRPL_LocalName)
                     Write(1, numOfObjects)
@@ -282,7 +282,7 @@ Partial Module userRPLEmulator
                     Else
                         Write(1, ":" + rlv.str)
                     End If
-                ElseIf (tipo = "jalvolia.userRPL_List") Then
+                ElseIf (typeName = "jalvolia.userRPL_List") Then
                     numOfObjects = 1
                     rl = DirectCast(obj, userRPL_List)
                     rl.toStr1()
@@ -296,7 +296,7 @@ Partial Module userRPLEmulator
                     Else
                         Write(1, ":" + str)
                     End If
-                ElseIf (tipo = "jalvolia.userRPL_RealArray") Then
+                ElseIf (typeName = "jalvolia.userRPL_RealArray") Then
                     numOfObjects = 5
                     rra = DirectCast(obj, userRPL_RealArray)
                     Write(1, numOfObjects)
@@ -305,12 +305,12 @@ Partial Module userRPLEmulator
                     Else
                         Write(1, ":" + rra.str)
                     End If
-                ElseIf (tipo = "jalvolia.userRPL_BuiltinCommand") Then
+                ElseIf (typeName = "jalvolia.userRPL_BuiltinCommand") Then
                     numOfObjects = USER_RPL_BUILTIN_COMMAND_TYPE
                     cmd = DirectCast(obj, userRPL_BuiltinCommand)
                     Write(1, numOfObjects)
                     Write(1, cmd.str)
-                ElseIf (tipo = "jalvolia.userRPL_BuiltinFunction") Then
+                ElseIf (typeName = "jalvolia.userRPL_BuiltinFunction") Then
                     numOfObjects = USER_RPL_BUILTIN_FUNCTION_TYPE
                     fn = DirectCast(obj, userRPL_BuiltinFunction)
                     Write(1, numOfObjects)
@@ -352,41 +352,41 @@ Partial Module userRPLEmulator
                 ' A type code not listed here writes no text after its header. The reader still
                 ' expects one text per record.
                 Select Case varType
-                    Case 3
+                    Case USER_RPL_REAL_TYPE
                         r = DirectCast(lObj, userRPL_Real)
                         Write(1, r.str)
                     Case USER_RPL_INTEGER_TYPE
                         rr = DirectCast(lObj, userRPL_Integer)
                         Write(1, rr.str)
-                    Case 8
+                    Case USER_RPL_BINARY_TYPE
                         rb = DirectCast(lObj, userRPL_Binary)
                         Write(1, rb.str)
-                    Case 2
+                    Case USER_RPL_GROB_TYPE
                         rg = DirectCast(lObj, userRPL_GROB)
                         Write(1, rg.str1)
-                    Case 4
+                    Case USER_RPL_STRING_TYPE
                         rs = DirectCast(lObj, userRPL_String)
                         Write(1, "'" + rs.value + "'")
-                    Case 0
+                    Case USER_RPL_PROGRAM_TYPE
                         rp = DirectCast(lObj, userRPL_Program)
                         ' Unlike SaveStack, this works on a copy of allText, so the stored program
                         ' text keeps its double quotes.
                         str = rp.allText
                         str = str.Replace("""", "@")
                         Write(1, str)
-                    Case 6
+                    Case USER_RPL_GLOBAL_NAME_TYPE
                         rv = DirectCast(lObj, userRPL_GlobalName)
                         Write(1, rv.value)
-                    Case 7
+                    Case USER_RPL_LOCAL_NAME_TYPE
                         rlv = DirectCast(lObj, userRPL_LocalName)
                         Write(1, rlv.value)
-                    Case 1
+                    Case USER_RPL_LIST_TYPE
                         rl = DirectCast(lObj, userRPL_List)
                         rl.toStr1()
                         str1 = rl.str1
                         str1 = str1.Replace("""", "'")
                         Write(1, str1)
-                    Case 5
+                    Case USER_RPL_REAL_ARRAY_TYPE
                         rra = DirectCast(lObj, userRPL_RealArray)
                         Write(1, rra.str)
                 End Select

@@ -7,11 +7,11 @@ Partial Module userRPLEmulator
         directory = Mid(directory, 1, ind - 2)
         ' Settings always live in a UCalc folder under the user's documents folder. It is created
         ' if missing so FileOpen can create the file.
-        Dim fine_fDirectory As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + "\UCalc"
+        Dim iniDirectory As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + "\UCalc"
 
-        If IO.Directory.Exists(fine_fDirectory) Then
+        If IO.Directory.Exists(iniDirectory) Then
         Else
-            IO.Directory.CreateDirectory(fine_fDirectory)
+            IO.Directory.CreateDirectory(iniDirectory)
 
         End If
 
@@ -20,7 +20,7 @@ Partial Module userRPLEmulator
             ' Each field is written by position with no names, so GetApplicationInfo must read the
             ' same fields, in the same order and with compatible types. Output mode replaces any
             ' earlier file. The helper calls below also write through file number 1.
-            FileOpen(1, (fine_fDirectory + "\jalvolia.ini"), OpenMode.Output)
+            FileOpen(1, (iniDirectory + "\jalvolia.ini"), OpenMode.Output)
             Write(1, gNumHp4xdev2Prjs)
 
             If gNumHp4xdev2Prjs > 0 Then
@@ -207,11 +207,11 @@ Partial Module userRPLEmulator
 
         ' The folder is not created here. If it is missing, FileOpen throws and the defaults are
         ' used.
-        Dim fine_fDirectory As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + "\UCalc"
+        Dim iniDirectory As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + "\UCalc"
 
         Try
 
-            FileOpen(1, (fine_fDirectory + "\jalvolia.ini"), OpenMode.Input)
+            FileOpen(1, (iniDirectory + "\jalvolia.ini"), OpenMode.Input)
             Input(1, gNumHp4xdev2Prjs)
 
             If gNumHp4xdev2Prjs > 0 Then

@@ -60,7 +60,7 @@ Public Class GraphicsTests
         Dim demo = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "demo")
         IO.File.Move(demo, demo & ".moved")
         Try
-            Assert.Equal("Open Variable", AnswerDialog(DialogResult.OK, Sub() runAdvanedEditionDemo()))
+            Assert.Equal("Open Variable", AnswerDialog(DialogResult.OK, Sub() runAdvancedEditionDemo()))
         Finally
             IO.File.Move(demo & ".moved", demo)
         End Try
@@ -74,7 +74,7 @@ Public Class GraphicsTests
         EnsureStarted()
         clearStack()
         gPViewExecuted = False
-        runAdvanedEditionDemo()
+        runAdvancedEditionDemo()
         Assert.True(gPViewExecuted)
         Assert.True(gAdvancedVersion)
         ' the demo waits twice; the wait timer resumes it and ends the run
