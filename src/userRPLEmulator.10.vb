@@ -1,9 +1,6 @@
-Imports System
 Imports System.IO
 Imports System.ComponentModel
-Imports System.Windows.Forms
 Imports System.Windows.Forms.Design
-Imports System.Drawing
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Imaging
 

@@ -1,9 +1,4 @@
-Imports System
 Imports System.IO.Ports
-Imports System.Drawing
-Imports System.Collections
-Imports System.Windows.Forms
-Imports Microsoft.VisualBasic
 Imports System.Math
 Imports System.Threading.Thread
 
