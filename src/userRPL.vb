@@ -1,10 +1,8 @@
 Imports System.Windows.Forms.Application
-Imports Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.FileIO
 Imports System.Math
 Imports System.Runtime.InteropServices
 Imports System.Windows
-Imports System.Windows.Forms
 Imports Microsoft.VisualBasic.FileIO.FileSystem
 Imports System.Text.RegularExpressions
 ''' <summary>
