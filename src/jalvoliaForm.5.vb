@@ -1,9 +1,9 @@
 #Region "Imports"
 
 Imports System.IO.File
-Imports Microsoft.win32
+Imports Microsoft.Win32
 Imports Microsoft.Win32.Registry
-Imports System.Runtime.Serialization.formatters.Binary
+Imports System.Runtime.Serialization.Formatters.Binary
 
 
 #End Region
