@@ -1,6 +1,6 @@
 Imports System.Globalization
 
-Module userRPLEmulator
+Partial Module userRPLEmulator
 
     Public jalvoliafrm As jalvoliaForm
 
