@@ -1,4 +1,0 @@
-Partial Public Class jalvoliaForm
-    Inherits System.Windows.Forms.Form
-
-End Class
