@@ -11,7 +11,7 @@ Public Class ProjectManagerForm
     Public Sub AddProjectToEmulatorProcessClick()
 
         Dim jalvoliaProjectName, jalvoliaPCDirectory, homeDirPath As String
-        Dim temp1, temp2 As Integer
+        Dim temp1, nameStart As Integer
         Dim shortFileName As String
 
         temp1 = 1
@@ -63,8 +63,8 @@ Public Class ProjectManagerForm
                 ' example, "C:\p\demo" has its backslash at index 4, so Mid starts at 6 and gives
                 ' "demo". With no backslash, the start is 1 and the whole name is kept.
                 shortFileName = Mid(fileHPDirFullPath, 1, Len(fileHPDirFullPath) - 4)
-                temp2 = shortFileName.LastIndexOfAny("\/".ToCharArray()) + 2
-                shortFileName = Mid(shortFileName, temp2, Len(shortFileName) - temp2 + 1)
+                nameStart = shortFileName.LastIndexOfAny("\/".ToCharArray()) + 2
+                shortFileName = Mid(shortFileName, nameStart, Len(shortFileName) - nameStart + 1)
 
                 jalvoliaHPDirectoryInputfrm.LabelHPDirectory.Text = "Please enter the corresponding HP directory for '" + shortFileName + "'"
 
@@ -79,7 +79,7 @@ Public Class ProjectManagerForm
     End Sub
 
     Private Sub ButtonRemoveProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemoveProject.Click
-        Dim rowItem, prjIndex, temp1 As Integer
+        Dim rowItem, prjIndex, nameStart As Integer
         Dim shortFileName As String
         Dim selectedindexes As ListView.SelectedIndexCollection
 
@@ -104,8 +104,8 @@ Public Class ProjectManagerForm
         ' Same name shortening as when adding: the extension and folder are removed before the
         ' name is shown in the prompt.
         shortFileName = Mid(gHp4xdev2Prjs(prjIndex), 1, Len(gHp4xdev2Prjs(prjIndex)) - 4)
-        temp1 = shortFileName.LastIndexOfAny("\/".ToCharArray()) + 2
-        shortFileName = Mid(shortFileName, temp1, Len(shortFileName) - temp1 + 1)
+        nameStart = shortFileName.LastIndexOfAny("\/".ToCharArray()) + 2
+        shortFileName = Mid(shortFileName, nameStart, Len(shortFileName) - nameStart + 1)
 
         If MsgBox("Remove '" + shortFileName + "'?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Remove Project From Emulator") = MsgBoxResult.Ok Then
             RemoveProjectFromEmulator(prjIndex, False)
@@ -113,9 +113,9 @@ Public Class ProjectManagerForm
     End Sub
 
     Private Sub ButtonReloadProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonReloadProject.Click
-        Dim rowItem, prjIndex, temp1 As Integer
+        Dim rowItem, prjIndex, nameStart As Integer
         Dim selectedindexes As ListView.SelectedIndexCollection
-        Dim shortProjectName, command1 As String
+        Dim shortProjectName, selectedNodePath As String
 
         If gNumHp4xdev2Prjs = 0 Then
             MsgBox("No project to reload!", vbExclamation, "Reload Project To Emulator")
@@ -134,15 +134,15 @@ Public Class ProjectManagerForm
         Next rowItem
 
         shortProjectName = Mid(gHp4xdev2Prjs(prjIndex), 1, Len(gHp4xdev2Prjs(prjIndex)) - 4)
-        temp1 = shortProjectName.LastIndexOfAny("\/".ToCharArray()) + 2
-        shortProjectName = Mid(shortProjectName, temp1, Len(shortProjectName) - temp1 + 1)
+        nameStart = shortProjectName.LastIndexOfAny("\/".ToCharArray()) + 2
+        shortProjectName = Mid(shortProjectName, nameStart, Len(shortProjectName) - nameStart + 1)
         ' The tree node path is saved before the reload so that the same node can be selected
         ' again afterwards; with no node selected, HOME is selected afterwards.
-        command1 = " { " + If(jalvoliafrm.treeViewHomeDirectory.SelectedNode Is Nothing, "HOME", jalvoliafrm.treeViewHomeDirectory.SelectedNode.FullPath) + " } "
+        selectedNodePath = " { " + If(jalvoliafrm.treeViewHomeDirectory.SelectedNode Is Nothing, "HOME", jalvoliafrm.treeViewHomeDirectory.SelectedNode.FullPath) + " } "
 
         If MsgBox("Reload '" + shortProjectName + "'?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Reload Project To Emulator") = MsgBoxResult.Ok Then
             ReloadProjectToEmulator(prjIndex)
-            SetTreeViewHomeDirNode(command1)
+            SetTreeViewHomeDirNode(selectedNodePath)
             Open_Variables_SelNode()
         End If
     End Sub

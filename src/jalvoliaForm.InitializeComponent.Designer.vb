@@ -1,5 +1,4 @@
 Partial Public Class jalvoliaForm
-    Inherits System.Windows.Forms.Form
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer. 
@@ -63,8 +62,8 @@ Partial Public Class jalvoliaForm
         Me.MenuItemSwitchView = New System.Windows.Forms.MenuItem()
         Me.MenuItemTool = New System.Windows.Forms.MenuItem()
         Me.MenuItemProjectManager = New System.Windows.Forms.MenuItem()
-        Me.MenuItem8 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem()
+        Me.MenuItemPreference = New System.Windows.Forms.MenuItem()
+        Me.MenuItemHelpMenu = New System.Windows.Forms.MenuItem()
         Me.MenuItemHelp = New System.Windows.Forms.MenuItem()
         Me.MenuItemPreviewAdvancedEdition = New System.Windows.Forms.MenuItem()
         Me.MenuItemViewAdvancedEditionDemo = New System.Windows.Forms.MenuItem()
@@ -600,7 +599,7 @@ Partial Public Class jalvoliaForm
         '
         'MainMenuJalvoLia
         '
-        Me.MainMenuJalvoLia.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemFile, Me.MenuItemDebug, Me.MenuItemView, Me.MenuItemTool, Me.MenuItem1})
+        Me.MainMenuJalvoLia.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemFile, Me.MenuItemDebug, Me.MenuItemView, Me.MenuItemTool, Me.MenuItemHelpMenu})
         '
         'MenuItemFile
         '
@@ -746,7 +745,7 @@ Partial Public Class jalvoliaForm
         'MenuItemTool
         '
         Me.MenuItemTool.Index = 3
-        Me.MenuItemTool.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemProjectManager, Me.MenuItem8})
+        Me.MenuItemTool.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemProjectManager, Me.MenuItemPreference})
         Me.MenuItemTool.Text = "&Tools"
         '
         'MenuItemProjectManager
@@ -754,16 +753,16 @@ Partial Public Class jalvoliaForm
         Me.MenuItemProjectManager.Index = 0
         Me.MenuItemProjectManager.Text = "&Project Manager"
         '
-        'MenuItem8
+        'MenuItemPreference
         '
-        Me.MenuItem8.Index = 1
-        Me.MenuItem8.Text = "Preference"
+        Me.MenuItemPreference.Index = 1
+        Me.MenuItemPreference.Text = "Preference"
         '
-        'MenuItem1
+        'MenuItemHelpMenu
         '
-        Me.MenuItem1.Index = 4
-        Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemHelp, Me.MenuItemPreviewAdvancedEdition, Me.MenuItemViewAdvancedEditionDemo, Me.MenuItemAbout, Me.MenuItemWWW})
-        Me.MenuItem1.Text = "&Help"
+        Me.MenuItemHelpMenu.Index = 4
+        Me.MenuItemHelpMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemHelp, Me.MenuItemPreviewAdvancedEdition, Me.MenuItemViewAdvancedEditionDemo, Me.MenuItemAbout, Me.MenuItemWWW})
+        Me.MenuItemHelpMenu.Text = "&Help"
         '
         'MenuItemHelp
         '

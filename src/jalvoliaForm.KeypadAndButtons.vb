@@ -2,7 +2,6 @@ Imports System.Threading
 Imports Microsoft.Win32
 
 Partial Public Class jalvoliaForm
-    Inherits System.Windows.Forms.Form
 
 #Region "Key Press"
 
@@ -542,7 +541,7 @@ Partial Public Class jalvoliaForm
     Private Sub MenuItemWWW_Click(sender As System.Object, e As System.EventArgs)
     End Sub
 
-    Private Sub MenuItem5_Click(sender As System.Object, e As System.EventArgs) Handles MenuItemDownloadFreePrograms.Click
+    Private Sub MenuItemDownloadFreePrograms_Click(sender As System.Object, e As System.EventArgs) Handles MenuItemDownloadFreePrograms.Click
         openWebAddress(wwwSite)
     End Sub
 
@@ -573,7 +572,7 @@ Partial Public Class jalvoliaForm
     End Sub
 
     Private Sub PictBoxChangeKeyboardColor_Click(sender As System.Object, e As System.EventArgs) Handles PictBoxChangeKeyboardColor.Click
-        jalvoliaPreferencefrm.CheckBox1.Checked = False
+        jalvoliaPreferencefrm.CheckBoxUseTheme.Checked = False
         Dim red As Byte
         Dim green As Byte
         Dim blue As Byte

@@ -9,7 +9,6 @@ Imports System.Runtime.Serialization.Formatters.Binary
 #End Region
 
 Partial Public Class jalvoliaForm
-    Inherits System.Windows.Forms.Form
 
     Private Sub jalvoliaForm_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' The queued codes must match the ones the on-screen key buttons enqueue, for example
@@ -514,7 +513,7 @@ Partial Public Class jalvoliaForm
 
     End Sub
 
-    Private Sub MenuItemPreference_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
+    Private Sub MenuItemPreference_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemPreference.Click
         jalvoliaPreferencefrm.ShowDialog()
 
     End Sub

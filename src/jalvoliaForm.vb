@@ -26,7 +26,7 @@ Partial Public Class jalvoliaForm
     Friend WithEvents MenuItemExit As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItemDebug As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItemFile As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemHelpMenu As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItemHelp As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItemAbout As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItemWWW As System.Windows.Forms.MenuItem
@@ -68,7 +68,7 @@ Partial Public Class jalvoliaForm
     ''' These fields are declared WithEvents so handlers elsewhere in the class can attach through
     ''' Handles clauses. Renaming or removing a field breaks every Handles clause that names it.
     ''' </summary>
-    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemPreference As System.Windows.Forms.MenuItem
     ''' <summary>
     ''' A System.Windows.Forms.Timer raises Tick on the UI thread, so its handler can update the
     ''' status bar panels directly without Invoke. Tick does not fire while that thread is busy.

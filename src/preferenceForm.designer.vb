@@ -43,7 +43,7 @@ Partial Class preferenceForm
         Me.Label5 = New System.Windows.Forms.Label()
         Me.ButtonKeyboardColor = New System.Windows.Forms.Button()
         Me.ButtonColor = New System.Windows.Forms.Button()
-        Me.CheckBox1 = New System.Windows.Forms.CheckBox()
+        Me.CheckBoxUseTheme = New System.Windows.Forms.CheckBox()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.ButtonSingleStepColor = New System.Windows.Forms.Button()
         Me.Label4 = New System.Windows.Forms.Label()
@@ -188,7 +188,7 @@ Partial Class preferenceForm
         Me.Panel1.Controls.Add(Me.Label5)
         Me.Panel1.Controls.Add(Me.ButtonKeyboardColor)
         Me.Panel1.Controls.Add(Me.ButtonColor)
-        Me.Panel1.Controls.Add(Me.CheckBox1)
+        Me.Panel1.Controls.Add(Me.CheckBoxUseTheme)
         Me.Panel1.Controls.Add(Me.Label2)
         Me.Panel1.Location = New System.Drawing.Point(11, 213)
         Me.Panel1.Name = "Panel1"
@@ -315,15 +315,15 @@ Partial Class preferenceForm
         Me.ButtonColor.Text = "Change"
         Me.ButtonColor.UseVisualStyleBackColor = True
         '
-        'CheckBox1
+        'CheckBoxUseTheme
         '
-        Me.CheckBox1.AutoSize = True
-        Me.CheckBox1.Location = New System.Drawing.Point(11, 20)
-        Me.CheckBox1.Name = "CheckBox1"
-        Me.CheckBox1.Size = New System.Drawing.Size(113, 17)
-        Me.CheckBox1.TabIndex = 4
-        Me.CheckBox1.Text = "Use UCalc Theme"
-        Me.CheckBox1.UseVisualStyleBackColor = True
+        Me.CheckBoxUseTheme.AutoSize = True
+        Me.CheckBoxUseTheme.Location = New System.Drawing.Point(11, 20)
+        Me.CheckBoxUseTheme.Name = "CheckBoxUseTheme"
+        Me.CheckBoxUseTheme.Size = New System.Drawing.Size(113, 17)
+        Me.CheckBoxUseTheme.TabIndex = 4
+        Me.CheckBoxUseTheme.Text = "Use UCalc Theme"
+        Me.CheckBoxUseTheme.UseVisualStyleBackColor = True
         '
         'Label2
         '
@@ -612,7 +612,7 @@ Partial Class preferenceForm
     Friend WithEvents TabPageAdvanceSettings As System.Windows.Forms.TabPage
     Friend WithEvents ButtonTextFontColor As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxUseTheme As System.Windows.Forms.CheckBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents ButtonColor As System.Windows.Forms.Button
     Friend WithEvents ButtonHaltColor As System.Windows.Forms.Button

@@ -83,8 +83,8 @@ Public Class preferenceForm
     ''' While the theme is on, the manual background, keyboard and restore controls stay disabled so
     ''' they cannot override it.
     ''' </summary>
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
-        If CheckBox1.Checked Then
+    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxUseTheme.CheckedChanged
+        If CheckBoxUseTheme.Checked Then
             setBackGroundColor(Color.AliceBlue, backGroundKeyboardColor, True, g50g_color_scheme, False)
             CheckBoxHP49GPlus.Enabled = False
             CheckBoxHP50G.Enabled = False
@@ -112,7 +112,7 @@ Public Class preferenceForm
             ButtonColor.BackColor = retColor.Color
             ' If the theme box was checked, this raises CheckBox1_CheckedChanged. That re-enables
             ' the colour controls and calls setBackGroundColor a second time.
-            CheckBox1.CheckState = CheckState.Unchecked
+            CheckBoxUseTheme.CheckState = CheckState.Unchecked
         End If
     End Sub
 
@@ -158,7 +158,7 @@ Public Class preferenceForm
         End If
         ' The globals are reset before this line. If the theme box was checked, its handler runs
         ' now and already sees the default colours.
-        CheckBox1.Checked = False
+        CheckBoxUseTheme.Checked = False
         ButtonColor.BackColor = backGroundColor
         ButtonKeyboardColor.BackColor = backGroundKeyboardColor
         setBackGroundColor(backGroundColor, backGroundKeyboardColor, False, g50g_color_scheme, True)

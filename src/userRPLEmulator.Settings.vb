@@ -305,7 +305,7 @@ Partial Module userRPLEmulator
             ' before this load here, because the saved keyboard colour is only read further down.
             If fileBackGroundImageDefined Then
                 userRPLEmulator.setBackGroundColor(backGroundColor, backGroundKeyboardColor, True, g50g_color_scheme, False)
-                jalvoliaPreferencefrm.CheckBox1.Checked = True
+                jalvoliaPreferencefrm.CheckBoxUseTheme.Checked = True
             Else
                 userRPLEmulator.setBackGroundColor(backGroundColor, backGroundKeyboardColor, False, g50g_color_scheme, True)
             End If
