@@ -83,7 +83,7 @@ Public Class preferenceForm
     ''' While the theme is on, the manual background, keyboard and restore controls stay disabled so
     ''' they cannot override it.
     ''' </summary>
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxUseTheme.CheckedChanged
+    Private Sub CheckBoxUseTheme_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxUseTheme.CheckedChanged
         If CheckBoxUseTheme.Checked Then
             setBackGroundColor(Color.AliceBlue, backGroundKeyboardColor, True, g50g_color_scheme, False)
             CheckBoxHP49GPlus.Enabled = False
@@ -110,7 +110,7 @@ Public Class preferenceForm
         If retColor.ShowDialog = Windows.Forms.DialogResult.OK Then
             setBackGroundColor(retColor.Color, backGroundKeyboardColor, False, g50g_color_scheme, False)
             ButtonColor.BackColor = retColor.Color
-            ' If the theme box was checked, this raises CheckBox1_CheckedChanged. That re-enables
+            ' If the theme box was checked, this raises CheckBoxUseTheme_CheckedChanged. That re-enables
             ' the colour controls and calls setBackGroundColor a second time.
             CheckBoxUseTheme.CheckState = CheckState.Unchecked
         End If
